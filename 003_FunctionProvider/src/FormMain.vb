@@ -1,0 +1,134 @@
+Imports System.IO
+Imports System.CodeDom.Compiler
+
+
+Public Class FormMain
+
+    Private IsSpecialState As Boolean = False
+
+    Private Sub FormMain_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' Selecting index 0 below fires SelectedIndexChanged and loads the file at once. This flag
+        ' keeps the success boxes quiet during Load, but read errors still show.
+        IsSpecialState = True
+        For Each item As String In Directory.GetFiles(Application.StartupPath)
+            Dim k As String = SLBasicFunction.BasicFunction.GetM(item, ".").ToLower
+            If k = "vb" Then
+                ComboCodePath.Items.Add(item)
+            End If
+        Next
+        If ComboCodePath.Items.Count > 0 Then
+            ComboCodePath.SelectedIndex = 0
+        End If
+        TextCodeSave.Text = Application.StartupPath & "\SaveCode"
+        ComboGenerateLanguage.SelectedIndex = 0
+        IsSpecialState = False
+    End Sub
+
+    Private Sub ButtonExit_Click(sender As Object, e As EventArgs) Handles ButtonExit.Click
+        Application.Exit()
+    End Sub
+
+    Private Sub LinkCodeView_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkCodeView.LinkClicked
+        If OpenCodePath.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ComboCodePath.Text = OpenCodePath.FileName
+            LinkCodePath_LinkClicked(LinkCodePath, Nothing)
+        End If
+    End Sub
+
+    Private Sub ComboCodePath_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboCodePath.SelectedIndexChanged
+        LinkCodePath_LinkClicked(LinkCodePath, Nothing)
+    End Sub
+
+    Private Sub LinkCodePath_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkCodePath.LinkClicked
+        Try
+            TextCode.Text = File.ReadAllText(ComboCodePath.Text)
+            If Not IsSpecialState Then
+                MsgBox("文件导入成功！")
+            End If
+        Catch ex As Exception
+            MsgBox("路径不正确或不能读取文件，请重试！")
+        End Try
+
+    End Sub
+
+    Private Sub LinkCodeViewS_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkCodeViewS.LinkClicked
+        Dim k As Integer = ComboGenerateLanguage.SelectedIndex
+        If k = 0 Then
+            SaveCodePath.Filter = "vb代码文件(*.vb)|*.vb"
+            SaveCodePath.FileName = "Save.vb"
+        End If
+        SaveCodePath.InitialDirectory = Application.StartupPath & "\SaveCode"
+        If SaveCodePath.ShowDialog = Windows.Forms.DialogResult.OK Then
+            TextCodeSave.Text = SaveCodePath.FileName
+            LinkCodeSave_LinkClicked(LinkCodeSave, Nothing)
+        End If
+    End Sub
+
+    Private Sub LinkCodeSave_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkCodeSave.LinkClicked
+        Try
+            File.WriteAllText(TextCodeSave.Text, TextCode.Text)
+            If Not IsSpecialState Then
+                MsgBox("文件保存成功！")
+            End If
+        Catch ex As Exception
+            MsgBox("路径不正确或不能读取文件，请重试！")
+        End Try
+    End Sub
+
+    Private Sub LinkReferenceAdd_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkReferenceAdd.LinkClicked
+        TextReference.Text = TextReference.Text.Trim
+        If TextReference.Text <> "" Then
+            ' Blank input is skipped, but the same reference can be added twice.
+            ListReference.Items.Add(TextReference.Text)
+        End If
+    End Sub
+
+    Private Sub LinkReferenceRemove_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkReferenceRemove.LinkClicked
+        ListReference.Items.Remove(ListReference.SelectedItem)
+    End Sub
+
+    Private Sub ButtonGenerate_Click(sender As Object, e As EventArgs) Handles ButtonGenerate.Click
+        ' 代码生成
+        Dim v As New Microsoft.VisualBasic.VBCodeProvider
+        Dim Pera As New CompilerParameters
+        Pera.MainClass = "RenameFunction"
+        Dim Rs As CompilerResults
+        Dim c As String
+        For Each item As String In ListReference.Items
+            Pera.ReferencedAssemblies.Add(item)
+        Next
+        ' The library is written next to the program and named from TextDllName.
+        Pera.OutputAssembly = Application.StartupPath & "\" & TextDllName.Text & ".dll"
+        Pera.GenerateExecutable = False
+        Dim k As Integer = ComboGenerateLanguage.SelectedIndex
+        ' ComboGenerateLanguage holds only "VB.net" as a drop-down list, so index 0 is the only
+        ' choice.
+        If k = 0 Then
+            Dim s As String = TextCode.Text
+            Dim t As String = File.ReadAllText(Application.StartupPath & "\CodeResouces\AssemblyInfo.vb")
+            Dim Infos() As Object = {TextTitle.Text, TextDescription.Text, TextCompany.Text, TextProduct.Text, TextCopyright.Text, TextBrand.Text, NumericP1.Value.ToString & "." & NumericP2.Value.ToString & "." & NumericP3.Value.ToString & "." & NumericP4.Value.ToString, NumericF1.Value.ToString & "." & NumericF2.Value.ToString & "." & NumericF3.Value.ToString & "." & NumericF4.Value.ToString}
+            ' The template is formatted with Infos first, then the result goes into the code as
+            ' {0}. So the code marks the info block with {0}, and any other brace in either text
+            ' must be doubled ({{ }}) or String.Format throws.
+            c = String.Format(s, String.Format(t, Infos))
+        End If
+        Rs = v.CompileAssemblyFromSource(Pera, c)
+        If Rs.Errors.Count > 0 Then
+            MsgBox("编译不成功" & vbNewLine & CreateErrorDescription(Rs.Errors))
+        Else
+            MsgBox("编译成功！")
+        End If
+    End Sub
+
+
+    '本函数将编译器的错误信息转译为一个字符串
+    Private Function CreateErrorDescription(ByRef Errors As CompilerErrorCollection) As String
+        Dim i As Integer
+        Dim str As String = ""
+        For i = 0 To Errors.Count - 1
+            str = str + Errors.Item(i).ErrorText & vbNewLine
+        Next
+        Return str
+    End Function
+
+End Class

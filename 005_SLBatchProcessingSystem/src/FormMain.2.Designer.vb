@@ -1,0 +1,60 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ComboDrive As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelDrive As System.Windows.Forms.Label
+    Friend WithEvents LabelPath As System.Windows.Forms.Label
+    Friend WithEvents ListFolder As System.Windows.Forms.ListView
+    Friend WithEvents ListFiles As System.Windows.Forms.ListView
+    Friend WithEvents ImageFolder As System.Windows.Forms.ImageList
+    Friend WithEvents ImageFile As System.Windows.Forms.ImageList
+    Friend WithEvents Check As System.Windows.Forms.CheckBox
+    Friend WithEvents LinkAll As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkInverse As System.Windows.Forms.LinkLabel
+    Friend WithEvents TabFunction As System.Windows.Forms.TabControl
+    Friend WithEvents TabCommon As System.Windows.Forms.TabPage
+    Friend WithEvents TabReplace As System.Windows.Forms.TabPage
+    Friend WithEvents PictureWait As System.Windows.Forms.PictureBox
+    Friend WithEvents TextPath As System.Windows.Forms.TextBox
+    Friend WithEvents RadioFile As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioFolder As System.Windows.Forms.RadioButton
+    Friend WithEvents Column1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ComboListCommon As ControlLibrary.ComboList
+    Friend WithEvents LinkChooseCommon As System.Windows.Forms.LinkLabel
+    Friend WithEvents LabelCheckInfo As System.Windows.Forms.Label
+    Friend WithEvents TimerShowCheckInf As System.Windows.Forms.Timer
+    Friend WithEvents Column2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents LinkChangeCommon As System.Windows.Forms.LinkLabel
+    Friend WithEvents ButtonSaveChange As System.Windows.Forms.Button
+    Friend WithEvents ButtonExit As System.Windows.Forms.Button
+    Friend WithEvents ComboListReplace As ControlLibrary.ComboList
+    Friend WithEvents LabelRangeReplace As System.Windows.Forms.Label
+    Friend WithEvents LinkReplaceReplace As System.Windows.Forms.LinkLabel
+    Friend WithEvents BackFolder As System.ComponentModel.BackgroundWorker
+    Friend WithEvents BackFile As System.ComponentModel.BackgroundWorker
+    Friend WithEvents TabUsalExtract As System.Windows.Forms.TabPage
+    Friend WithEvents LimitComboExtractTo As ControlLibrary.LimitCombo
+    Friend WithEvents ComboExtractChoose As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelExtractChoose As System.Windows.Forms.Label
+    Friend WithEvents ComboExtractRange As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelExtractRange As System.Windows.Forms.Label
+    Friend WithEvents LinkExtractTo As System.Windows.Forms.LinkLabel
+    Friend WithEvents ComboListExtract As ControlLibrary.ComboList
+    Friend WithEvents LabelExtractRename As System.Windows.Forms.Label
+    Friend WithEvents ComboExtractAction As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelExtractAction As System.Windows.Forms.Label
+    Friend WithEvents TabClassify As System.Windows.Forms.TabPage
+    Friend WithEvents ComboClassifyType2 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboClassifyType1 As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelClassifyType1 As System.Windows.Forms.Label
+    Friend WithEvents ComboListClassify As ControlLibrary.ComboList
+    Friend WithEvents ComboClassifyAction As System.Windows.Forms.ComboBox
+    Friend WithEvents LabelClassifyAction As System.Windows.Forms.Label
+    Friend WithEvents LinkClassify As System.Windows.Forms.LinkLabel
+    Friend WithEvents ButtonRefresh As System.Windows.Forms.Button
+    Friend WithEvents LinkAbout As System.Windows.Forms.LinkLabel
+    Friend WithEvents MenuFilesC As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents 复制CToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 剪切TToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+End Class

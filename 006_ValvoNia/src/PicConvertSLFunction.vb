@@ -1,0 +1,108 @@
+Imports SLBasicFunction
+Imports System.IO
+Imports System.Windows.Forms
+Imports System.Drawing.Imaging
+Imports System.Drawing
+
+Public Class PicConvertSLFunction
+    Public Const FunctionName As String = "图像转码" 'Name
+
+    Public Const HandleType As Integer = 3
+
+    Public Const HandleTarget As Integer = 1
+
+    Public Const HandleOption As Integer = 1 '删除源文件
+
+    Public Const PriorityLevel As Integer = 190
+
+    Private ConvertTo As String
+    Private KillMySelf As Boolean
+
+    Public Const ImagePath As String = "FunctionImages\SLPicConvert.png" '相对图片路径
+    Public Const Group As String = "图像处理" '图片处理、文件操作、文本操作、信息提取、文件管理〜其他、
+    Public Const ExtensionName As String = "bmp png jpg jpeg gif ico" '文件扩展名，空格分隔，不写点；如果此空为所有文件
+    Public Const Description As String = "对常见的图像格式进行转码，以便缩减图像尺寸或供特定设备浏览" '说明文本
+    Public Const RequireFileNames As Boolean = True
+
+    Public Event ReportProgress(ByVal Progress As Integer, ByVal ProgressInfo As String)
+
+    Public Sub New(ByVal Parameter As Object, ByVal OptionParameter As Object)
+        ConvertTo = CType(Parameter, PicConvertInf).Format
+        KillMySelf = CType(Parameter, PicConvertInf).KillMySelf
+    End Sub
+
+    Public Sub HandlingFunction_Content(ByVal FileNames() As String)
+
+        Dim FCount As Integer = FileNames.Count
+        Dim I As Integer = 0
+        Dim NewFileName As String
+        Dim OverWriteAll As Boolean = False
+        For Each SourceName In FileNames
+            I = I + 1
+            ' VB's / divides as Double, so file 3 of 4 reports 75. Progress is sent before the
+            ' file is processed, skipped files included.
+            RaiseEvent ReportProgress(I / FCount * 100, "正在处理：" & BasicFunction.GetM(SourceName, "\"))
+
+            ' Files already in the target format are skipped and never deleted.
+            If BasicFunction.GetM(SourceName, ".") = ConvertTo Then Continue For
+
+            NewFileName = BasicFunction.GetP(SourceName, ".") & "." & ConvertTo
+
+            If Not OverWriteAll AndAlso File.Exists(NewFileName) Then
+                ' Yes overwrites this file, OK overwrites this and every later one, and Cancel
+                ' ends the batch, leaving earlier files converted or deleted.
+                Select Case (New FormIOError("文件：" & SourceName & "已存在，是否覆盖？")).ShowDialog
+                    Case DialogResult.Yes
+                    Case DialogResult.OK
+                        OverWriteAll = True
+                    Case DialogResult.Cancel
+                        Exit Sub
+                End Select
+            End If
+
+            ' Image.FromFile holds the source file open until disposal, so the Using block must
+            ' end before File.Delete.
+            Using I2 As Image = Image.FromFile(SourceName)
+                I2.Save(NewFileName, GetFormat(ConvertTo))
+            End Using
+
+            ' Reached only after Save succeeded; an exception from Save stops the batch with this
+            ' source kept.
+            If KillMySelf Then
+                File.Delete(SourceName)
+            End If
+        Next
+
+    End Sub
+
+#Region "设置默认参数"
+    Public Shared Function SetParameter(ByVal PreviosParameter As Object) As Object
+
+        MemoryObj = PreviosParameter
+
+        Dim OptionForm As New FormPicConvert
+        OptionForm.ShowDialog()
+
+        Return MemoryObj
+
+    End Function
+#End Region
+
+    Private Function GetFormat(ByVal FormatStr As String) As ImageFormat
+        Select Case FormatStr.ToLower
+            Case "bmp"
+                Return ImageFormat.Bmp
+            Case "png"
+                Return ImageFormat.Png
+            Case "jpeg"
+                Return ImageFormat.Jpeg
+            Case "jpg"
+                Return ImageFormat.Jpeg
+            Case "ico"
+                Return ImageFormat.Icon
+            Case "gif"
+                Return ImageFormat.Gif
+        End Select
+    End Function
+
+End Class
