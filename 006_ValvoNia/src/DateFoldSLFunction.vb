@@ -63,15 +63,13 @@ Public Class DateFoldSLFunction
             ' Nothing.
             Case 0
                 Dim FI As New DirectoryInfo(FileName)
-                ' The DateTime is turned into text by VB's implicit conversion, so the resulting
-                ' name follows the current culture's date format.
-                Return FI.CreationTime
+                Return FI.CreationTime.ToString(ChangeType.DateFormat)
             Case 1
                 Dim FI As New DirectoryInfo(FileName)
-                Return FI.LastWriteTime
+                Return FI.LastWriteTime.ToString(ChangeType.DateFormat)
             Case 2
                 Dim FI As New DirectoryInfo(FileName)
-                Return FI.LastAccessTime
+                Return FI.LastAccessTime.ToString(ChangeType.DateFormat)
         End Select
     End Function
 

@@ -20,7 +20,7 @@ Public Class FormRegex
     End Sub
 
     Private Sub FormRegex_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If GetInf = True Then
+        If GetInf = False Then
             Function1.MemoryObj = "exit"
         End If
     End Sub

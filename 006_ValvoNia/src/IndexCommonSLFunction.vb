@@ -16,11 +16,10 @@ Public Class IndexCommonSLFunction
     Private Ind As Integer
 
     Public Sub New(ByVal Parameter As Object, ByVal OptionParameter As Object)
-        ' Parameter must be a String array holding at least two integer strings, or the cast or
-        ' Parse throws.
+        ' Parameter is FormStartIndex's String array: start number, width and fill text.
         Num = Integer.Parse(CType(Parameter, String())(0))
         Fill = Integer.Parse(CType(Parameter, String())(1))
-        FillString = CType(Parameter, String())(0)
+        FillString = CType(Parameter, String())(2)
         ' Starts at -1 because each call increments first, so call one yields Num and call two
         ' yields Num+1.
         Ind = -1

@@ -45,7 +45,7 @@ Public Class PicWaterMarkSLFunction
                     Dim DPosInfStrCertainPos As FormPicWaterMark.StrCertainPos = CType(DInfStr.PosInf, FormPicWaterMark.StrCertainPos)
 
                     For i As Integer = 0 To FileNames.Count - 1
-                        RaiseEvent ReportProgress((i + 1) \ FileCount, FileNames(i))
+                        RaiseEvent ReportProgress((i + 1) * 100 \ FileCount, FileNames(i))
 
                         Dim TempImage As System.Drawing.Image = System.Drawing.Image.FromFile(FileNames(i))
                         ' The GIF routines read FileNames(i) while writing NewName, so the two
@@ -81,7 +81,7 @@ Public Class PicWaterMarkSLFunction
                     Dim StrCommons() As FormPicWaterMark.StrCommonInf = {DPosInfStrCommon.Text1, DPosInfStrCommon.Text2, DPosInfStrCommon.Text3, DPosInfStrCommon.Text4, DPosInfStrCommon.Text5}
 
                     For i As Integer = 0 To FileNames.Count - 1
-                        RaiseEvent ReportProgress((i + 1) \ FileCount, FileNames(i))
+                        RaiseEvent ReportProgress((i + 1) * 100 \ FileCount, FileNames(i))
 
                         Dim TempImage As System.Drawing.Image = System.Drawing.Image.FromFile(FileNames(i))
                         Dim NewName As String = Function1.GetNewName(FileNames(i))
@@ -142,7 +142,7 @@ Public Class PicWaterMarkSLFunction
 
 
                     For i As Integer = 0 To FileNames.Count - 1
-                        RaiseEvent ReportProgress((i + 1) \ FileCount, FileNames(i))
+                        RaiseEvent ReportProgress((i + 1) * 100 \ FileCount, FileNames(i))
                         Dim temp As System.Drawing.Image = System.Drawing.Image.FromFile(FileNames(i))
                         Dim NewName As String = Function1.GetNewName(FileNames(i))
                         If temp.RawFormat.Guid = Imaging.ImageFormat.Gif.Guid Then
@@ -166,7 +166,7 @@ Public Class PicWaterMarkSLFunction
                     Dim DPosInfPicCommons() As FormPicWaterMark.PicCommonInf = {DPosInfPicCommon.Pic1, DPosInfPicCommon.Pic2, DPosInfPicCommon.Pic3, DPosInfPicCommon.Pic4, DPosInfPicCommon.Pic5}
 
                     For i As Integer = 0 To FileNames.Count - 1
-                        RaiseEvent ReportProgress((i + 1) \ FileCount, FileNames(i))
+                        RaiseEvent ReportProgress((i + 1) * 100 \ FileCount, FileNames(i))
                         Dim temp As System.Drawing.Image = System.Drawing.Image.FromFile(FileNames(i))
                         Dim NewName As String = Function1.GetNewName(FileNames(i))
                         If temp.RawFormat.Guid = Imaging.ImageFormat.Gif.Guid Then
@@ -265,8 +265,9 @@ Public Class PicWaterMarkSLFunction
                 ' Each frame is selected, marked and added to the encoder in turn, so the output
                 ' has as many frames as this loop visits.
                 bmp.SelectActiveFrame(_frameDimension, i)
+                Dim Frame As New Bitmap(bmp) ' GDI+ draws on no indexed image: mark a 32-bit copy
 
-                Using g As Graphics = Graphics.FromImage(bmp)
+                Using g As Graphics = Graphics.FromImage(Frame)
 
                     Dim counter As Integer = 0
                     For Each aImg As FormPicWaterMark.PicCommonInf In NewImages
@@ -310,7 +311,7 @@ Public Class PicWaterMarkSLFunction
 
                 ' The source frame's delay is carried over, so playback speed is kept.
                 e.SetDelay(d.GetDelay(i))
-                e.AddFrame(bmp)
+                e.AddFrame(Frame)
             Next
         Next
 
@@ -383,8 +384,9 @@ Public Class PicWaterMarkSLFunction
             For i As Integer = 0 To bmp.GetFrameCount(_frameDimension) - 1
 
                 bmp.SelectActiveFrame(_frameDimension, i)
+                Dim Frame As New Bitmap(bmp)
 
-                Using DG As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmp)
+                Using DG As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Frame)
                     Select Case NewImage.Left
                         Case Is = False
                             Select Case NewImage.Top
@@ -420,7 +422,7 @@ Public Class PicWaterMarkSLFunction
                 End Using
 
                 e.SetDelay(d.GetDelay(i))
-                e.AddFrame(bmp)
+                e.AddFrame(Frame)
             Next
         Next
 
@@ -475,8 +477,9 @@ Public Class PicWaterMarkSLFunction
             For i As Integer = 0 To bmp.GetFrameCount(_frameDimension) - 1
 
                 bmp.SelectActiveFrame(_frameDimension, i)
+                Dim Frame As New Bitmap(bmp)
 
-                Using g As Graphics = Graphics.FromImage(bmp)
+                Using g As Graphics = Graphics.FromImage(Frame)
                     Dim counter As Integer = 0
                     For Each aStr As FormPicWaterMark.StrCommonInf In NewStrs
                         counter = counter + 1
@@ -498,7 +501,7 @@ Public Class PicWaterMarkSLFunction
                 End Using
 
                 e.SetDelay(d.GetDelay(i))
-                e.AddFrame(bmp)
+                e.AddFrame(Frame)
             Next
         Next
 
@@ -548,8 +551,9 @@ Public Class PicWaterMarkSLFunction
             For i As Integer = 0 To bmp.GetFrameCount(_frameDimension) - 1
 
                 bmp.SelectActiveFrame(_frameDimension, i)
+                Dim Frame As New Bitmap(bmp)
 
-                Using g As Graphics = Graphics.FromImage(bmp)
+                Using g As Graphics = Graphics.FromImage(Frame)
                     Select Case NewStr.Left
                         Case Is = False
                             Select Case NewStr.Top
@@ -568,7 +572,7 @@ Public Class PicWaterMarkSLFunction
                     End Select
 
                     e.SetDelay(d.GetDelay(i))
-                    e.AddFrame(bmp)
+                    e.AddFrame(Frame)
                 End Using
             Next
         Next
