@@ -25,6 +25,11 @@ Partial Public Class FormScopeDate
         DateTo.Value = Get_(2)
     End Sub
 
+    Private Sub FormScopeDate_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+        ' The form has no OK button: every close hands back the type (as Ticks) and the range.
+        Function1.MemoryObj = New DateTime() {New DateTime(ComboType.SelectedIndex), DateFrom.Value, DateTo.Value}
+    End Sub
+
 #End Region
 
     Private Sub DateFrom_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles DateFrom.ValueChanged

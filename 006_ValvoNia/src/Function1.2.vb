@@ -18,4 +18,28 @@ Partial Module Function1
 	End Structure
 #End Region
 
+#Region "Enum"
+	''' <summary>
+	''' HandleType of a function: 2 is a replace function.
+	''' </summary>
+	Friend Enum HandleFunctionType
+		Replace_Handle = 2
+	End Enum
+
+	''' <summary>
+	''' HandleTarget of a replace function: 0 works on the file name.
+	''' </summary>
+	Friend Enum ReplaceFunctionHandleTarget
+		File_Handle = 0
+	End Enum
+
+	''' <summary>
+	''' HandleOption of a replace function, the kind it replaces: 5 数, 6 单词.
+	''' </summary>
+	Friend Enum FileTargetFunction
+		whole_handle = 5
+		number_handle = 6
+	End Enum
+#End Region
+
 End Module
