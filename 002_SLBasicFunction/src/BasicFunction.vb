@@ -8,7 +8,7 @@ Public Class BasicFunction
     Public Shared Function GetP(ByVal Ming As String, Optional ByVal G As String = "\") As String
         'Ming = C:\test\p\12.XXX
         'p = C:\test\p
-        Dim FindPos As Integer = InStrRev(Ming, G)
+        Dim FindPos As Integer = If(G = "\", Math.Max(InStrRev(Ming, G), InStrRev(Ming, "/")), InStrRev(Ming, G))
         ' With no separator the whole input is returned. GetM returns "" in that case.
         If FindPos = 0 Then Return Ming
         Return Left(Ming, FindPos - 1)
@@ -17,7 +17,7 @@ Public Class BasicFunction
         'Ming = C:\test\p\12.XXX
         'MM = 12.XXX
         Dim MyStr() As String
-        MyStr = Split(Ming, G)
+        MyStr = Split(If(G = "\", Ming.Replace("/", G), Ming), G)
         If MyStr.Count = 1 Then Return ""
         Return MyStr(MyStr.Count - 1)
     End Function

@@ -278,7 +278,7 @@ Public Class FormMain
                         ' Cells are added in the same order as the columns from AddEXColumn.
                         ' Changing one requires changing the other.
                         NewListViewItem.SubItems.Add(OneList.Key)
-                        NewListViewItem.SubItems.Add(OneFunctionEXData.ExtensionName)
+                        NewListViewItem.SubItems.Add(String.Join(" ", OneFunctionEXData.ExtensionName))
                         ' Shows the Boolean as "True" or "False".
                         NewListViewItem.SubItems.Add(OneFunctionEXData.RequireFileNames.ToString)
                         NewListViewItem.SubItems.Add(OneFunctionEXData.Description)

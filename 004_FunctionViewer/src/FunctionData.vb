@@ -163,13 +163,13 @@ End Class
 ''' </summary>
 Public Class FunctionEXData
     Inherits FunctionData
-    Public ImagePath As String, Group As String, ExtensionName As String, Description As String, RequireFileNames As Boolean
+    Public ImagePath As String, Group As String, ExtensionName As HashSet(Of String), Description As String, RequireFileNames As Boolean
 
     Public Sub New(ByVal NewClassLoader As Type)
         MyBase.New(NewClassLoader)
         ImagePath = ClassLoader.GetField("ImagePath").GetValue(Nothing)
         Group = ClassLoader.GetField("Group").GetValue(Nothing)
-        ExtensionName = ClassLoader.GetField("ExtensionName").GetValue(Nothing)
+        ExtensionName = New HashSet(Of String)(CStr(ClassLoader.GetField("ExtensionName").GetValue(Nothing)).ToLower.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
         Description = ClassLoader.GetField("Description").GetValue(Nothing)
         RequireFileNames = ClassLoader.GetField("RequireFileNames").GetValue(Nothing)
     End Sub
@@ -182,7 +182,7 @@ Public Class FunctionEXData
         MyBase.New(OFunctionData.ClassLoader)
         ImagePath = ClassLoader.GetField("ImagePath").GetValue(Nothing)
         Group = ClassLoader.GetField("Group").GetValue(Nothing)
-        ExtensionName = ClassLoader.GetField("ExtensionName").GetValue(Nothing)
+        ExtensionName = New HashSet(Of String)(CStr(ClassLoader.GetField("ExtensionName").GetValue(Nothing)).ToLower.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
         Description = ClassLoader.GetField("Description").GetValue(Nothing)
         RequireFileNames = ClassLoader.GetField("RequireFileNames").GetValue(Nothing)
     End Sub

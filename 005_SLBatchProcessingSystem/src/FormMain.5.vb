@@ -105,7 +105,7 @@ Partial Public Class FormMain
                     Case FunctionCanRename.Order
                         Select Case ComboContentRange.SelectedIndex
                             Case 0
-                                Dim SelectFromTo As New FormFloorFromTo(ComboContentRange)
+                                Dim SelectFromTo As New FormFloorPos(ComboContentRange)
                                 SelectFromTo.ShowDialog(Me)
                                 If Not RadioFile.Checked Then
                                     If CDec(CType(ComboContentRange.Tag, ChooseData).Data) = 1 Then

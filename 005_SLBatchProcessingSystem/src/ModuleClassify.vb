@@ -112,11 +112,11 @@ Module ModuleClassify
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType2(AddressOf Classify_Single_0)
-                            ' IsMove is True only when ComboExtractAction has index 0; any other
+                            ' IsMove is True only when ComboClassifyAction has index 0; any other
                             ' index copies. The work runs on a thread pool thread through the
                             ' delegate's BeginInvoke. The last two Nothing arguments are the async
                             ' callback and the state.
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, Data3, .RadioFile.Checked, Not CType(.ComboExtractAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, Data3, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
                         Case 1
                             Dim Data1(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
@@ -144,7 +144,7 @@ Module ModuleClassify
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType3(AddressOf Classify_Single_1)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), CType(CType(.ComboListClassify.Lines(0).Combos(0), Control), ComboBox).SelectedIndex, Data1, Data2, CType((10 - CType(CType(.ComboListClassify.Lines(0).Combos(1), Control), ComboBox).SelectedIndex), Integer), .RadioFile.Checked, Not CType(.ComboExtractAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), CType(CType(.ComboListClassify.Lines(0).Combos(0), Control), ComboBox).SelectedIndex, Data1, Data2, CType((10 - CType(CType(.ComboListClassify.Lines(0).Combos(1), Control), ComboBox).SelectedIndex), Integer), .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
                         Case 2
                             Dim Data1(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
@@ -170,7 +170,7 @@ Module ModuleClassify
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType2(AddressOf Classify_Single_2)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, CType((10 - CType(CType(.ComboListClassify.Lines(0).Combos(0), Control), ComboBox).SelectedIndex), Integer), .RadioFile.Checked, Not CType(.ComboExtractAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, CType((10 - CType(CType(.ComboListClassify.Lines(0).Combos(0), Control), ComboBox).SelectedIndex), Integer), .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
                         Case 3
                             Dim Data1(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
@@ -193,7 +193,7 @@ Module ModuleClassify
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType2(AddressOf Classify_Single_3)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, CType((10 - CType(CType(.ComboListClassify.Lines(0).Combos(0), Control), ComboBox).SelectedIndex), Integer), .RadioFile.Checked, Not CType(.ComboExtractAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, CType((10 - CType(CType(.ComboListClassify.Lines(0).Combos(0), Control), ComboBox).SelectedIndex), Integer), .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
                         Case Else
                             Dim ExtractData As FunctionWorker
                             If Owner.RadioFile.Checked Then
@@ -216,7 +216,7 @@ Module ModuleClassify
                                 End Select
                             Next
                             Dim ClassifyWork As New ClassifyWorkType1(AddressOf Classify_Single_Else)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), ExtractData, ReNameData, .RadioFile.Checked, Not CType(.ComboExtractAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), ExtractData, ReNameData, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
                     End Select
             End Select
         End With

@@ -37,7 +37,7 @@ Module ModuleExtract
             With .ComboListExtract
                 .Lines.IntervalValue = 6
                 .Lines.Add()
-                For Each str In ExtractRenameStr
+                For Each str As String In ExtractRenameStr
                     .Lines.Lines(0).DefaultComboItems.Add(str)
                 Next
                 .Lines.Lines(0).DefualtForbiddenString = ForbiddenString
@@ -70,7 +70,7 @@ Module ModuleExtract
         Dim RetureValue(FileNames.Count - 1) As Boolean
         Dim TIndex As Integer = 0
         Dim SubFun As New FunctionWorker(StrChooseFunctions(CData.Index), CData.Data, Nothing)
-        For Each str In FileNames
+        For Each str As String In FileNames
             RetureValue(TIndex) = DirectCast(SubFun.DoWork(SLBasicFunction.BasicFunction.GetM(str, "\")), Boolean)
             TIndex = TIndex + 1
         Next

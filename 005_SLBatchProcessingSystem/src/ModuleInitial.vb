@@ -6,6 +6,10 @@ Module ModuleInitial
 
     Friend ForbiddenString As List(Of Char)
 
+    '''<summary>范围限定函数</summary>
+    Friend RangeFileFunctions() As FunctionData
+    Friend RangeFoldFunctions() As FunctionData
+
     '''<summary>初始化控件</summary>
     Friend Sub InitialMain(ByRef Owner As FormMain)
         InitialCommon(Owner)
