@@ -13,6 +13,7 @@ namespace ControlLibrary
 
 		private readonly ComboList Owner;
 		private readonly List<LimitCombo> ComboBoxes = new List<LimitCombo>();
+		// The row's top in the unscrolled list: scrolling moves the combos, not this value.
 		private int LineTop;
 
 		/// <summary>新下拉框的列表项</summary>
@@ -31,18 +32,18 @@ namespace ControlLibrary
 		public ComboLine(ref ComboList OwnerList, int Top)
 		{
 			Owner = OwnerList;
-			LineTop = Top;
+			LineTop = Top - Owner.AutoScrollPosition.Y;
 		}
 
 		/// <summary>
-		/// 行在列表中的纵坐标
+		/// 行在列表中的纵坐标（随滚动位置变化，与 ComboLinesCollection 所给的一致）
 		/// </summary>
 		public int Top
 		{
-			get { return LineTop; }
+			get { return LineTop + Owner.AutoScrollPosition.Y; }
 			set
 			{
-				LineTop = value;
+				LineTop = value - Owner.AutoScrollPosition.Y;
 				foreach (LimitCombo Combo in ComboBoxes)
 				{
 					Combo.Top = value;
@@ -100,7 +101,7 @@ namespace ControlLibrary
 				ForbiddenString = DefualtForbiddenString,
 				ToolTipText = DefualtToolTipText,
 				Width = ComboWidth,
-				Top = LineTop
+				Top = this.Top
 			};
 			Combo.Items.AddRange(DefaultComboItems.ToArray());
 			Combo.SelectedIndex = SelectedIndex;
@@ -153,12 +154,7 @@ namespace ControlLibrary
 
 		private void Forward(LimitCombo Combo, Action<ComboLine, int> Raise)
 		{
-			int Index = ComboBoxes.IndexOf(Combo);
-			// A combo already taken out of the line raises nothing.
-			if (Index >= 0)
-			{
-				Raise(this, Index);
-			}
+			Raise(this, ComboBoxes.IndexOf(Combo));
 		}
 
 		/// <summary>
