@@ -549,3 +549,146 @@ Public Class TXTConvertSLFunction
     End Function
 
 End Class
+
+''' <summary>
+''' Splits each file into parts by size, by character count or at the headings that match a format
+''' or a regular expression, and writes the parts beside the source in its encoding.
+''' </summary>
+Public Class TXTSplitSLFunction
+
+#Region "函数基本框架部分"
+
+    Public Const FunctionName As String = "文本分割"
+    Public Const HandleType As Integer = 3
+    Public Const HandleTarget As Integer = 1
+    Public Const HandleOption As Integer = 1
+    Public Const PriorityLevel As Integer = 190
+    Public Const ImagePath As String = "FunctionImages\SLTXTSplit.png"
+    Public Const Group As String = "文字处理"
+    Public Const ExtensionName As String = "txt"
+    Public Const Description As String = "按大小、字数或章节格式将文本分割为多个文件，以便于浏览"
+    Public Const RequireFileNames As Boolean = True
+    Public Event ReportProgress(ByVal Progress As Integer, ByVal ProgressInfo As String)
+
+    Private SplitInf As TXTSplitInf
+
+    Public Sub New(ByVal Parameter As Object, ByVal OptionParameter As Object)
+        SplitInf = CType(Parameter, TXTSplitInf)
+    End Sub
+
+#End Region
+    Public Sub HandlingFunction_Content(ByVal FileNames() As String)
+        Dim Count As Integer = 0 ''计数，用于显示转换进度
+        Dim Pos As Integer
+
+        '开始遍历所有的文件
+        For Each i As String In FileNames
+            Count += 1 '计数加一
+            RaiseEvent ReportProgress(CInt(Count / FileNames.Count * 100), "正在处理：" & i)
+
+            Dim Enc As System.Text.Encoding = BasicFunction.GetEncoding(i)
+            Dim TheTxt As String = System.IO.File.ReadAllText(i, Enc) '提取 Txt 的全部内容
+            Dim TheLen As Integer = TheTxt.Count
+            ' Each part runs from its start to the next one's; Heads holds the heading it starts with.
+            Dim Starts As New List(Of Integer), Heads As New List(Of String)
+
+            Select Case SplitInf.HandleType
+                Case 0 '按大小分割，大小包括编码的文件头
+                    Dim C() As Char = TheTxt.ToCharArray
+                    Dim Limit As Long = SplitInf.FCount - Enc.GetPreamble.Count, Size As Long = 0
+                    For Pos = 0 To TheLen - 1
+                        Dim CharSize As Integer = Enc.GetByteCount(C, Pos, 1)
+                        If Pos = 0 OrElse Size + CharSize > Limit Then
+                            Starts.Add(Pos)
+                            Heads.Add("")
+                            Size = 0
+                        End If
+                        Size += CharSize
+                    Next
+                Case 1 '按字数分割
+                    For Pos = 0 To TheLen - 1 Step SplitInf.Count
+                        Starts.Add(Pos)
+                        Heads.Add("")
+                    Next
+                Case 2 '按格式分割
+                    If SplitInf.FormatType = 0 Then
+                        ' A heading on the first line must match a format that starts with a line
+                        ' break too, so the search runs on the text behind one more line break.
+                        Dim Src As String = vbCrLf & TheTxt
+                        Dim SrcLen As Integer = Src.Count
+                        For Pos = 0 To SrcLen - 1
+                            Dim HeadLen As Integer
+                            If SplitInf.SearchLimit > -1 Then
+                                HeadLen = GetFormatLength(Src, SrcLen, Pos, SplitInf.FormatInfo, SplitInf.SearchLimit)
+                            Else
+                                HeadLen = GetFormatLength(Src, SrcLen, Pos, SplitInf.FormatInfo)
+                            End If
+                            If HeadLen > 0 Then
+                                AddHead(Src, Pos, HeadLen, 2, Starts, Heads)
+                                Pos += HeadLen - 1
+                            End If
+                        Next
+                    Else
+                        For Each M As System.Text.RegularExpressions.Match In New System.Text.RegularExpressions.Regex(SplitInf.RegexInfo).Matches(TheTxt)
+                            AddHead(TheTxt, M.Index, M.Length, 0, Starts, Heads)
+                        Next
+                    End If
+                    ' Text before the first heading is a part of its own unless it is blank.
+                    Dim FirstStart As Integer = If(Starts.Count > 0, Starts(0), TheLen)
+                    If FirstStart > 0 AndAlso TheTxt.Substring(0, FirstStart).Trim <> "" Then
+                        Starts.Insert(0, 0)
+                        Heads.Insert(0, "")
+                    End If
+            End Select
+
+            '逐个写入分割后的文件
+            Dim Folder As String = System.IO.Path.GetDirectoryName(i)
+            For Index As Integer = 0 To Starts.Count - 1
+                Dim PartEnd As Integer = If(Index < Starts.Count - 1, Starts(Index + 1), TheLen)
+                Dim Part As String = TheTxt.Substring(Starts(Index), PartEnd - Starts(Index))
+                Dim PartName As String = ""
+                If SplitInf.HandleType = 2 Then
+                    Select Case SplitInf.RenameType
+                        Case 0 '按格式命名
+                            PartName = GetCorrectString(Heads(Index)).Trim
+                        Case 1 '按行命名
+                            PartName = GetCorrectString(Part.TrimStart.Split(ControlChars.Cr, ControlChars.Lf)(0)).Trim
+                    End Select
+                End If
+                ' Size and count splits, index naming and parts without a usable name are numbered.
+                If PartName = "" Then PartName = System.IO.Path.GetFileNameWithoutExtension(i) & "_" & (Index + 1).ToString
+                System.IO.File.WriteAllText(GetNewName(System.IO.Path.Combine(Folder, PartName & ".txt")), Part, Enc)
+            Next
+
+            '如果设置了删除原文件
+            If SplitInf.KillMySelf Then
+                System.IO.File.Delete(i)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Records a part at a heading found at Start in Text, the text behind Shift more characters.
+    ''' Line breaks that end the heading stay in its part, and the part starts on the line where the
+    ''' heading ends, so a short line that 任意字符 runs over stays in the part before.
+    ''' </summary>
+    Private Sub AddHead(ByRef Text As String, ByVal Start As Integer, ByVal Length As Integer, ByVal Shift As Integer, ByRef Starts As List(Of Integer), ByRef Heads As List(Of String))
+        Dim HeadEnd As Integer = Start + Length
+        Do While HeadEnd > Start AndAlso vbCrLf.Contains(Text(HeadEnd - 1))
+            HeadEnd -= 1
+        Loop
+        Dim LineStart As Integer = If(HeadEnd > Start, Math.Max(Start, Text.LastIndexOfAny({ControlChars.Cr, ControlChars.Lf}, HeadEnd - 1, HeadEnd - Start) + 1), Start + Length)
+        Starts.Add(LineStart - Shift)
+        Heads.Add(Text.Substring(LineStart, Math.Max(HeadEnd - LineStart, 0)))
+    End Sub
+
+    Public Shared Function SetParameter(ByVal PreviosParameter As Object) As Object
+
+        ' If the dialog doesn't replace MemoryObj, the previous parameter is returned unchanged.
+        MemoryObj = PreviosParameter
+        Dim Form As New FormTXTSplit
+        Form.ShowDialog()
+        Return MemoryObj
+    End Function
+
+End Class
