@@ -12,7 +12,7 @@ for _ in $(seq 50); do [ -s "$f" ] && break; sleep 0.1; done
 export DISPLAY=":$(head -n1 "$f")"
 xml=tests/bin/results.xml
 rm -f "$xml"
-mono tests/bin/xunit.console.exe tests/bin/SLTests.dll -parallel none -noshadow -xml "$xml" "$@"
+LC_ALL=zh_CN.UTF-8 mono tests/bin/xunit.console.exe tests/bin/SLTests.dll -parallel none -noshadow -xml "$xml" "$@"
 rc=$?
 kill $xvfb 2>/dev/null
 passed=$(grep -o ' passed="[0-9]*"' "$xml" 2>/dev/null | head -n1 | tr -dc 0-9)

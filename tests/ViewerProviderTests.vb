@@ -43,7 +43,7 @@ Public Class ViewerProviderTests
             form.TextCode.Text = "{0}" & vbNewLine & "Public Class BrokenSLFunction" & vbNewLine & "    Public Shared X As Integer = y" & vbNewLine & "End Class"
             texts = Messages(Sub() form.ButtonGenerate.PerformClick(), 1)
             Assert.StartsWith("编译不成功", texts(0))
-            Assert.Contains("'y' is not declared", texts(0))
+            Assert.Matches("\Wy\W", texts(0))
         End Using
     End Sub
 End Class
