@@ -13,7 +13,8 @@ Public Module UiHelper
     ''' </summary>
     Public Sub OnModal(ParamArray handlers As Action(Of Form)())
         Dim queue As New Queue(Of Action(Of Form))(handlers)
-        Dim seen As New HashSet(Of Form)
+        ' Windows already open, such as the dialog whose handler calls this, are not the next one.
+        Dim seen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim tick As New Timer With {.Interval = 50}
         AddHandler tick.Tick,
             Sub()
