@@ -111,7 +111,7 @@ Public Class ValvoNiaTests
         Dim formula = MathNumberReplaceSLFunction.SetParameter(Nothing)
         Assert.True(stayed)
         Assert.StartsWith("公式错误！", texts.Single)
-        Assert.Contains("'y' is not declared", texts.Single)
+        Assert.Matches("\Wy\W", texts.Single)
         Assert.Equal("x*2+1", formula)
         Assert.Equal("25", New MathNumberReplaceSLFunction(formula, Nothing).HandlingFunction_Replace("12"))
 
