@@ -11,17 +11,12 @@ Public Class TextSplitTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath, "TextSplitTests" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
-        ' The tool runs on Chinese Windows: GetCorrectString keeps a Chinese character only where
-        ' Asc gives it a double-byte code.
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("zh-CN")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Threading.Thread.CurrentThread.CurrentCulture = Culture
         Directory.Delete(Folder, True)
     End Sub
 
