@@ -9,7 +9,7 @@ Public Class MainProgramTests
     ''' Starts the program as My.Application does: FormInitial loads the plug-ins beside the exe
     ''' (tests/bin, where ValvoNia is copied) and opens FormMain.
     ''' </summary>
-    Private Shared Function StartMain(ByRef Initial As FormInitial) As FormMain
+    Friend Shared Function StartMain(ByRef Initial As FormInitial) As FormMain
         Initial = New FormInitial
         Initial.Show()
         For i = 1 To 250
@@ -21,7 +21,7 @@ Public Class MainProgramTests
         Throw New TimeoutException("FormMain did not open")
     End Function
 
-    Private Shared Sub Pump(ByVal Done As Func(Of Boolean))
+    Friend Shared Sub Pump(ByVal Done As Func(Of Boolean))
         For i = 1 To 250
             Application.DoEvents()
             If Done() Then Exit For
@@ -30,7 +30,7 @@ Public Class MainProgramTests
         Application.DoEvents()
     End Sub
 
-    Private Shared Function Items(ByVal Combo As Object) As String()
+    Friend Shared Function Items(ByVal Combo As Object) As String()
         Return CType(Combo, ComboBox).Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray
     End Function
 

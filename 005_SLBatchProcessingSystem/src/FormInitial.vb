@@ -25,8 +25,8 @@ Public Class FormInitial
     End Function
 
     ''' <summary>
-    ''' 加载程序目录下每个 dll 中的函数；不能加载的 dll 跳过。范围、筛选、通配修改函数组以空数据
-    ''' （全名、全部、该文件名）开头，序号 0 即表示全部。
+    ''' 加载程序目录下每个 dll 中的函数；不能加载的 dll 跳过。范围、筛选、通配修改、逻辑替换函数组以空数据
+    ''' （全名、全部、该文件名；逻辑替换为全名或其类别名）开头，序号 0 即表示全部。
     ''' </summary>
     Private Sub InitialFunctions()
         Dim TempRangeFileList As New List(Of FunctionData) From {FunctionData.GetNullRangeFunction}
@@ -35,7 +35,7 @@ Public Class FormInitial
         Dim TempChooseFoldList As New List(Of FunctionData) From {FunctionData.GetNullChooseFunction}     '筛选器存储组
         Dim TempCommonFileList As New List(Of FunctionData) From {FunctionData.GetNullCommonFunction}
         Dim TempCommonFoldList As New List(Of FunctionData) From {FunctionData.GetNullCommonFunction}     '通配修改函数存储组
-        Dim TempReplaceLists() As List(Of FunctionData) = Enumerable.Range(0, 7).Select(Function(i) New List(Of FunctionData)).ToArray     '逻辑替换函数存储组
+        Dim TempReplaceLists() As List(Of FunctionData) = {"全名", "汉字", "数字", "字母", "句子", "数", "单词"}.Select(Function(Name) New List(Of FunctionData) From {FunctionData.GetNullReplaceFunction(Name)}).ToArray     '逻辑替换函数存储组
         ContentFunctions.Clear()
         For Each DllFilePath As String In Directory.GetFiles(Application.StartupPath)
             If GetM(DllFilePath, ".").ToLower <> "dll" Then Continue For
