@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
-# Builds every project into bin/ and runs the tests under Mono in a private Xvfb.
+# Builds every project into bin/ and runs the tests under Mono in a private Xvfb, under the Chinese
+# GBK locale (ANSI code page 936), with a time limit: a native crash can leave Mono hanging.
 # Extra arguments go to the xunit console runner (for example: -class SLTests.BasicFunctionTests).
 set -u
 cd "$(dirname "$0")"
@@ -12,7 +13,7 @@ for _ in $(seq 50); do [ -s "$f" ] && break; sleep 0.1; done
 export DISPLAY=":$(head -n1 "$f")"
 xml=tests/bin/results.xml
 rm -f "$xml"
-LC_ALL=zh_CN.UTF-8 mono tests/bin/xunit.console.exe tests/bin/SLTests.dll -parallel none -noshadow -xml "$xml" "$@"
+LC_ALL=zh_CN.GBK timeout -k 10 1200 mono tests/bin/xunit.console.exe tests/bin/SLTests.dll -parallel none -noshadow -xml "$xml" "$@"
 rc=$?
 kill $xvfb 2>/dev/null
 passed=$(grep -o ' passed="[0-9]*"' "$xml" 2>/dev/null | head -n1 | tr -dc 0-9)
