@@ -129,13 +129,13 @@ Public Class MainProgramTests
     End Sub
 
     <Fact>
-    Public Sub ContentProgressReachesTheWindow()
+    Public Sub ContentProgressReachesTheWindowAndAnsiIsCodePage936()
         Dim Dir = Path.Combine(Path.GetTempPath, "sl_content_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(Dir)
         Dim Names = {Path.Combine(Dir, "1.txt"), Path.Combine(Dir, "2.txt")}
-        For Each Name In Names
-            File.WriteAllText(Name, "abc")
-        Next
+        Dim Gb2312 = Text.Encoding.GetEncoding(936).GetBytes("第一章")
+        File.WriteAllBytes(Names(0), Gb2312)
+        File.WriteAllText(Names(1), "第一章", Text.Encoding.Unicode)
         Dim Initial As FormInitial = Nothing
         Dim Main = StartMain(Initial)
         Try
@@ -144,12 +144,15 @@ Public Class MainProgramTests
             Dim Convert As New FunctionEXData(GetType(ValvoNia.TXTConvertSLFunction))
             Assert.Equal({"txt"}, Convert.ExtensionName)
             Dim Worker As New FunctionExWorker(Convert, New ValvoNia.TXTConvertInf With {.ConvertInf = 3, .KillMySelf = True}, Nothing, Main, Report)
-            Dim Work = Threading.Tasks.Task.Run(Sub() Worker.DoWork(New Object() {Names}))
+            Dim Work = Threading.Tasks.Task.Run(Sub() Worker.DoWork(New Object() {Names.Take(1).ToArray}))
             Pump(Function() Work.IsCompleted AndAlso Main.LabelContentProgress.Text = "100%")
             Work.Wait()
             Assert.Equal("100%", Main.LabelContentProgress.Text)
-            Assert.Equal("正在处理：" & Names(1), Main.LabelContentProgressText.Text)
-            Assert.Equal(New Byte() {&HEF, &HBB, &HBF, 97, 98, 99}, File.ReadAllBytes(Names(0)))
+            Assert.Equal("正在处理：" & Names(0), Main.LabelContentProgressText.Text)
+            Assert.Equal(New Byte() {&HEF, &HBB, &HBF}.Concat(Text.Encoding.UTF8.GetBytes("第一章")), File.ReadAllBytes(Names(0)))
+            ' A UTF-16 file converted to ANSI.
+            Call New FunctionExWorker(Convert, New ValvoNia.TXTConvertInf With {.ConvertInf = 0, .KillMySelf = True}, Nothing, Main, Report).DoWork(New Object() {Names.Skip(1).ToArray})
+            Assert.Equal(Gb2312, File.ReadAllBytes(Names(1)))
         Finally
             Main.Close()
             Directory.Delete(Dir, True)
