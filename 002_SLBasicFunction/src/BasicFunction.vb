@@ -11,6 +11,8 @@ Public Class BasicFunction
         Dim FindPos As Integer = If(G = "\", Math.Max(InStrRev(Ming, G), InStrRev(Ming, "/")), InStrRev(Ming, G))
         ' With no separator the whole input is returned. GetM returns "" in that case.
         If FindPos = 0 Then Return Ming
+        ' A folder directly under the root "/" gives "/", as "C:\media" gives the drive "C:".
+        If FindPos = 1 AndAlso Ming.StartsWith("/") Then Return "/"
         Return Left(Ming, FindPos - 1)
     End Function
     Public Shared Function GetM(ByVal Ming As String, Optional ByVal G As String = "\") As String

@@ -61,16 +61,15 @@ Partial Public Class FormMain
         '删除文件
         If Me.FoldList.ContainsKey(e.FullPath) Then
             Me.DelectFoldItem(e.FullPath)
-        ElseIf Me.FileList.ContainsKey(e.FullPath) Then
+        End If
+        If Me.FileList.ContainsKey(e.FullPath) Then
             Me.DelectFileItem(e.FullPath)
         End If
     End Sub
     Private Sub WatcherFile_Renamed(ByVal sender As Object, ByVal e As System.IO.RenamedEventArgs) Handles Watcher.Renamed
         '文件重命名
-        If Me.FileList.ContainsKey(e.OldFullPath) Then
-            If Me.RadioFile.Checked Then
-                Me.ReNameFileItem(e.OldFullPath, e.FullPath)
-            End If
+        If Me.RadioFile.Checked AndAlso Me.FileList.ContainsKey(e.OldFullPath) Then
+            Me.ReNameFileItem(e.OldFullPath, e.FullPath)
         ElseIf Me.FoldList.ContainsKey(e.OldFullPath) Then
             Me.ReNameFoldItem(e.OldFullPath, e.FullPath)
             If Not Me.RadioFile.Checked Then

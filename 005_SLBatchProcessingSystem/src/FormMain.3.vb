@@ -12,7 +12,7 @@ Partial Public Class FormMain
         For i = 0 To e.Data.GetFormats.Length - 1
             ' Only data carrying a ListView's selected-item collection is given the Move effect.
             ' Any other dragged data never gets it here.
-            If e.Data.GetFormats(i).Equals("System.Windows.Forms.ListView+SelectedListViewItemCollection") Then
+            If e.Data.GetFormats()(i).Equals("System.Windows.Forms.ListView+SelectedListViewItemCollection") Then
                 e.Effect = DragDropEffects.Move
             End If
         Next

@@ -258,6 +258,8 @@ Partial Public Class FormMain
         Dim FileItem As ListViewItem = FileList.Item(OldName)
         FileItem.Tag = NewName
         FileItem.Text = GetM(NewName, "\")
+        FileList.Remove(OldName)
+        FileList.Add(NewName, FileItem)
     End Sub
 
     Private Sub DelectFileItem(ByRef FileName As String)
