@@ -320,7 +320,7 @@ StartWork4:
         End With : Return RtNames
     End Function
     Friend Sub ReplaceReplace(ByVal Owner As FormMain)
-        With Owner.ComboListReplace.Lines(1) : SetFormState(Owner, False)
+        With Owner.ComboListReplace.Lines(1)
             Dim FileNames() As String = GetFileNames(Owner)
             Select Case CType(Owner.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedIndex
                 Case -1
@@ -529,6 +529,9 @@ StartWork4:
                     Dim DelCompleteMethod As New ModuleCommon.DoTmpChangeName(AddressOf FinishChange)
                     DelDelMethod.BeginInvoke(Owner, FileNames, SelectRange, NewData, DelCompleteMethod, Nothing, Nothing)
             End Select
+            ' Disabled only once every worker is built: a Catch above that Exits Sub leaves the window
+            ' usable. FinishChange, posted to this thread, runs after this and enables it again.
+            SetFormState(Owner, False)
         End With
     End Sub
     ''' <summary>

@@ -58,7 +58,7 @@ Public Class Choose3SLFunction
             While Not MatchConnect(FileName, Index, TC)
                 ' The end check comes after a failed match at Index, so the last position is still
                 ' tried before giving up.
-                If Index = FileName.Count - 1 Then
+                If Index >= FileName.Count - 1 Then
                     Return False
                 End If
                 Index += 1

@@ -56,7 +56,7 @@ Public Class Choose4SLFunction
             Dim Index As Integer = 0
             While Not MatchConnect(FileName, Index, TC)
                 ' The end check follows a failed match, so the last position is tried first.
-                If Index = FileName.Count - 1 Then
+                If Index >= FileName.Count - 1 Then
                     Return True
                 End If
                 Index += 1

@@ -61,7 +61,7 @@ Public Class Choose5SLFunction
                 If MatchConnect(FileName, Index, TC) Then
                     Return True
                 End If
-                If Index = FileName.Count - 1 Then
+                If Index >= FileName.Count - 1 Then
                     Exit While
                 End If
                 Index += 1

@@ -60,7 +60,7 @@ Public Class Choose6SLFunction
                 If MatchConnect(FileName, Index, TC) Then
                     Return False
                 End If
-                If Index = FileName.Count - 1 Then
+                If Index >= FileName.Count - 1 Then
                     Exit While
                 End If
                 Index += 1

@@ -33,7 +33,7 @@ Public Class CodeBlocks
 
         ' Any compile error raises error 513 with every message joined by line breaks, so a
         ' constructed instance always has a method to call.
-        If CompileCode.Errors.Count > 0 Then Err.Raise(513, Me, CreateErrorDescription(CompileCode.Errors))
+        If CompileCode.Errors.Count > 0 Then Err.Raise(513, Me.ToString, CreateErrorDescription(CompileCode.Errors))
         ' These names must match the class and function written by both generators.
         ResultProgress = CompileCode.CompiledAssembly.GetType("calculation").GetMethod("calculate")
 

@@ -25,12 +25,12 @@ Public Class FormTXTCompressInf
         If Function1.MemoryObj Is Nothing Then Exit Sub
 
         Inf = Function1.MemoryObj
+        Me.CheckRedundance.Checked = Inf.CheckRedundance
         Me.CheckSpace.Checked = Inf.CheckSpace
         Me.CheckSpaceEnd.Checked = Inf.OnlyCheckEnd
         Me.CheckFirstSpace.Checked = Inf.HandleStartSpace
         Me.UpDownSpaceCount.Value = Decimal.Parse(Inf.SpaceCount)
         Me.CheckLine.Checked = Inf.HandleSpaceLine
-        Me.CheckRedundance.Checked = Inf.CheckRedundance
         Select Case Inf.RedundanceInfo.Index
             Case 0
                 Me.RadioRedundanceIntellegance.Checked = True

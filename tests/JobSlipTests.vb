@@ -1,0 +1,116 @@
+Imports System.IO
+Imports System.Reflection
+Imports SLBatchProcessingSystem
+Imports ValvoNia
+Imports Xunit
+Imports MainChooseData = SLBatchProcessingSystem.ModuleInitial.ChooseData
+
+''' <summary>
+''' The jobs of issue 12, each run in FormMain (or its plug-in dialog) as the program runs it.
+''' </summary>
+Public Class JobSlipTests
+    Implements IDisposable
+
+    Private ReadOnly Root As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, Path.GetRandomFileName)).FullName
+    Private Initial As FormInitial
+    Private Main As FormMain
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' A test that fails mid-job leaves the wait picture up, and Close would then ask to confirm.
+        If Main IsNot Nothing Then Main.PictureWait.Visible = False : Main.Close()
+        Directory.Delete(Root, True)
+    End Sub
+
+    ''' <summary>Starts the program on a folder holding the given files, all ticked.</summary>
+    Private Sub Open(ParamArray Names As String())
+        For Each Name In Names
+            File.WriteAllText(Path.Combine(Root, Name), "")
+        Next
+        Main = MainProgramTests.StartMain(Initial)
+        ReFreshFolders(Main, Root)
+        ReFreshList(Main, Root)
+        MainProgramTests.Pump(Function() Not Main.BackFile.IsBusy AndAlso Not Main.BackFolder.IsBusy)
+        Click(Main.LinkAll)
+    End Sub
+
+    Private Shared Sub Click(Link As LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Link, {New LinkLabelLinkClickedEventArgs(Nothing)})
+    End Sub
+
+    Private Function Ticked() As String()
+        Return Main.ListFiles.CheckedItems.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray
+    End Function
+
+    <Fact>
+    Public Sub AndFilterOnTheExtensionSkipsANameWithoutOne()
+        Open("a.txt", "b.txt", "Makefile", "c.log")
+        Dim Line = Main.ComboListCommon.Lines(0)
+        CType(Line.Combos(0), ComboBox).SelectedItem = "扩展名"
+        OnModal(Sub(f)
+                    Dim Form = DirectCast(f, IncludeChoose)
+                    Form.ComboListChoose.Lines(0).Combos(0).Text = "txt"
+                    Form.ButtonOK.PerformClick()
+                End Sub)
+        CType(Line.Combos(1), ComboBox).SelectedItem = "含有（并和）"
+        Click(Main.LinkChooseCommon)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled)
+        Assert.True(Main.ListFiles.Enabled)
+        Assert.Equal({"a.txt", "b.txt"}, Ticked)
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceListsBeginWithTheirPlaceholderSoClassifyByNameWorksAtOnce()
+        Open("a.txt", "b.txt", "c.txt")
+        Assert.Equal({"全名", "汉字", "数字", "字母", "句子", "数", "单词"},
+                     {ReplaceFunctions0, ReplaceFunctions1, ReplaceFunctions2, ReplaceFunctions3, ReplaceFunctions4, ReplaceFunctions5, ReplaceFunctions6}.Select(Function(l) l(0).FunctionName))
+        Main.ComboClassifyType2.SelectedItem = "文件名"
+        Click(Main.LinkClassify)
+        ' The preview is shown on the worker thread; OK is pressed on that thread.
+        Dim Preview As FormClassifyInf = Nothing
+        For i = 1 To 250
+            Preview = Application.OpenForms.OfType(Of FormClassifyInf).FirstOrDefault
+            If Preview IsNot Nothing AndAlso Preview.Visible Then Exit For
+            Threading.Thread.Sleep(20)
+        Next
+        Preview.Invoke(Sub() Preview.ButtonOK.PerformClick())
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled)
+        For Each Name In {"a", "b", "c"}
+            Assert.True(File.Exists(Path.Combine(Root, Name, Name & ".txt")), Name)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceWithAFailingCalculationShowsTheCompilerAndLeavesTheWindowUsable()
+        Open("a12.txt")
+        CType(Main.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedItem = "数" & Chr(1)
+        Dim Kind = CType(Main.ComboListReplace.Lines(1).Combos(0), ComboBox)
+        Assert.Equal("数" & Chr(1), Kind.SelectedItem)
+        ' The placeholder keeps the numbers as they are.
+        Click(Main.LinkReplaceReplace)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled)
+        Assert.True(Main.ListFiles.Enabled)
+        Assert.Equal({"a12.txt"}, Ticked)
+        ' A saved formula that no longer compiles; its dialog, opened with it, is cancelled.
+        Dim Calculate = MainProgramTests.Items(Kind).ToList.IndexOf("计算" & Chr(1))
+        Kind.Tag = New MainChooseData With {.Index = Calculate, .Data = "x * y"}
+        OnModal(Sub(f) f.Close())
+        Kind.SelectedIndex = Calculate
+        Dim Texts = Messages(Sub() Click(Main.LinkReplaceReplace), 1)
+        Assert.Matches("\Wy\W", Texts.Single)
+        Assert.True(Main.ListFiles.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub TextCompressSettingsComeBackUnchanged()
+        OnModal(Sub(f)
+                    Dim Form = DirectCast(f, FormTXTCompressInf)
+                    Form.CheckRedundance.Checked = True
+                    Form.CheckSpace.Checked = False
+                    Form.ButtonOK.PerformClick()
+                End Sub)
+        Dim Saved = TXTCompressSLFunction.SetParameter(Nothing)
+        OnModal(Sub(f) DirectCast(f, FormTXTCompressInf).ButtonOK.PerformClick())
+        Assert.Equal(Saved, TXTCompressSLFunction.SetParameter(Saved))
+        Assert.False(CBool(Saved.GetType.GetField("CheckSpace").GetValue(Saved)))
+    End Sub
+End Class
