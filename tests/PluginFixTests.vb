@@ -23,6 +23,13 @@ Public Class PluginFixTests
     End Function
 
     <Fact>
+    Public Sub ChineseNumeralsRefuseADecimalWithTheirOwnMessage()
+        For Each Plugin In {GetType(ConvertSimpleNumberReplaceSLFunction), GetType(ConvertTraditionalNumberReplaceSLFunction)}
+            Assert.Equal("无效数字", Assert.ThrowsAny(Of Exception)(Function() Worker(Plugin, Nothing).DoWork("1.5")).Message)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ChineseConversionGoesBothWays()
         Dim exchange = Worker(GetType(ExchangeChReplaceSLFunction), Nothing)
         Assert.Equal("漢字.txt", exchange.DoWork("汉字.txt"))

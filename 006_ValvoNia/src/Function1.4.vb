@@ -14,7 +14,7 @@ Public Class ConvertTraditionalNumberReplaceSLFunction
         ' raise error 513.
         If Not IsNumeric(StrEng) Or StrEng Like "*.*" Or StrEng Like "*-*" Then
             If Trim(StrEng) <> "" Then
-                Err.Raise(513, Me, "无效数字")
+                Err.Raise(513, Me.ToString, "无效数字")
             End If
             Return ""
         End If

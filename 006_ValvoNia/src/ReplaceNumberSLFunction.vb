@@ -55,7 +55,7 @@ Public Class ConvertSimpleNumberReplaceSLFunction
         Dim Chin As String
         '数字部分
         If Not (IsNumeric(StrEng)) Or (StrEng Like "*.*") Or (StrEng Like "*-*") Then
-            If Trim(StrEng) <> "" Then Err.Raise(513, Me, "无效数字")
+            If Trim(StrEng) <> "" Then Err.Raise(513, Me.ToString, "无效数字")
             CChinese = "" : Exit Function
         End If '先检查是否数值
 
