@@ -6,10 +6,12 @@ Public Class FormClassifyInf
         InitializeComponent()
 
         ' 在 InitializeComponent() 调用之后添加任何初始化。
+        TreeInf.BeginUpdate()
         TreeInf.Nodes.Add(DataNode)
         LabelFileCount.Text = MathCount(DataNode)
         If DataNode.Nodes.Count = 0 OrElse HaveRepeat(DataNode) Then ButtonOK.Enabled = False
         DataNode.Expand()
+        TreeInf.EndUpdate()
     End Sub
 
     ''' <summary>

@@ -372,13 +372,14 @@ Module ModuleClassify
         End Try
 
         Dim IntervalTime(FileNames.Count - 2) As Integer
-        Dim LastTime As Date
+        Dim LastTime As Date = Dir.First.Key
         Dim NowTime As Integer = -1
         For Each Dirr As KeyValuePair(Of Date, List(Of String)) In Dir
             ' A For loop leaves its counter one past the end, so each key group goes on writing
             ' where the last group stopped. Every item in a group gets the same entry: the gap
-            ' back to the previous distinct key. The array has one slot fewer than there are
-            ' items.
+            ' back to the previous distinct key. The first group has no earlier key, and LastTime
+            ' starts at its own key, so its items get 0. The array has one slot fewer than there
+            ' are items.
             For NowTime = NowTime To Dirr.Value.Count + NowTime - 1
                 If NowTime > -1 Then
                     IntervalTime(NowTime) = DateToSec(Dirr.Key - LastTime)

@@ -693,7 +693,7 @@ Return0:
     End Function
     '获取文件夹名
     Private Function GetFoldName(ByVal FileName As String) As String
-        Dim str() As String = FileName.Split("\"c)
+        Dim str() As String = FileName.Split("\"c, "/"c)
         Return str(str.Count - 2)
     End Function
 #End Region
