@@ -81,20 +81,21 @@ Public Class ExtractClassifyTests
     End Sub
 
     <Fact>
-    Public Sub DateClassifyTakesFilesThatShareATime()
+    Public Sub DateClassifyGroupsFilesThatShareATime()
         Dim Root = Path.Combine(Path.GetTempPath, "sl_date_" & Guid.NewGuid.ToString("N"))
         Dim Initial As FormInitial = Nothing
-        Dim Main = Open(Initial, Root, "a.txt", "b.txt", "c.txt")
+        Dim Main = Open(Initial, Root, "a.txt", "b.txt", "c.txt", "d.txt", "e.txt")
         Try
-            File.SetLastWriteTime(Path.Combine(Root, "a.txt"), #1/1/2020 10:00:00 AM#)
-            File.SetLastWriteTime(Path.Combine(Root, "b.txt"), #1/1/2020 10:00:00 AM#)
-            File.SetLastWriteTime(Path.Combine(Root, "c.txt"), #1/1/2020 10:01:00 AM#)
+            For Each T In {("a", #1/1/2020 10:00:00 AM#), ("b", #1/1/2020 10:00:00 AM#), ("c", #1/1/2020 10:01:00 AM#), ("d", #1/1/2020 10:02:00 AM#), ("e", #1/2/2020 10:00:00 AM#)}
+                File.SetLastWriteTime(Path.Combine(Root, T.Item1 & ".txt"), T.Item2)
+            Next
             Main.ComboClassifyType2.SelectedIndex = 1
             CType(Main.ComboListClassify.Lines(0).Combos(0), ComboBox).SelectedIndex = 1
             Main.ComboListClassify.Lines(1).Combos(0).Text = "组"
-            OnModal(AddressOf PressOK)
+            Dim Groups As New List(Of String)
+            OnModal(Sub(f) Groups.AddRange(CType(f, FormClassifyInf).TreeInf.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) String.Concat(n.Nodes.Cast(Of TreeNode).Select(Function(c) c.Text(0)).OrderBy(Function(c) c)))))
             RunLink(Main, Main.LinkClassify)
-            Assert.Equal({"a.txt", "b.txt", "c.txt"}, Directory.GetFiles(Path.Combine(Root, "组")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+            Assert.Equal({"abcd", "e"}, Groups)
         Finally
             Main.Close()
             Directory.Delete(Root, True)

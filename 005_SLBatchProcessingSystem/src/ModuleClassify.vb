@@ -392,11 +392,12 @@ Module ModuleClassify
         ' Level is greater than SensiLevel. Example: gaps 10, 10 and 100 give Level 40, and 100 \
         ' 40 = 2. With SensiLevel 1 the last gap splits; with SensiLevel 2 it does not. A mean
         ' below one second makes Level 0, so nothing splits and every item stays in one folder.
+        ' LevelList holds key indices, as the folder pass below counts keys: I splits keys I and I + 1.
         Dim Level As Integer = Int(IntervalTime.Average)
         Dim LevelList As New List(Of Integer)
         If Level > 0 Then
-            For I As Integer = 0 To IntervalTime.Count - 1
-                If IntervalTime(I) \ Level > SensiLevel Then
+            For I As Integer = 0 To Dir.Count - 2
+                If DateToSec(Dir.ElementAt(I + 1).Key - Dir.ElementAt(I).Key) \ Level > SensiLevel Then
                     LevelList.Add(I)
                 End If
             Next
@@ -499,7 +500,7 @@ Finish:
         End Try
 
         Dim IntervalLength(FileNames.Count - 2) As Decimal
-        Dim LastTime As Decimal
+        Dim LastTime As Decimal = Dir.First.Key
         Dim NowTime As Integer = -1
         For Each Dirr As KeyValuePair(Of Decimal, List(Of String)) In Dir
             For NowTime = NowTime To Dirr.Value.Count + NowTime - 1
@@ -513,10 +514,10 @@ Finish:
         Dim Level As Decimal = Int(IntervalLength.Average)
         Dim LevelList As New List(Of Integer)
         If Level > 0 Then
-            For I As Integer = 0 To IntervalLength.Count - 1
+            For I As Integer = 0 To Dir.Count - 2
                 ' Both values are converted to Int64 so that \ does integer division, as in the
                 ' date and length modes.
-                If CType(IntervalLength(I), Int64) \ CType(Level, Int64) > SensiLevel Then
+                If CType(Dir.ElementAt(I + 1).Key - Dir.ElementAt(I).Key, Int64) \ CType(Level, Int64) > SensiLevel Then
                     LevelList.Add(I)
                 End If
             Next
@@ -587,7 +588,7 @@ Finish:
         Next
 
         Dim IntervalNum(FileNames.Count - 2) As Integer
-        Dim LastTime As Integer
+        Dim LastTime As Integer = Dir.First.Key
         Dim NowTime As Integer = -1
         For Each Dirr As KeyValuePair(Of Integer, List(Of String)) In Dir
             For NowTime = NowTime To Dirr.Value.Count + NowTime - 1
@@ -601,8 +602,8 @@ Finish:
         Dim Level As Integer = Int(IntervalNum.Average)
         Dim LevelList As New List(Of Integer)
         If Level > 0 Then
-            For I As Integer = 0 To IntervalNum.Count - 1
-                If IntervalNum(I) \ Level > SensiLevel Then
+            For I As Integer = 0 To Dir.Count - 2
+                If (Dir.ElementAt(I + 1).Key - Dir.ElementAt(I).Key) \ Level > SensiLevel Then
                     LevelList.Add(I)
                 End If
             Next
