@@ -13,10 +13,7 @@ Public Class ExtractClassifyTests
             Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(Root, Name)))
             File.WriteAllText(Path.Combine(Root, Name), Name)
         Next
-        Dim Main = MainProgramTests.StartMain(Initial)
-        ReFreshFolders(Main, Root)
-        ReFreshList(Main, Root)
-        MainProgramTests.Pump(Function() Not Main.BackFile.IsBusy AndAlso Not Main.BackFolder.IsBusy)
+        Dim Main = MainWindowListTests.Open(Root, Initial)
         Main.Check.Checked = True
         For Each Item As ListViewItem In Main.ListFiles.Items
             Item.Checked = True

@@ -26,10 +26,7 @@ Public Class JobSlipTests
         For Each Name In Names
             File.WriteAllText(Path.Combine(Root, Name), "")
         Next
-        Main = MainProgramTests.StartMain(Initial)
-        ReFreshFolders(Main, Root)
-        ReFreshList(Main, Root)
-        MainProgramTests.Pump(Function() Not Main.BackFile.IsBusy AndAlso Not Main.BackFolder.IsBusy)
+        Main = MainWindowListTests.Open(Root, Initial)
         Click(Main.LinkAll)
     End Sub
 

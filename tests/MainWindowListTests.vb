@@ -13,7 +13,8 @@ Public Class MainWindowListTests
         Return List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & CStr(i.Tag)).OrderBy(Function(s) s, StringComparer.Ordinal).ToArray
     End Function
 
-    Private Shared Function Open(ByVal Root As String, ByRef Initial As FormInitial) As FormMain
+    ''' <summary>Starts the program as MainProgramTests.StartMain does and opens the folder Root.</summary>
+    Friend Shared Function Open(ByVal Root As String, ByRef Initial As FormInitial) As FormMain
         Dim Main = MainProgramTests.StartMain(Initial)
         ReFreshFolders(Main, Root)
         ReFreshList(Main, Root)
