@@ -27,6 +27,11 @@ Public Class BasicFunctionTests
     End Sub
 
     <Fact>
+    Public Sub ExchangeLettersTogglesLettersOnly()
+        Assert.Equal("Ab1 c-", New ValvoNia.ExchangeLettersReplaceSLFunction(Nothing, Nothing).HandlingFunction_Replace("aB1 C-"))
+    End Sub
+
+    <Fact>
     Public Sub GetEncodingReadsByteOrderMarks()
         Dim f = IO.Path.GetTempFileName
         Try
@@ -42,6 +47,10 @@ Public Class BasicFunctionTests
                 IO.File.WriteAllBytes(f, c.Key)
                 Assert.Equal(c.Value, BasicFunction.GetEncoding(f))
             Next
+            ' A file another program holds open for reading only is still read.
+            Using held As New IO.FileStream(f, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+                Assert.Equal(Text.Encoding.Default, BasicFunction.GetEncoding(f))
+            End Using
         Finally
             IO.File.Delete(f)
         End Try

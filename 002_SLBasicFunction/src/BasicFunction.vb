@@ -149,7 +149,7 @@ Public Class BasicFunction
     End Function
     Public Shared Function ExchangeLetterAa(ByVal OData As Char) As String
         If IsMatch(OData, "a", "z") Then Return Chr(Asc(OData) - 32)
-        Return Chr(Asc(OData) + 32)
+        Return ExchangeLetterBig(OData)
     End Function
     ''' <summary>
     ''' Pads on the left up to Fill characters, taking Content characters in order and cycling
@@ -196,6 +196,8 @@ Public Class BasicFunction
                 TransformLength &= "Mb"
             Case 2
                 TransformLength &= "Gb"
+            Case 3
+                TransformLength &= "Tb"
         End Select
     End Function
 
@@ -233,7 +235,7 @@ Public Class BasicFunction
     ''' a file under two bytes, is treated as the system ANSI code page.
     ''' </summary>
     Public Shared Function GetEncoding(ByRef TXTFile As String) As Text.Encoding
-        Using fs As FileStream = New FileStream(TXTFile, FileMode.Open)
+        Using fs As FileStream = New FileStream(TXTFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
             '判断文件长度是否小于两个字节，如果小于则关闭文件流，并返回ANSI编码。  
             If fs.Length < 2 Then
                 Return Text.Encoding.Default
