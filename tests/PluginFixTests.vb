@@ -131,10 +131,10 @@ Public Class PluginFixTests
         Return Math.Abs(CInt(a.R) - b.R) + Math.Abs(CInt(a.G) - b.G) + Math.Abs(CInt(a.B) - b.B) < 30
     End Function
 
-    Private Sub RunContent(data As FormPicWaterMark.Inf, files As String(), reports As List(Of Integer))
+    Private Sub RunContent(data As Object, files As String(), reports As List(Of Integer), Optional plugin As Type = Nothing)
         Using owner As New FormMain
             Dim handle = owner.Handle
-            Dim content As New FunctionExWorker(New FunctionEXData(GetType(PicWaterMarkSLFunction)), data, Nothing, owner,
+            Dim content As New FunctionExWorker(New FunctionEXData(If(plugin, GetType(PicWaterMarkSLFunction))), data, Nothing, owner,
                                                 Sub(ByRef f As FormMain, p As Integer, s As String) reports.Add(p))
             content.DoWork(New Object() {files})
             Application.DoEvents()
@@ -151,13 +151,18 @@ Public Class PluginFixTests
                 img.Save(files.Last, kind)
             End Using
         Next
+        Using img As New Bitmap(40, 30), g = Graphics.FromImage(img), ico = IO.File.Create(Path.Combine(Dir, "a.ico"))
+            g.Clear(Color.Black)
+            Icon.FromHandle(img.GetHicon).Save(ico)
+        End Using
+        files.Add(Path.Combine(Dir, "a.ico"))
         files.Add(MakeGif("a.gif"))
         Dim mark As New FormPicWaterMark.StrCertainPos With {.Left = True, .Top = True, .Text = "█", .StrFont = New Font(FontFamily.GenericSansSerif, 10), .StrColor = Color.White}
         Dim reports As New List(Of Integer)
         RunContent(New FormPicWaterMark.Inf With {.Data = New FormPicWaterMark.StrInf With {.PosInf = mark}}, files.ToArray, reports)
 
-        Assert.Equal({33, 66, 100}, reports)
-        For Each marked In {"a0.png", "a0.jpeg"}
+        Assert.Equal({25, 50, 75, 100}, reports)
+        For Each marked In {"a0.png", "a0.jpeg", "a0.ico"}
             Using img As New Bitmap(Path.Combine(Dir, marked))
                 Assert.True(img.GetPixel(3, 3).GetBrightness > 0.8, marked)
                 Assert.True(img.GetPixel(35, 25).GetBrightness < 0.2, marked)
@@ -188,5 +193,49 @@ Public Class PluginFixTests
         Dim gif = Frames(file)
         Assert.Equal(3, gif.Count)
         Assert.All(gif, Sub(f) Assert.True(Near(f(1), Color.Yellow)))
+    End Sub
+
+    <Fact>
+    Public Sub StretchedPictureMarkSitsInsideTheBottomRightEdge()
+        Dim png = Path.Combine(Dir, "s.png")
+        Using img As New Bitmap(40, 30)
+            img.Save(png, ImageFormat.Png)
+        End Using
+        Dim pic As New Bitmap(8, 8)
+        Using g = Graphics.FromImage(pic)
+            g.Clear(Color.Yellow)
+        End Using
+        ' Stretched to 18 by 15 and kept 22 and 15 inside the right and bottom edges: the mark covers (0..17, 0..14).
+        Dim mark As New FormPicWaterMark.PicCertainPos With {.Pic = pic, .X = 22, .Y = 15, .EnableStretch = True, .Width = 18, .Height = 15}
+        Dim data As New FormPicWaterMark.PicInf With {.PosInf = mark, .Transparency = 100, .TransparentKey = Color.White}
+        RunContent(New FormPicWaterMark.Inf With {.IsPicMark = True, .Data = data}, {png, MakeGif("s.gif")}, New List(Of Integer))
+
+        Using img As New Bitmap(Path.Combine(Dir, "s0.png"))
+            Assert.True(Near(img.GetPixel(3, 3), Color.Yellow))
+        End Using
+        Assert.All(Frames(Path.Combine(Dir, "s0.gif")), Sub(f) Assert.True(Near(f(1), Color.Yellow)))
+    End Sub
+
+    <Fact>
+    Public Sub PicConvertSkipsItsOwnFormatInCapitalsAndWritesIcons()
+        Dim upper = Path.Combine(Dir, "c.PNG")
+        Using img As New Bitmap(20, 10), g = Graphics.FromImage(img)
+            g.Clear(Color.Red)
+            img.Save(upper, ImageFormat.Png)
+        End Using
+        For Each kind In {"Png", "Ico"}
+            OnModal(Sub(f)
+                        Dim d = DirectCast(f, FormPicConvert)
+                        d.ComboFormat.SelectedIndex = d.ComboFormat.FindStringExact(kind)
+                        d.ButtonOK.PerformClick()
+                    End Sub)
+            RunContent(PicConvertSLFunction.SetParameter(Nothing), {upper}, New List(Of Integer), GetType(PicConvertSLFunction))
+        Next
+
+        Assert.False(IO.File.Exists(Path.Combine(Dir, "c.png")))
+        Using ico As New Icon(Path.Combine(Dir, "c.ico")), bmp = ico.ToBitmap
+            Assert.Equal({20, 10}, {bmp.Width, bmp.Height})
+            Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(5, 5).ToArgb)
+        End Using
     End Sub
 End Class

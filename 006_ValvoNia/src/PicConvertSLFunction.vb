@@ -43,8 +43,8 @@ Public Class PicConvertSLFunction
             ' file is processed, skipped files included.
             RaiseEvent ReportProgress(I / FCount * 100, "正在处理：" & BasicFunction.GetM(SourceName, "\"))
 
-            ' Files already in the target format are skipped and never deleted.
-            If BasicFunction.GetM(SourceName, ".") = ConvertTo Then Continue For
+            ' Files already in the target format (in any case, as C.PNG) are skipped and never deleted.
+            If BasicFunction.GetM(SourceName, ".").ToLower = ConvertTo Then Continue For
 
             NewFileName = BasicFunction.GetP(SourceName, ".") & "." & ConvertTo
 
@@ -63,7 +63,7 @@ Public Class PicConvertSLFunction
             ' Image.FromFile holds the source file open until disposal, so the Using block must
             ' end before File.Delete.
             Using I2 As Image = Image.FromFile(SourceName)
-                I2.Save(NewFileName, GetFormat(ConvertTo))
+                SaveImage(I2, NewFileName, GetFormat(ConvertTo))
             End Using
 
             ' Reached only after Save succeeded; an exception from Save stops the batch with this
@@ -82,6 +82,7 @@ Public Class PicConvertSLFunction
 
         Dim OptionForm As New FormPicConvert
         OptionForm.ShowDialog()
+        OptionForm.Dispose()
 
         Return MemoryObj
 
@@ -104,5 +105,31 @@ Public Class PicConvertSLFunction
                 Return ImageFormat.Gif
         End Select
     End Function
+
+    ''' <summary>
+    ''' Saves Pic in Format. GDI+ has no icon encoder (asked for an icon it writes PNG data), so an
+    ''' icon is written here: one 32-bit image of the picture's size, rows bottom up, empty mask.
+    ''' </summary>
+    Friend Shared Sub SaveImage(ByVal Pic As Image, ByVal FileName As String, ByVal Format As ImageFormat)
+        If Format.Guid <> ImageFormat.Icon.Guid Then
+            Pic.Save(FileName, Format)
+            Exit Sub
+        End If
+        Using Bmp As New Bitmap(Pic), W As New BinaryWriter(File.Create(FileName))
+            Dim MaskRow As Integer = ((Bmp.Width + 31) \ 32) * 4
+            ' Header of one image, then its entry: width, height (0 is 256), 1 plane, 32 bits, size, offset
+            W.Write(New Byte() {0, 0, 1, 0, 1, 0, Bmp.Width Mod 256, Bmp.Height Mod 256, 0, 0, 1, 0, 32, 0})
+            W.Write(40 + (Bmp.Width * 4 + MaskRow) * Bmp.Height)
+            W.Write(22)
+            ' BITMAPINFOHEADER, whose height counts the colour rows and the mask rows
+            W.Write(40) : W.Write(Bmp.Width) : W.Write(Bmp.Height * 2) : W.Write(1S) : W.Write(32S) : W.Write(New Byte(23) {})
+            For Y = Bmp.Height - 1 To 0 Step -1
+                For X = 0 To Bmp.Width - 1
+                    W.Write(Bmp.GetPixel(X, Y).ToArgb) ' little-endian: blue, green, red, alpha
+                Next
+            Next
+            W.Write(New Byte(MaskRow * Bmp.Height - 1) {})
+        End Using
+    End Sub
 
 End Class

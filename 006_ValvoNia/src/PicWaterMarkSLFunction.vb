@@ -59,7 +59,7 @@ Public Class PicWaterMarkSLFunction
                             DoWaterStrCertainGif(FileNames(i), NewName, DPosInfStrCertainPos)
                         Else
                             DoWaterStrCertain(TempImage, DPosInfStrCertainPos)
-                            TempImage.Save(NewName, GetPicFormat(TempImage))
+                            PicConvertSLFunction.SaveImage(TempImage, NewName, GetPicFormat(TempImage))
                         End If
 
                         ' For GIFs the image was already disposed before the GIF routine ran;
@@ -90,7 +90,7 @@ Public Class PicWaterMarkSLFunction
                             DoWaterStrCommonGif(FileNames(i), NewName, StrCommons)
                         Else
                             DoWaterStrCommon(TempImage, StrCommons)
-                            TempImage.Save(NewName, GetPicFormat(TempImage))
+                            PicConvertSLFunction.SaveImage(TempImage, NewName, GetPicFormat(TempImage))
                         End If
 
 
@@ -150,7 +150,7 @@ Public Class PicWaterMarkSLFunction
                             DoWaterPicCertainGif(FileNames(i), NewName, DPosInfPicCertainPos, imgAttributes)
                         Else
                             DoWaterPicCertain(temp, DPosInfPicCertainPos, imgAttributes)
-                            temp.Save(NewName, GetPicFormat(temp))
+                            PicConvertSLFunction.SaveImage(temp, NewName, GetPicFormat(temp))
                         End If
 
                         temp.Dispose()
@@ -174,7 +174,7 @@ Public Class PicWaterMarkSLFunction
                             DoWaterPicCommonGif(FileNames(i), NewName, DPosInfPicCommons, imgAttributes)
                         Else
                             DoWaterPicCommon(temp, DPosInfPicCommons, imgAttributes)
-                            temp.Save(NewName, GetPicFormat(temp))
+                            PicConvertSLFunction.SaveImage(temp, NewName, GetPicFormat(temp))
                         End If
 
                         temp.Dispose()
@@ -326,8 +326,9 @@ Public Class PicWaterMarkSLFunction
         Using DG As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(OldImage)
 
             ' Left True measures X from the left edge. Left False measures it from the right, so
-            ' the mark's right edge sits X pixels inside: an image 800 wide with X = 10 and a Pic
-            ' 100 wide gives a left of 690. Top and Y work the same way vertically.
+            ' the mark's right edge sits X pixels inside: an image 800 wide with X = 10 and a mark
+            ' 100 wide (Pic, or Width when stretched) gives a left of 690. Top and Y work the same
+            ' way vertically.
             Select Case NewImage.Left
                 Case Is = False
                     Select Case NewImage.Top
@@ -335,13 +336,13 @@ Public Class PicWaterMarkSLFunction
                             ' EnableStretch draws the whole Pic into Width by Height instead of at
                             ' its own size.
                             If NewImage.EnableStretch = True Then
-                                DG.DrawImage(NewImage.Pic, New Rectangle(OldImage.Width - NewImage.X - NewImage.Pic.Width, OldImage.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
+                                DG.DrawImage(NewImage.Pic, New Rectangle(OldImage.Width - NewImage.X - NewImage.Width, OldImage.Height - NewImage.Y - NewImage.Height, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             Else
                                 DG.DrawImage(NewImage.Pic, New Rectangle(OldImage.Width - NewImage.X - NewImage.Pic.Width, OldImage.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             End If
                         Case Is = flag
                             If NewImage.EnableStretch = True Then
-                                DG.DrawImage(NewImage.Pic, New Rectangle(OldImage.Width - NewImage.X - NewImage.Pic.Width, NewImage.Y, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
+                                DG.DrawImage(NewImage.Pic, New Rectangle(OldImage.Width - NewImage.X - NewImage.Width, NewImage.Y, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             Else
                                 DG.DrawImage(NewImage.Pic, New Rectangle(OldImage.Width - NewImage.X - NewImage.Pic.Width, NewImage.Y, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             End If
@@ -350,7 +351,7 @@ Public Class PicWaterMarkSLFunction
                     Select Case NewImage.Top
                         Case Is = False
                             If NewImage.EnableStretch = True Then
-                                DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, OldImage.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
+                                DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, OldImage.Height - NewImage.Y - NewImage.Height, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             Else
                                 DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, OldImage.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             End If
@@ -392,13 +393,13 @@ Public Class PicWaterMarkSLFunction
                             Select Case NewImage.Top
                                 Case Is = False
                                     If NewImage.EnableStretch = True Then
-                                        DG.DrawImage(NewImage.Pic, New Rectangle(bmp.Width - NewImage.X - NewImage.Pic.Width, bmp.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
+                                        DG.DrawImage(NewImage.Pic, New Rectangle(bmp.Width - NewImage.X - NewImage.Width, bmp.Height - NewImage.Y - NewImage.Height, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     Else
                                         DG.DrawImage(NewImage.Pic, New Rectangle(bmp.Width - NewImage.X - NewImage.Pic.Width, bmp.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     End If
                                 Case Is = flag
                                     If NewImage.EnableStretch = True Then
-                                        DG.DrawImage(NewImage.Pic, New Rectangle(bmp.Width - NewImage.X - NewImage.Pic.Width, NewImage.Y, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
+                                        DG.DrawImage(NewImage.Pic, New Rectangle(bmp.Width - NewImage.X - NewImage.Width, NewImage.Y, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     Else
                                         DG.DrawImage(NewImage.Pic, New Rectangle(bmp.Width - NewImage.X - NewImage.Pic.Width, NewImage.Y, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     End If
@@ -407,7 +408,7 @@ Public Class PicWaterMarkSLFunction
                             Select Case NewImage.Top
                                 Case Is = False
                                     If NewImage.EnableStretch = True Then
-                                        DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, bmp.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
+                                        DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, bmp.Height - NewImage.Y - NewImage.Height, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     Else
                                         DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, bmp.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     End If
@@ -441,21 +442,23 @@ Public Class PicWaterMarkSLFunction
             For Each aStr As FormPicWaterMark.StrCommonInf In NewStrs
                 counter = counter + 1
                 If aStr Is Nothing Then Continue For
+                Dim Brush As New SolidBrush(aStr.StrColor)
                 Select Case counter
                     Case 1
                         ' Right and bottom alignment subtract the size from
                         ' TextRenderer.MeasureText: on a 640-wide image, text measuring 120 wide
                         ' starts at x = 520.
-                        DG.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point(0, 0))
+                        DG.DrawString(aStr.Text, aStr.StrFont, Brush, New Point(0, 0))
                     Case 2
-                        DG.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point(OldImage.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width, 0))
+                        DG.DrawString(aStr.Text, aStr.StrFont, Brush, New Point(OldImage.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width, 0))
                     Case 3
-                        DG.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point(0, OldImage.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height))
+                        DG.DrawString(aStr.Text, aStr.StrFont, Brush, New Point(0, OldImage.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height))
                     Case 4
-                        DG.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point(OldImage.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width, OldImage.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height))
+                        DG.DrawString(aStr.Text, aStr.StrFont, Brush, New Point(OldImage.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width, OldImage.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height))
                     Case 5
-                        DG.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point((OldImage.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width) \ 2, (OldImage.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height) \ 2))
+                        DG.DrawString(aStr.Text, aStr.StrFont, Brush, New Point((OldImage.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width) \ 2, (OldImage.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height) \ 2))
                 End Select
+                Brush.Dispose()
             Next
 
         End Using
@@ -484,18 +487,20 @@ Public Class PicWaterMarkSLFunction
                     For Each aStr As FormPicWaterMark.StrCommonInf In NewStrs
                         counter = counter + 1
                         If aStr Is Nothing Then Continue For
+                        Dim Brush As New SolidBrush(aStr.StrColor)
                         Select Case counter
                             Case 1
-                                g.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point(0, 0))
+                                g.DrawString(aStr.Text, aStr.StrFont, Brush, New Point(0, 0))
                             Case 2
-                                g.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point(bmp.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width, 0))
+                                g.DrawString(aStr.Text, aStr.StrFont, Brush, New Point(bmp.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width, 0))
                             Case 3
-                                g.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point(0, bmp.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height))
+                                g.DrawString(aStr.Text, aStr.StrFont, Brush, New Point(0, bmp.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height))
                             Case 4
-                                g.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point(bmp.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width, bmp.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height))
+                                g.DrawString(aStr.Text, aStr.StrFont, Brush, New Point(bmp.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width, bmp.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height))
                             Case 5
-                                g.DrawString(aStr.Text, aStr.StrFont, New SolidBrush(aStr.StrColor), New Point((bmp.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width) \ 2, (bmp.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height) \ 2))
+                                g.DrawString(aStr.Text, aStr.StrFont, Brush, New Point((bmp.Width - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Width) \ 2, (bmp.Height - TextRenderer.MeasureText(aStr.Text, aStr.StrFont).Height) \ 2))
                         End Select
+                        Brush.Dispose()
                     Next
 
                 End Using
@@ -511,23 +516,23 @@ Public Class PicWaterMarkSLFunction
 
     Private Sub DoWaterStrCertain(ByRef OldImage As System.Drawing.Image, ByRef NewStr As FormPicWaterMark.StrCertainPos)
         Dim flag As Boolean = True
-        Using DG As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(OldImage)
+        Using DG As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(OldImage), Brush As New SolidBrush(NewStr.StrColor)
             ' The Left/Top rule is the same as in DoWaterPicCertain, with the measured text size
             ' in place of the picture size.
             Select Case NewStr.Left
                 Case Is = False
                     Select Case NewStr.Top
                         Case Is = False
-                            DG.DrawString(NewStr.Text, NewStr.StrFont, New SolidBrush(NewStr.StrColor), New Point(OldImage.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, OldImage.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
+                            DG.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(OldImage.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, OldImage.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
                         Case Is = flag
-                            DG.DrawString(NewStr.Text, NewStr.StrFont, New SolidBrush(NewStr.StrColor), New Point(OldImage.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, NewStr.Y))
+                            DG.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(OldImage.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, NewStr.Y))
                     End Select
                 Case Is = flag
                     Select Case NewStr.Top
                         Case Is = False
-                            DG.DrawString(NewStr.Text, NewStr.StrFont, New SolidBrush(NewStr.StrColor), New Point(NewStr.X, OldImage.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
+                            DG.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(NewStr.X, OldImage.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
                         Case Is = flag
-                            DG.DrawString(NewStr.Text, NewStr.StrFont, New SolidBrush(NewStr.StrColor), New Point(NewStr.X, NewStr.Y))
+                            DG.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(NewStr.X, NewStr.Y))
                     End Select
             End Select
 
@@ -553,21 +558,21 @@ Public Class PicWaterMarkSLFunction
                 bmp.SelectActiveFrame(_frameDimension, i)
                 Dim Frame As New Bitmap(bmp)
 
-                Using g As Graphics = Graphics.FromImage(Frame)
+                Using g As Graphics = Graphics.FromImage(Frame), Brush As New SolidBrush(NewStr.StrColor)
                     Select Case NewStr.Left
                         Case Is = False
                             Select Case NewStr.Top
                                 Case Is = False
-                                    g.DrawString(NewStr.Text, NewStr.StrFont, New SolidBrush(NewStr.StrColor), New Point(bmp.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, bmp.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
+                                    g.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(bmp.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, bmp.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
                                 Case Is = flag
-                                    g.DrawString(NewStr.Text, NewStr.StrFont, New SolidBrush(NewStr.StrColor), New Point(bmp.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, NewStr.Y))
+                                    g.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(bmp.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, NewStr.Y))
                             End Select
                         Case Is = flag
                             Select Case NewStr.Top
                                 Case Is = False
-                                    g.DrawString(NewStr.Text, NewStr.StrFont, New SolidBrush(NewStr.StrColor), New Point(NewStr.X, bmp.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
+                                    g.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(NewStr.X, bmp.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
                                 Case Is = flag
-                                    g.DrawString(NewStr.Text, NewStr.StrFont, New SolidBrush(NewStr.StrColor), New Point(NewStr.X, NewStr.Y))
+                                    g.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(NewStr.X, NewStr.Y))
                             End Select
                     End Select
 
@@ -585,8 +590,8 @@ Public Class PicWaterMarkSLFunction
 
     ''' <summary>
     ''' Maps the loaded image's format back to an ImageFormat so the output keeps the source
-    ''' encoding. Any format other than GIF, BMP, JPEG or PNG returns Nothing, and that includes ico
-    ''' from ExtensionName.
+    ''' encoding (an icon is written by PicConvertSLFunction.SaveImage). Any format other than GIF,
+    ''' BMP, JPEG, PNG or icon returns Nothing.
     ''' </summary>
     Private Function GetPicFormat(ByRef Pic As System.Drawing.Image) As System.Drawing.Imaging.ImageFormat
 
@@ -598,6 +603,8 @@ Public Class PicWaterMarkSLFunction
             Return System.Drawing.Imaging.ImageFormat.Jpeg
         ElseIf Pic.RawFormat.Guid = Imaging.ImageFormat.Png.Guid Then
             Return System.Drawing.Imaging.ImageFormat.Png
+        ElseIf Pic.RawFormat.Guid = Imaging.ImageFormat.Icon.Guid Then
+            Return System.Drawing.Imaging.ImageFormat.Icon
         Else
             Return Nothing
         End If
@@ -615,6 +622,7 @@ Public Class PicWaterMarkSLFunction
 
         Dim FPWM As New FormPicWaterMark
         FPWM.ShowDialog()
+        FPWM.Dispose()
 
         Return Function1.MemoryObj
     End Function
