@@ -238,4 +238,15 @@ Public Class PluginFixTests
             Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(5, 5).ToArgb)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub MP3TitleOnlyFromAnID3v1Tag()
+        Dim tagged = Path.Combine(Dir, "t.mp3")
+        Dim tag = New Byte(99) {}.Concat(Text.Encoding.ASCII.GetBytes("TAGSong")).Concat(New Byte(120) {}).ToArray
+        IO.File.WriteAllBytes(tagged, tag)
+        Dim plain = Path.Combine(Dir, "p.mp3")
+        IO.File.WriteAllText(plain, New String("a"c, 300))
+        Dim title = Worker(GetType(MP3TagCommonSLFunction), 0)
+        Assert.Equal({"Song", ""}, {title.DoWork(tagged), title.DoWork(plain)})
+    End Sub
 End Class

@@ -23,13 +23,15 @@ Public Class MP3TagCommonSLFunction
         ' The extension check ignores case; non-MP3 files yield an empty string.
         If BasicFunction.GetM(FileName, ".").ToLower = "mp3" Then
 
-            Using FS As New FileStream(FileName, FileMode.Open)
+            Using FS As New FileStream(FileName, FileMode.Open, FileAccess.Read)
                 Dim Inf As String
                 Dim Bf(127) As Byte
                 ' The ID3v1 tag is the file's last 128 bytes; a file shorter than that makes Seek
                 ' throw.
                 FS.Seek(-128, SeekOrigin.End)
                 FS.Read(Bf, 0, 128)
+                ' A file without the tag (it begins "TAG") has no such information.
+                If System.Text.Encoding.ASCII.GetString(Bf, 0, 3) <> "TAG" Then Return ""
                 ' Offsets follow ID3v1: 0 is title (offset 3, 30 bytes), 1 artist (33), 2 album
                 ' (63), 3 year (93, 4 bytes). Any other InfType returns Nothing.
                 Select Case InfType
@@ -76,6 +78,7 @@ Public Class MP3TagCommonSLFunction
 
         Dim OptionForm As New FormMP3Tag
         OptionForm.ShowDialog()
+        OptionForm.Dispose()
 
         Return MemoryObj
 
