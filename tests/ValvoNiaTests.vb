@@ -53,7 +53,8 @@ Public Class ValvoNiaTests
         Assert.False(choose.HandlingFunction_Choose("xab9z"))
         Assert.False(choose.HandlingFunction_Choose("xabe"))
 
-        ' Reopened, it shows the groups again; a second group with a number range is added.
+        ' Reopened, it shows the groups again; a second group with two number ranges is added,
+        ' which one run of digits can satisfy both.
         Dim shown As String() = Nothing
         OnModal(Sub(f)
                     Dim form = DirectCast(f, IncludeChoose)
@@ -63,14 +64,20 @@ Public Class ValvoNiaTests
                     OnModal(Sub(num)
                                 DirectCast(num, ScopeNum).UpDownFrom.Value = 10
                                 DirectCast(num, ScopeNum).UpDownTo.Value = 20
+                            End Sub,
+                            Sub(num)
+                                DirectCast(num, ScopeNum).UpDownFrom.Value = 15
+                                DirectCast(num, ScopeNum).UpDownTo.Value = 30
                             End Sub)
                     form.ComboListChoose.Lines(1).Combos(0).SelectedIndex = 4
+                    form.ComboListChoose.Lines(1).AddCombo(-1).SelectedIndex = 4
                     form.ButtonOK.PerformClick()
                 End Sub)
         choose = New Choose1SLFunction(Choose1SLFunction.SetParameter(groups), Nothing)
         Assert.Equal({"ab", "数字", "字母（c到f）"}, shown)
         Assert.True(choose.HandlingFunction_Choose("xab9e"))
         Assert.True(choose.HandlingFunction_Choose("no15"))
+        Assert.False(choose.HandlingFunction_Choose("no12"))
         Assert.False(choose.HandlingFunction_Choose("no25"))
 
         OnModal(Sub(f) f.Close())

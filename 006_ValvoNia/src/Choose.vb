@@ -14,10 +14,10 @@ Friend Module Choose
         ' it, so checks are unordered and may share a character. With no checks the array is
         ' empty and every name matches.
         Dim TickedFlag(0 To Data.Count - 1) As Boolean      '匹配的检查已完成标志
-        ' This is set at the first digit of a run and cleared by the next non-digit, so a
-        ' number-range check calls MatchNum only at the start of a digit run, never in its
+        ' One flag per check, set at the first digit of a run and cleared by the next non-digit,
+        ' so a number-range check calls MatchNum only at the start of a digit run, never in its
         ' middle.
-        Dim ConnectNumPass As Boolean
+        Dim ConnectNumPass(0 To Data.Count - 1) As Boolean
         For i As Integer = 0 To FileName.Count - 1
             For j As Integer = 0 To TickedFlag.Count - 1
                 If TickedFlag(j) = False Then
@@ -56,15 +56,15 @@ Friend Module Choose
 
                         Case 4 '数值范围
                             If IsMatch(FileName(i), "0"c, "9"c) Then
-                                If Not ConnectNumPass Then
-                                    ConnectNumPass = True
+                                If Not ConnectNumPass(j) Then
+                                    ConnectNumPass(j) = True
                                     If MatchNum(FileName, i, Data(j).Data.Data(0), Data(j).Data.Data(1)) Then
                                         TickedFlag(j) = True
                                         Continue For
                                     End If
                                 End If
                             Else
-                                ConnectNumPass = False
+                                ConnectNumPass(j) = False
                             End If
                     End Select
                 End If
