@@ -236,6 +236,19 @@ Public Class ValvoNiaTests
     End Sub
 
     <Fact>
+    Public Sub FormScopeFileLengthReopensTheSizesItWasGiven()
+        Dim shown As String() = Nothing
+        OnModal(Sub(f)
+                    Dim form = DirectCast(f, FormScopeFileLength)
+                    shown = {form.UpDownFrom.Value & form.ComboFrom.Text, form.UpDownTo.Value & form.ComboTo.Text}
+                End Sub)
+        ' 1500 bytes is no whole number of Kb, and 1024 Gb has no larger unit.
+        Dim range = Choose9FileSLFunction.SetParameter(New Decimal() {1500, 1099511627776D})
+        Assert.Equal({"1500B", "1024Gb"}, shown)
+        Assert.Equal(New Decimal() {1500, 1099511627776D}, range)
+    End Sub
+
+    <Fact>
     Public Sub FormScopeDateHandsBackTheRangeOnClose()
         OnModal(Sub(f)
                     Dim form = DirectCast(f, FormScopeDate)

@@ -9,16 +9,16 @@ Public Class FormScopeFileLength
         If Function1.MemoryObj Is Nothing Then Exit Sub
         Dim TmpObj() = CType(Function1.MemoryObj, Decimal())
         Dim Number = TmpObj(0), DividNumber As Byte = 0
-        ' Integer division keeps the largest unit that still leaves at least 1, so 1536 bytes
-        ' reloads as 1 Kb.
-        While Number >= 1024
+        ' Division goes up to the largest unit, at most Gb, that holds the size exactly, so 3072
+        ' bytes reloads as 3 Kb and 1536 bytes stays 1536 B.
+        While Number >= 1024 AndAlso Number Mod 1024 = 0 AndAlso DividNumber < ComboFrom.Items.Count - 1
             Number \= 1024 : DividNumber += 1
         End While
         ' The unit is set first because changing it resets the maximum that the value must fit.
         ComboFrom.SelectedIndex = DividNumber
         UpDownFrom.Value = Number
         Number = TmpObj(1) : DividNumber = 0
-        While Number >= 1024
+        While Number >= 1024 AndAlso Number Mod 1024 = 0 AndAlso DividNumber < ComboTo.Items.Count - 1
             Number \= 1024 : DividNumber += 1
         End While
         ComboTo.SelectedIndex = DividNumber
