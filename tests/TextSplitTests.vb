@@ -82,5 +82,11 @@ Public Class TextSplitTests
         Assert.Equal({"c.txt", "c_1.txt", "c_2.txt", "c_3.txt"}, Parts)
         Assert.Equal({"一二", "三四", "五"}, {"c_1", "c_2", "c_3"}.Select(Function(n) File.ReadAllText(Path.Combine(Folder, n & ".txt"))).ToArray)
         Assert.Equal(9L, New FileInfo(Path.Combine(Folder, "c_1.txt")).Length)
+
+        ' The dialog, reopened on a saved size, hands it back unchanged: 1500 Kb, and 1024 Gb.
+        For Each Size In {1536000L, 1099511627776L}
+            OnModal(Sub(f) DirectCast(f, FormTXTSplit).ButtonOK.PerformClick())
+            Assert.Equal(Size, CType(TXTSplitSLFunction.SetParameter(New TXTSplitInf With {.FCount = Size}), TXTSplitInf).FCount)
+        Next
     End Sub
 End Class

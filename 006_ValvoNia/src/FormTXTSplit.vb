@@ -31,10 +31,10 @@ Public Class FormTXTSplit
                 Me.RadioLength.Checked = True
                 Dim fSize As Int64 = inf.FCount
                 Dim tmpI As Byte = 0
-                ' Divides down to the largest unit that keeps the number under 1024; integer
-                ' division drops any remainder. For example, 3,145,728 bytes becomes 3 with unit
-                ' index 2 (Mb).
-                Do While fSize >= 1024
+                ' Divides up to the largest unit, at most Gb, that holds the size exactly. For
+                ' example, 3,145,728 bytes becomes 3 with unit index 2 (Mb), and 1500 Kb stays
+                ' 1500 Kb.
+                Do While fSize >= 1024 AndAlso fSize Mod 1024 = 0 AndAlso tmpI < Me.ComboLength.Items.Count - 1
                     fSize \= 1024
                     tmpI += CByte(1)
                 Loop
