@@ -164,6 +164,21 @@ Public Class ValvoNiaTests
     End Sub
 
     <Fact>
+    Public Sub TextCompressFillsAnIndentWiderThanTheOriginal()
+        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, Path.GetRandomFileName)).FullName
+        Try
+            Dim file = Path.Combine(folder, "a.txt")
+            For Each merge In {True, False}
+                IO.File.WriteAllText(file, "ab" & vbCrLf & " c")
+                Call New TXTCompressSLFunction(New TXTCompressInf With {.CheckSpace = True, .HandleStartSpace = True, .SpaceCount = 4, .HandleSpaceLine = merge, .KillMySelf = True}, Nothing).HandlingFunction_Content({file})
+                Assert.Equal("ab" & vbCrLf & "    c", IO.File.ReadAllText(file))
+            Next
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FormPicWaterMarkReturnsATextMarkTheJobDraws()
         Dim texts As List(Of String) = Nothing
         OnModal(Sub(f)

@@ -243,9 +243,9 @@ Public Class TXTCompressSLFunction
                                 If Flag > 2 Then
 
                                     ' SpaceCount can exceed the indentation it replaces. C and
-                                    ' LimitLen must grow together by SpaceCount + 300 to stay
-                                    ' equal.
-                                    If J + CompressInf.SpaceCount > LimitLen Then
+                                    ' LimitLen grow together by SpaceCount + 300 when the break,
+                                    ' the spaces and the rest of the text might not fit.
+                                    If J + CompressInf.SpaceCount + TheLen - Pos > LimitLen Then
                                         ReDim Preserve C(LimitLen + CompressInf.SpaceCount + 299)
                                         LimitLen += CompressInf.SpaceCount + 300
                                     End If
@@ -325,7 +325,7 @@ Public Class TXTCompressSLFunction
                                 Flag = MathStartParagraph(TheTxt, TheLen, Pos)
                                 If Flag > 2 Then
 
-                                    If J + CompressInf.SpaceCount > LimitLen Then
+                                    If J + CompressInf.SpaceCount + TheLen - Pos > LimitLen Then
                                         ReDim Preserve C(LimitLen + CompressInf.SpaceCount + 299)
                                         LimitLen += CompressInf.SpaceCount + 300
                                     End If
