@@ -31,7 +31,7 @@ Public Class PinyinChReplaceSLFunction
         ' The path is relative to the current directory, not the executable folder. A missing file
         ' throws from the constructor.
         Using bFile As New IO.FileStream("Data\PinyinDictionary.bin", _
-            IO.FileMode.Open)
+            IO.FileMode.Open, IO.FileAccess.Read)
             dic = CType(bLast.Deserialize(bFile), _
                     Generic.Dictionary(Of Char, String))
         End Using
