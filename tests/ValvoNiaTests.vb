@@ -279,14 +279,17 @@ Public Class ValvoNiaTests
 
     <Fact>
     Public Sub FormScopeDateHandsBackTheRangeOnClose()
+        Dim shown As String = Nothing
         OnModal(Sub(f)
                     Dim form = DirectCast(f, FormScopeDate)
                     form.ComboType.SelectedIndex = 1
                     form.DateFrom.Value = #1/1/2020#
-                    form.DateTo.Value = #12/31/2020#
+                    form.DateTo.Value = #12/31/2020 3:30:00 PM#
+                    shown = form.DateTo.Text
                 End Sub)
         Dim range = Choose10FileSLFunction.SetParameter(Nothing)
-        Assert.Equal({New DateTime(1), #1/1/2020#, #12/31/2020#}, range)
+        Assert.Equal("2020年12月31日 15时30分", shown)
+        Assert.Equal({New DateTime(1), #1/1/2020#, #12/31/2020 3:30:00 PM#}, range)
 
         Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, Path.GetRandomFileName)).FullName
         Try
@@ -301,6 +304,6 @@ Public Class ValvoNiaTests
         Dim reopened As Date
         OnModal(Sub(f) reopened = DirectCast(f, FormScopeDate).DateTo.Value)
         Choose10FoldSLFunction.SetParameter(range)
-        Assert.Equal(#12/31/2020#, reopened)
+        Assert.Equal(#12/31/2020 3:30:00 PM#, reopened)
     End Sub
 End Class

@@ -63,7 +63,7 @@ Partial Class FormScopeDate
         'DateFrom
         '
         Me.DateFrom.ContextMenuStrip = Me.ContextFrom
-        Me.DateFrom.CustomFormat = "yyyy年MM月dd日 hh时mm分"
+        Me.DateFrom.CustomFormat = "yyyy年MM月dd日 HH时mm分"
         Me.DateFrom.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DateFrom.Location = New System.Drawing.Point(49, 44)
         Me.DateFrom.Name = "DateFrom"
@@ -91,7 +91,7 @@ Partial Class FormScopeDate
         'DateTo
         '
         Me.DateTo.ContextMenuStrip = Me.ContextTo
-        Me.DateTo.CustomFormat = "yyyy年MM月dd日 hh时mm分"
+        Me.DateTo.CustomFormat = "yyyy年MM月dd日 HH时mm分"
         Me.DateTo.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DateTo.Location = New System.Drawing.Point(49, 76)
         Me.DateTo.Name = "DateTo"
