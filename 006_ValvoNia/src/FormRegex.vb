@@ -39,10 +39,10 @@ Public Class FormRegex
         End If
         Try
             ' Built only to validate; an invalid pattern throws, the error is shown and the form
-            ' stays open.
+            ' stays open unless the user answers Yes, which closes it as a cancel.
             Dim RE As New Regex(TextRegex.Text)
         Catch ex As Exception
-            MsgBox("正则表达式错误！" & Chr(13) & Chr(10) & ex.Message & Chr(13) & Chr(10) & "退出本窗口吗？", MsgBoxStyle.YesNo, "正则表达式错误")
+            If MsgBox("正则表达式错误！" & Chr(13) & Chr(10) & ex.Message & Chr(13) & Chr(10) & "退出本窗口吗？", MsgBoxStyle.YesNo, "正则表达式错误") = MsgBoxResult.Yes Then Me.Close()
             Exit Sub
         End Try
         Function1.MemoryObj = TextRegex.Text

@@ -111,10 +111,10 @@ Public Class FormTXTCompressInf
                 End If
                 Try
                     ' The Regex is built only to check that the pattern parses. On failure the
-                    ' form stays open.
+                    ' form stays open unless the user answers Yes, which closes it as a cancel.
                     Reg = New Regex(Me.TextRegex.Text)
                 Catch ex
-                    MsgBox("正则表达式错误！" & vbNewLine & ex.Message & vbNewLine & "退出本窗口吗？", MsgBoxStyle.YesNo, "正则表达式错误")
+                    If MsgBox("正则表达式错误！" & vbNewLine & ex.Message & vbNewLine & "退出本窗口吗？", MsgBoxStyle.YesNo, "正则表达式错误") = MsgBoxResult.Yes Then Me.Close()
                     Exit Sub
                 End Try
                 .RedundanceInfo = New Function1.ChooseData With {.Index = 2, .Data = Me.TextRegex.Text}
