@@ -184,6 +184,7 @@ Public Class FormScopeStr
                     MemoryObj = GetPreviousParameter(ComboFrom)
                     Dim FormMath As New FormMath
                     FormMath.ShowDialog(Me)
+                    FormMath.Dispose()
                     ComboFrom.Tag = New ChooseData With {.Index = ComboFrom.SelectedIndex, .Data = MemoryObj}
                 Case 3, 5  '第一个字符位置 ,最后一个字符位置
                     EnableValueFrom(False)
@@ -192,6 +193,7 @@ Public Class FormScopeStr
                     MemoryObj = GetPreviousParameter(ComboFrom)
                     Dim FormMath As New FormMath
                     FormMath.ShowDialog(Me)
+                    FormMath.Dispose()
                     ComboFrom.Tag = New ChooseData With {.Index = ComboFrom.SelectedIndex, .Data = MemoryObj}
             End Select
             IsGettingInformation = False
@@ -212,6 +214,7 @@ Public Class FormScopeStr
                     MemoryObj = GetPreviousParameter(ComboTo)
                     Dim FormMath As New FormMath
                     FormMath.ShowDialog(Me)
+                    FormMath.Dispose()
                     ComboTo.Tag = New ChooseData With {.Index = ComboTo.SelectedIndex, .Data = MemoryObj}
                 Case 3, 5  '第一个字符位置 ,最后一个字符位置
                     EnableValueTo(False)
@@ -220,6 +223,7 @@ Public Class FormScopeStr
                     MemoryObj = GetPreviousParameter(ComboTo)
                     Dim FormMath As New FormMath
                     FormMath.ShowDialog(Me)
+                    FormMath.Dispose()
                     ComboTo.Tag = New ChooseData With {.Index = ComboTo.SelectedIndex, .Data = MemoryObj}
             End Select
             IsGettingInformation = False
