@@ -53,7 +53,8 @@ Public Class ValvoNiaTests
         Assert.False(choose.HandlingFunction_Choose("xab9z"))
         Assert.False(choose.HandlingFunction_Choose("xabe"))
 
-        ' Reopened, it shows the groups again; a second group with a number range is added.
+        ' Reopened, it shows the groups again; a second group with two number ranges is added,
+        ' which one run of digits can satisfy both.
         Dim shown As String() = Nothing
         OnModal(Sub(f)
                     Dim form = DirectCast(f, IncludeChoose)
@@ -63,14 +64,20 @@ Public Class ValvoNiaTests
                     OnModal(Sub(num)
                                 DirectCast(num, ScopeNum).UpDownFrom.Value = 10
                                 DirectCast(num, ScopeNum).UpDownTo.Value = 20
+                            End Sub,
+                            Sub(num)
+                                DirectCast(num, ScopeNum).UpDownFrom.Value = 15
+                                DirectCast(num, ScopeNum).UpDownTo.Value = 30
                             End Sub)
                     form.ComboListChoose.Lines(1).Combos(0).SelectedIndex = 4
+                    form.ComboListChoose.Lines(1).AddCombo(-1).SelectedIndex = 4
                     form.ButtonOK.PerformClick()
                 End Sub)
         choose = New Choose1SLFunction(Choose1SLFunction.SetParameter(groups), Nothing)
         Assert.Equal({"ab", "数字", "字母（c到f）"}, shown)
         Assert.True(choose.HandlingFunction_Choose("xab9e"))
         Assert.True(choose.HandlingFunction_Choose("no15"))
+        Assert.False(choose.HandlingFunction_Choose("no12"))
         Assert.False(choose.HandlingFunction_Choose("no25"))
 
         OnModal(Sub(f) f.Close())
@@ -94,6 +101,20 @@ Public Class ValvoNiaTests
         OnModal(Sub(f) reopened = DirectCast(f, ChooseDateType).ComboType.SelectedIndex)
         Assert.Equal("exit", DateFileSLFunction.SetParameter(inf))
         Assert.Equal(1, reopened)
+    End Sub
+
+    <Fact>
+    Public Sub PinyinReadsADictionaryThatOnlyAllowsReading()
+        Dim old = Environment.CurrentDirectory
+        Environment.CurrentDirectory = OutputFolder
+        ' Another reader that lets others only read stands for a read-only file.
+        Try
+            Using held As New FileStream(Path.Combine("Data", "PinyinDictionary.bin"), FileMode.Open, FileAccess.Read, FileShare.Read)
+                Assert.Equal("zhong", New PinyinChReplaceSLFunction(Nothing, Nothing).HandlingFunction_Replace("中"))
+            End Using
+        Finally
+            Environment.CurrentDirectory = old
+        End Try
     End Sub
 
     <Fact>
@@ -154,6 +175,21 @@ Public Class ValvoNiaTests
         OnModal(Sub(f) reopened = DirectCast(f, FormComplement).UpDownCount.Value)
         Assert.Equal("exit", CompleteNumReplaceSLFunction.SetParameter(fill))
         Assert.Equal(5D, reopened)
+    End Sub
+
+    <Fact>
+    Public Sub TextCompressFillsAnIndentWiderThanTheOriginal()
+        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, Path.GetRandomFileName)).FullName
+        Try
+            Dim file = Path.Combine(folder, "a.txt")
+            For Each merge In {True, False}
+                IO.File.WriteAllText(file, "ab" & vbCrLf & " c")
+                Call New TXTCompressSLFunction(New TXTCompressInf With {.CheckSpace = True, .HandleStartSpace = True, .SpaceCount = 4, .HandleSpaceLine = merge, .KillMySelf = True}, Nothing).HandlingFunction_Content({file})
+                Assert.Equal("ab" & vbCrLf & "    c", IO.File.ReadAllText(file))
+            Next
+        Finally
+            Directory.Delete(folder, True)
+        End Try
     End Sub
 
     <Fact>
@@ -229,15 +265,31 @@ Public Class ValvoNiaTests
     End Sub
 
     <Fact>
+    Public Sub FormScopeFileLengthReopensTheSizesItWasGiven()
+        Dim shown As String() = Nothing
+        OnModal(Sub(f)
+                    Dim form = DirectCast(f, FormScopeFileLength)
+                    shown = {form.UpDownFrom.Value & form.ComboFrom.Text, form.UpDownTo.Value & form.ComboTo.Text}
+                End Sub)
+        ' 1500 bytes is no whole number of Kb, and 1024 Gb has no larger unit.
+        Dim range = Choose9FileSLFunction.SetParameter(New Decimal() {1500, 1099511627776D})
+        Assert.Equal({"1500B", "1024Gb"}, shown)
+        Assert.Equal(New Decimal() {1500, 1099511627776D}, range)
+    End Sub
+
+    <Fact>
     Public Sub FormScopeDateHandsBackTheRangeOnClose()
+        Dim shown As String = Nothing
         OnModal(Sub(f)
                     Dim form = DirectCast(f, FormScopeDate)
                     form.ComboType.SelectedIndex = 1
                     form.DateFrom.Value = #1/1/2020#
-                    form.DateTo.Value = #12/31/2020#
+                    form.DateTo.Value = #12/31/2020 3:30:00 PM#
+                    shown = form.DateTo.Text
                 End Sub)
         Dim range = Choose10FileSLFunction.SetParameter(Nothing)
-        Assert.Equal({New DateTime(1), #1/1/2020#, #12/31/2020#}, range)
+        Assert.Equal("2020年12月31日 15时30分", shown)
+        Assert.Equal({New DateTime(1), #1/1/2020#, #12/31/2020 3:30:00 PM#}, range)
 
         Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, Path.GetRandomFileName)).FullName
         Try
@@ -252,6 +304,6 @@ Public Class ValvoNiaTests
         Dim reopened As Date
         OnModal(Sub(f) reopened = DirectCast(f, FormScopeDate).DateTo.Value)
         Choose10FoldSLFunction.SetParameter(range)
-        Assert.Equal(#12/31/2020#, reopened)
+        Assert.Equal(#12/31/2020 3:30:00 PM#, reopened)
     End Sub
 End Class
