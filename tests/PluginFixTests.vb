@@ -43,10 +43,13 @@ Public Class PluginFixTests
         Dim old = Environment.CurrentDirectory
         ' The start command runs the programs from their folder, where Data\ is copied.
         Environment.CurrentDirectory = Application.StartupPath
+        ' Another reader that lets others only read stands for a read-only file.
         Try
-            Dim ch = Worker(GetType(PinyinChReplaceSLFunction), Nothing)
-            Assert.Equal({"zhong", "wen"}, "中文".Select(Function(c) CStr(ch.DoWork(c.ToString))).ToArray)
-            Assert.Equal("hanzi.txt", Worker(GetType(PinyinSentenceReplaceSLFunction), Nothing).DoWork("漢字.txt"))
+            Using held As New FileStream(Path.Combine("Data", "PinyinDictionary.bin"), FileMode.Open, FileAccess.Read, FileShare.Read)
+                Dim ch = Worker(GetType(PinyinChReplaceSLFunction), Nothing)
+                Assert.Equal({"zhong", "wen"}, "中文".Select(Function(c) CStr(ch.DoWork(c.ToString))).ToArray)
+                Assert.Equal("hanzi.txt", Worker(GetType(PinyinSentenceReplaceSLFunction), Nothing).DoWork("漢字.txt"))
+            End Using
         Finally
             Environment.CurrentDirectory = old
         End Try

@@ -104,20 +104,6 @@ Public Class ValvoNiaTests
     End Sub
 
     <Fact>
-    Public Sub PinyinReadsADictionaryThatOnlyAllowsReading()
-        Dim old = Environment.CurrentDirectory
-        Environment.CurrentDirectory = OutputFolder
-        ' Another reader that lets others only read stands for a read-only file.
-        Try
-            Using held As New FileStream(Path.Combine("Data", "PinyinDictionary.bin"), FileMode.Open, FileAccess.Read, FileShare.Read)
-                Assert.Equal("zhong", New PinyinChReplaceSLFunction(Nothing, Nothing).HandlingFunction_Replace("中"))
-            End Using
-        Finally
-            Environment.CurrentDirectory = old
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub FormMathRefusesAFormulaThatDoesNotCompile()
         Dim texts As List(Of String) = Nothing
         Dim stayed As Boolean

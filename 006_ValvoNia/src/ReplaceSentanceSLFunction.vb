@@ -28,7 +28,7 @@ Public Class PinyinSentenceReplaceSLFunction
     Public Sub New(ByVal Parameter As Object, ByVal OptionParameter As Object)
         Dim bLast As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
         Using bFile As New IO.FileStream("Data\PinyinDictionary.bin", _
-            IO.FileMode.Open)
+            IO.FileMode.Open, IO.FileAccess.Read)
             dic = CType(bLast.Deserialize(bFile), _
                     Generic.Dictionary(Of Char, String))
         End Using
