@@ -44,6 +44,17 @@ Public Class MainWindowListTests
             MainProgramTests.Pump(Function() Rows(Main.ListFiles).SequenceEqual(Expected) AndAlso Rows(Main.ListFolder).SequenceEqual(Expected))
             Assert.Equal(Expected, Rows(Main.ListFolder))
             Assert.Equal(Expected, Rows(Main.ListFiles))
+            ' A folder holding a file, deleted from the menu, goes with its file.
+            File.WriteAllText(Path.Combine(Root, "c", "f.txt"), "f")
+            For Each Item As ListViewItem In Main.ListFiles.Items
+                Item.Selected = Item.Text = "c"
+            Next
+            OnModal(Sub(f) f.DialogResult = DialogResult.Yes)
+            Main.删除DToolStripMenuItem.PerformClick()
+            MainProgramTests.Pump(Function() Rows(Main.ListFiles).Length = 1 AndAlso Rows(Main.ListFolder).Length = 1)
+            Assert.False(Directory.Exists(Path.Combine(Root, "c")))
+            Assert.Equal(Expected.Take(1), Rows(Main.ListFolder))
+            Assert.Equal(Expected.Take(1), Rows(Main.ListFiles))
             ' A file renamed, as mv does, then deleted leaves no row.
             Main.RadioFile.Checked = True
             MainProgramTests.Pump(Function() Not Main.BackFile.IsBusy AndAlso Main.Watcher.EnableRaisingEvents)
@@ -52,6 +63,32 @@ Public Class MainWindowListTests
             File.Delete(Path.Combine(Root, "y.txt"))
             MainProgramTests.Pump(Function() Main.ListFiles.Items.Count = 0)
             Assert.Empty(Rows(Main.ListFiles))
+        Finally
+            Main.Close()
+            Directory.Delete(Root, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAFolderWhileTheLastOneLoadsShowsTheNewOne()
+        Dim Root = Path.Combine(Path.GetTempPath, "sl_nav_" & Guid.NewGuid.ToString("N"))
+        For Each Name In {"A", "B"}
+            Directory.CreateDirectory(Path.Combine(Root, Name, Name & "1"))
+            File.WriteAllText(Path.Combine(Root, Name, Name & ".txt"), Name)
+        Next
+        Dim Initial As FormInitial = Nothing
+        Dim Main = Open(Root, Initial)
+        Try
+            ' A is opened as a double click opens it, then B while A's loads still run.
+            For Each Name In {"A", "B"}
+                ReFreshList(Main, Path.Combine(Root, Name))
+                ReFreshFolders(Main, Path.Combine(Root, Name))
+            Next
+            Dim B = Path.Combine(Root, "B")
+            MainProgramTests.Pump(Function() Rows(Main.ListFolder).SequenceEqual({"B1=" & B & "/B1"}) AndAlso Rows(Main.ListFiles).SequenceEqual({"B.txt=" & B & "/B.txt"}))
+            Assert.Equal(B, Main.TextPath.Text)
+            Assert.Equal({"B1=" & B & "/B1"}, Rows(Main.ListFolder))
+            Assert.Equal({"B.txt=" & B & "/B.txt"}, Rows(Main.ListFiles))
         Finally
             Main.Close()
             Directory.Delete(Root, True)

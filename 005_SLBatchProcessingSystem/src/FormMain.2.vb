@@ -426,9 +426,9 @@ Partial Public Class FormMain
             Next
         Else
             For Each pstr2 In Me.GetItems
-                ' Directory.Delete without the recursive flag throws on a non-empty directory. Any
-                ' exception stops the loop, and items already deleted stay deleted.
-                Directory.Delete(pstr2)
+                ' A folder goes with everything in it. Any exception stops the loop, and items
+                ' already deleted stay deleted.
+                Directory.Delete(pstr2, True)
             Next
         End If
     End Sub

@@ -52,13 +52,17 @@ Module ModuleInitial
     Friend Sub ReFreshFolders(ByRef Owner As FormMain, ByRef Root As String)
 
         With Owner
-            ' Assigning this WithEvents field detaches Tick from any earlier retry timer, so only
-            ' the newest timer's Tick is handled.
+            ' An earlier retry timer is stopped, and assigning this WithEvents field detaches its
+            ' Tick, so only the newest timer's Tick is handled.
+            If TimerWaitRFFolder IsNot Nothing Then TimerWaitRFFolder.Dispose()
             TimerWaitRFFolder = Nothing
 
             ' A bare drive such as "C:" (2 characters) becomes "C:\" so it names the root. Root is
             ' ByRef, so the caller's string changes too.
             If Root.Count = 2 Then Root = Root & "\"
+            ' The root is kept in the text box even while a load runs, so the retries load it.
+            .TextPath.Text = Root
+            .TextPath.Tag = Root
             ' A load is still running, so poll every 500 ms until the worker is free.
             If .BackFolder.IsBusy = True Then
                 TimerWaitRFFolder = New Timer
@@ -70,8 +74,6 @@ Module ModuleInitial
                 Exit Sub
             End If
 
-            .TextPath.Text = Root
-            .TextPath.Tag = Root
             .PictureWait.Visible = True
             .Watcher.EnableRaisingEvents = False
             .ListFolder.Items.Clear()
@@ -85,7 +87,7 @@ Module ModuleInitial
     Private Sub TimerFolder_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerWaitRFFolder.Tick
         Dim sndr As Timer = sender
         With DirectCast(sndr.Tag, FormMain)
-            ' Each tick retries with the current TextPath text, not the Root first requested.
+            ' Each tick retries with the current TextPath text, the Root last requested.
             If .BackFolder.IsBusy = False Then
                 With .TextPath
                     ReFreshFolders(DirectCast(sndr.Tag, FormMain), .Text)
@@ -114,6 +116,7 @@ Module ModuleInitial
     Friend Sub ReFreshList(ByRef Owner As FormMain, ByRef Root As String)
 
         With Owner
+            If TimerWaitRFList IsNot Nothing Then TimerWaitRFList.Dispose()
             TimerWaitRFList = Nothing
 
             If Root.Count = 2 Then Root = Root & "\"
