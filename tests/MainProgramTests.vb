@@ -160,6 +160,61 @@ Public Class MainProgramTests
     End Sub
 
     <Fact>
+    Public Sub AModuleThatCannotTakeItsSettingsGivesTheWindowBack()
+        Dim Initial As FormInitial = Nothing
+        Dim Main = StartMain(Initial)
+        Try
+            Main.TabFunction.SelectedTab = Main.TabContent
+            Main.ComboContentFunctions.SelectedItem = "文字处理"
+            Dim Item = Main.ListContentFuntions.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "文本编码转换")
+            Item.Selected = True
+            ' Settings of a type the module cannot take.
+            Item.Tag = New ChooseData With {.Index = Item.Index, .Data = "UTF-8"}
+            Assert.Single(Messages(Sub() DoWork_Content(Main), 1))
+            Assert.True(Main.ListFiles.Enabled)
+            Assert.False(Main.PictureWait.Visible)
+        Finally
+            Main.PictureWait.Visible = False
+            Main.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AModuleWithoutATargetLeavesTheContentControlsOff()
+        Dim Initial As FormInitial = Nothing
+        Dim Main = StartMain(Initial)
+        Try
+            ' Opening the window refreshed the content tab with no module row selected.
+            Assert.False(ContentCheck)
+            ContentFunctions.Add("无目标", New List(Of FunctionEXData) From {New FunctionEXData(GetType(ValvoNia.TXTConvertSLFunction)) With {.HandleTarget = -1}})
+            Main.TabFunction.SelectedTab = Main.TabContent
+            Main.ComboContentFunctions.Items.Add("无目标")
+            Main.ComboContentFunctions.SelectedItem = "无目标"
+            Main.ListContentFuntions.Items(0).Selected = True
+            Assert.False(Main.LinkContentRun.Enabled)
+            Assert.False(Main.ComboContentRange.Enabled)
+        Finally
+            ContentFunctions.Remove("无目标")
+            Main.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClassifyByARangeCancelledGoesBackToTheFilterLayout()
+        Dim Initial As FormInitial = Nothing
+        Dim Main = StartMain(Initial)
+        Try
+            OnModal(Sub(f) f.Close())
+            Main.ComboClassifyType2.SelectedItem = "字符（范围）"
+            Assert.Equal(0, Main.ComboClassifyType2.SelectedIndex)
+            Assert.Equal("全部", Items(Main.ComboListClassify.Lines(0).Combos(0))(0))
+            Assert.Equal(1, Main.ComboListClassify.Lines(2).ComboCount)
+        Finally
+            Main.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExtractRangeAsksForOneFloor()
         Dim Initial As FormInitial = Nothing
         Dim Main = StartMain(Initial)

@@ -42,7 +42,7 @@ Module ModuleContent
         With Owner
             ' An empty selection disables the range, filter and run controls and clears the
             ' description.
-            If .ListContentFuntions.SelectedItems.Count = 0 Then SetContentState(Owner, False) : Exit Sub
+            If .ListContentFuntions.SelectedItems.Count = 0 Then SetContentState(Owner, False) : ContentCheck = False : Exit Sub
             SetContentState(Owner, True)
             .ComboContentRange.Items.Clear()
             ' The rows of ListContentFuntions must be in the same order as the list stored under
@@ -50,7 +50,7 @@ Module ModuleContent
             Dim FM = ContentFunctions(.ComboContentFunctions.Text)(.ListContentFuntions.SelectedItems(0).Index)
             Select Case FM.HandleTarget
                 Case -1
-                    SetContentState(Owner, False)
+                    SetContentState(Owner, False) : ContentCheck = False : Exit Sub
                 Case 0
                     Select Case FM.HandleOption
                         Case 0
@@ -312,6 +312,7 @@ Module ModuleContent
                 CWorker = New FunctionExWorker(Cfm, CType(.ListContentFuntions.SelectedItems(0).Tag, ChooseData).Data, Nothing, Owner, AddressOf ReportProgress)
             Catch ex As Exception
                 MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbNewLine & ex.Message & vbNewLine & "执行的工作即将中断！")
+                CompleteContentAction(Owner)
                 Exit Sub
             End Try
             Dim CallBack As New ContentRTAction(AddressOf CompleteContentAction)
