@@ -496,6 +496,7 @@ Partial Public Class FormMain
                             Case 6
                                 FormatCode = New FormStrLength(CType(sender.Lin.Combos(sender.Ind), ComboBox))
                                 FormatCode.ShowDialog(Me)
+                                FormatCode.Dispose()
                         End Select
                     Case Else
                         If tmpCombo.SelectedIndex > -1 Then

@@ -44,9 +44,11 @@ Partial Public Class FormMain
             Case 1, 2, 3
                 Dim NewForm As New FormFloorPos(ComboExtractRange)
                 NewForm.ShowDialog(Me)
+                NewForm.Dispose()
             Case 4
                 Dim NewForm As New FormFloorFromTo(ComboExtractRange)
                 NewForm.ShowDialog(Me)
+                NewForm.Dispose()
             Case Else
         End Select
     End Sub
@@ -231,7 +233,10 @@ Partial Public Class FormMain
                                     If GetLastIndex(ComboClassifyType2) > -1 Then
                                         ComboClassifyType2.SelectedIndex = GetLastIndex(ComboClassifyType2)
                                     Else
+                                        ' The event this raises builds the layout of index 0.
+                                        Changing = False
                                         ComboClassifyType2.SelectedIndex = 0
+                                        Exit Sub
                                     End If
                                 End If
                             Else
@@ -442,7 +447,7 @@ Partial Public Class FormMain
         For Each Func In ContentFunctions(ComboContentFunctions.Text)
             Dim Item As ListViewItem
             Item = ListContentFuntions.Items.Add(Func.FunctionName)
-            If IO.File.Exists(Func.ImagePath) Then ImageContent.Images.Add(Image.FromFile(Func.ImagePath))
+            If IO.File.Exists(Func.ImagePath) Then ImageContent.Images.Add(Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(Func.ImagePath))))
             Item.ImageIndex = ImageContent.Images.Count - 1
         Next
         ' The handler is called directly after refilling. The content view then reflects the new

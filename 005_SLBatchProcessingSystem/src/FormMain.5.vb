@@ -44,6 +44,7 @@ Partial Public Class FormMain
                             Case 0 '选择楼层
                                 Dim SelectFloor As New FormFloorPos(ComboContentRange)
                                 SelectFloor.ShowDialog(Me)
+                                SelectFloor.Dispose()
                                 If RadioFile.Checked Then
                                     ' The dialog was given ComboContentRange, and its result is
                                     ' read back from that combo's Tag after it closes. A value of
@@ -55,6 +56,7 @@ Partial Public Class FormMain
                             Case 1 '当前目录
                                 Dim SelectFloor As New FormFloorPos(ComboContentRange)
                                 SelectFloor.ShowDialog(Me)
+                                SelectFloor.Dispose()
                                 If Not RadioFile.Checked Then
                                     If CDec(CType(ComboContentRange.Tag, ChooseData).Data) = 1 Then
                                         ComboContentChoose.Enabled = False
@@ -64,9 +66,11 @@ Partial Public Class FormMain
                             Case 3 '仅该目录
                                 Dim SelectFloor As New FormFloorPos(ComboContentRange)
                                 SelectFloor.ShowDialog(Me)
+                                SelectFloor.Dispose()
                             Case 4
                                 Dim SelectFromTo As New FormFloorFromTo(ComboContentRange)
                                 SelectFromTo.ShowDialog(Me)
+                                SelectFromTo.Dispose()
                         End Select
                 End Select
             Case FunctionHandleTarget.Folder
@@ -83,6 +87,7 @@ Partial Public Class FormMain
                             Case 0
                                 Dim SelectFloor As New FormFloorPos(ComboContentRange)
                                 SelectFloor.ShowDialog(Me)
+                                SelectFloor.Dispose()
                                 If RadioFile.Checked Then
                                     If CDec(CType(ComboContentRange.Tag, ChooseData).Data) = 1 Then
                                         ComboContentChoose.Enabled = False
@@ -91,6 +96,7 @@ Partial Public Class FormMain
                             Case 2
                                 Dim SelectFromTo As New FormFloorFromTo(ComboContentRange)
                                 SelectFromTo.ShowDialog(Me)
+                                SelectFromTo.Dispose()
                         End Select
                 End Select
             Case FunctionHandleTarget.Both
@@ -107,6 +113,7 @@ Partial Public Class FormMain
                             Case 0
                                 Dim SelectFromTo As New FormFloorPos(ComboContentRange)
                                 SelectFromTo.ShowDialog(Me)
+                                SelectFromTo.Dispose()
                                 If Not RadioFile.Checked Then
                                     If CDec(CType(ComboContentRange.Tag, ChooseData).Data) = 1 Then
                                         ComboContentChoose.Enabled = False
