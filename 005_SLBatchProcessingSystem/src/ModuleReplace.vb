@@ -587,8 +587,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                                 Try
                                     RtNames(i) &= DirectCast(CType(NewS.Data, FunctionWorker).DoWork(FileNames(i)(j).ToString), String)
                                 Catch ex As Exception
-                                    ' A failure here ends the batch without a message; the
-                                    ' callback still runs.
+                                    MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！")
                                     GoTo Complete
                                 End Try
                         End Select
