@@ -160,10 +160,12 @@ Public Class MainProgramTests
     End Sub
 
     <Fact>
-    Public Sub AModuleThatCannotTakeItsSettingsGivesTheWindowBack()
+    Public Sub ContentModulesThatCannotRunLeaveTheWindowUsable()
         Dim Initial As FormInitial = Nothing
         Dim Main = StartMain(Initial)
         Try
+            ' Opening the window refreshed the content tab with no module row selected.
+            Assert.False(ContentCheck)
             Main.TabFunction.SelectedTab = Main.TabContent
             Main.ComboContentFunctions.SelectedItem = "文字处理"
             Dim Item = Main.ListContentFuntions.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "文本编码转换")
@@ -173,21 +175,8 @@ Public Class MainProgramTests
             Assert.Single(Messages(Sub() DoWork_Content(Main), 1))
             Assert.True(Main.ListFiles.Enabled)
             Assert.False(Main.PictureWait.Visible)
-        Finally
-            Main.PictureWait.Visible = False
-            Main.Close()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub AModuleWithoutATargetLeavesTheContentControlsOff()
-        Dim Initial As FormInitial = Nothing
-        Dim Main = StartMain(Initial)
-        Try
-            ' Opening the window refreshed the content tab with no module row selected.
-            Assert.False(ContentCheck)
+            ' A module with no target.
             ContentFunctions.Add("无目标", New List(Of FunctionEXData) From {New FunctionEXData(GetType(ValvoNia.TXTConvertSLFunction)) With {.HandleTarget = -1}})
-            Main.TabFunction.SelectedTab = Main.TabContent
             Main.ComboContentFunctions.Items.Add("无目标")
             Main.ComboContentFunctions.SelectedItem = "无目标"
             Main.ListContentFuntions.Items(0).Selected = True
@@ -195,6 +184,7 @@ Public Class MainProgramTests
             Assert.False(Main.ComboContentRange.Enabled)
         Finally
             ContentFunctions.Remove("无目标")
+            Main.PictureWait.Visible = False
             Main.Close()
         End Try
     End Sub
