@@ -55,6 +55,18 @@ Public Class MainWindowListTests
             Assert.False(Directory.Exists(Path.Combine(Root, "c")))
             Assert.Equal(Expected.Take(1), Rows(Main.ListFolder))
             Assert.Equal(Expected.Take(1), Rows(Main.ListFiles))
+            ' A folder holding a file, copied and cut from the menu and pasted elsewhere, comes with its file.
+            File.WriteAllText(Path.Combine(Root, "a3", "f.txt"), "f")
+            Main.ListFiles.Items(0).Selected = True
+            For Each Pair In {({Main.复制CToolStripMenuItem, "_copy"}), ({Main.剪切TToolStripMenuItem, "_cut"})}
+                CType(Pair(0), ToolStripMenuItem).PerformClick()
+                Main.TextPath.Text = Directory.CreateDirectory(Root & Pair(1)).FullName
+                Main.粘贴PToolStripMenuItem.PerformClick()
+                Assert.Equal("f", File.ReadAllText(Path.Combine(Root & Pair(1), "a3", "f.txt")))
+                Directory.Delete(Root & Pair(1), True)
+            Next
+            Assert.False(Directory.Exists(Path.Combine(Root, "a3")))
+            Main.TextPath.Text = Root
             ' A file renamed, as mv does, then deleted leaves no row.
             Main.RadioFile.Checked = True
             MainProgramTests.Pump(Function() Not Main.BackFile.IsBusy AndAlso Main.Watcher.EnableRaisingEvents)

@@ -302,16 +302,16 @@ Partial Public Class FormMain
 
         ' Only the first byte is tested, and any value other than 5 or 2 pastes nothing.
         If EffectByte(0) = 5 Then
-            ' File.Copy does not overwrite, so an existing name in Root throws and stops the loop
-            ' after the earlier files are already copied.
+            ' A folder is copied with all it holds. Neither copy overwrites, so an existing name in
+            ' Root throws and stops the loop after the earlier files are already copied.
             For Each FName As String In FileNames
-                File.Copy(FName, Root + GetM(FName, "\"))
+                If Directory.Exists(FName) Then CopyDirectory(FName, Root + GetM(FName, "\")) Else File.Copy(FName, Root + GetM(FName, "\"))
             Next
         ElseIf EffectByte(0) = 2 Then
             ' The same holds for moves: files before a failing one have already left their source
             ' folder.
             For Each FName As String In FileNames
-                File.Move(FName, Root + GetM(FName, "\"))
+                If Directory.Exists(FName) Then Directory.Move(FName, Root + GetM(FName, "\")) Else File.Move(FName, Root + GetM(FName, "\"))
             Next
         End If
     End Sub
