@@ -100,6 +100,34 @@ Public Class ExtractClassifyTests
     End Sub
 
     <Fact>
+    Public Sub SmartClassifyTakesASingleTickedFolder()
+        Dim Root = Path.Combine(Path.GetTempPath, "sl_one_" & Guid.NewGuid.ToString("N"))
+        Dim Initial As FormInitial = Nothing
+        Dim Main = Open(Initial, Root, "A/a.txt", "B/b.txt", "C/c.txt")
+        Try
+            Main.RadioFolder.Checked = True
+            MainProgramTests.Pump(Function() Not Main.BackFile.IsBusy AndAlso Main.ListFiles.Items.Count = 3)
+            ' Three folders selected, as 分类 asks, of which only A is ticked.
+            For Each Item As ListViewItem In Main.ListFiles.Items
+                Item.Selected = True
+                Item.Checked = Item.Text = "A"
+            Next
+            For Each Mode In {1, 2, 3}
+                Main.ComboClassifyType2.SelectedIndex = Mode
+                Main.ComboListClassify.Lines(1).Combos(0).Text = "组"
+                Dim Leaves = 0
+                OnModal(Sub(f) Leaves = CType(f, FormClassifyInf).TreeInf.Nodes(0).Nodes.Cast(Of TreeNode).Sum(Function(n) n.Nodes.Count))
+                RunLink(Main, Main.LinkClassify)
+                Assert.Equal(1, Leaves)
+            Next
+        Finally
+            ' A run that never gave the window back leaves the wait picture up, and Close would ask.
+            Main.PictureWait.Visible = False : Main.Close()
+            Directory.Delete(Root, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClassifyPreviewOpensEveryTime()
         Dim Root = Path.Combine(Path.GetTempPath, "sl_preview_" & Guid.NewGuid.ToString("N"))
         Dim Initial As FormInitial = Nothing

@@ -218,6 +218,9 @@ Module ModuleClassify
                             Dim ClassifyWork As New ClassifyWorkType1(AddressOf Classify_Single_Else)
                             ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), ExtractData, ReNameData, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
                     End Select
+                Case Else
+                    ' 按字符分类 has no worker, so the form is given back at once.
+                    CompleteClassifyAction(Owner)
             End Select
         End With
     End Sub
@@ -391,9 +394,10 @@ Module ModuleClassify
         ' Level is the mean gap cut down to whole seconds. A gap starts a new folder when gap \
         ' Level is greater than SensiLevel. Example: gaps 10, 10 and 100 give Level 40, and 100 \
         ' 40 = 2. With SensiLevel 1 the last gap splits; with SensiLevel 2 it does not. A mean
-        ' below one second makes Level 0, so nothing splits and every item stays in one folder.
+        ' below one second, or a lone item with no gap at all, makes Level 0, so nothing splits and
+        ' every item stays in one folder.
         ' LevelList holds key indices, as the folder pass below counts keys: I splits keys I and I + 1.
-        Dim Level As Integer = Int(IntervalTime.Average)
+        Dim Level As Integer = Int(IntervalTime.DefaultIfEmpty.Average)
         Dim LevelList As New List(Of Integer)
         If Level > 0 Then
             For I As Integer = 0 To Dir.Count - 2
@@ -511,7 +515,7 @@ Finish:
             LastTime = Dirr.Key
         Next
 
-        Dim Level As Decimal = Int(IntervalLength.Average)
+        Dim Level As Decimal = Int(IntervalLength.DefaultIfEmpty.Average)
         Dim LevelList As New List(Of Integer)
         If Level > 0 Then
             For I As Integer = 0 To Dir.Count - 2
@@ -599,7 +603,7 @@ Finish:
             LastTime = Dirr.Key
         Next
 
-        Dim Level As Integer = Int(IntervalNum.Average)
+        Dim Level As Integer = Int(IntervalNum.DefaultIfEmpty.Average)
         Dim LevelList As New List(Of Integer)
         If Level > 0 Then
             For I As Integer = 0 To Dir.Count - 2
