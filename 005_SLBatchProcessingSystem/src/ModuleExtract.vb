@@ -196,7 +196,7 @@ Module ModuleExtract
     Private Function GetFolders(ByVal Root As String, ByVal FoldNames() As String, ByVal Deep As Decimal) As List(Of String)
         Dim RetureValue As New List(Of String)
         If Deep = 0 Then
-            For Each FoldName As String In System.IO.Directory.GetDirectories(Root)
+            For Each FoldName As String In FoldNames
                 RetureValue.Add(FoldName)
             Next
         Else
