@@ -98,6 +98,18 @@ Public Class JobSlipTests
     End Sub
 
     <Fact>
+    Public Sub APreviewWhoseFunctionFailsKeepsTheNames()
+        Open("a.mp3")
+        OnModal(Sub(f) DirectCast(f, FormMP3Tag).ButtonOK.PerformClick())
+        CType(Main.ComboListCommon.Lines(1).Combos(0), ComboBox).SelectedItem = "MP3信息"
+        ' An empty a.mp3 has no tag to read.
+        Dim Texts = Messages(Sub() Click(Main.LinkChangeCommon), 1)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled AndAlso Texts.Count = 1)
+        Assert.Contains("执行应用模块", Texts.Single)
+        Assert.Equal({"a.mp3"}, Ticked)
+    End Sub
+
+    <Fact>
     Public Sub TextCompressSettingsComeBackUnchanged()
         OnModal(Sub(f)
                     Dim Form = DirectCast(f, FormTXTCompressInf)

@@ -185,7 +185,7 @@ Module ModuleCommon
     ''' </summary>
     Friend Sub TmpChangeCommon(ByRef Owner As FormMain)
         With Owner
-            ' Every control stays disabled until FinishChange calls SetFormState.
+            ' Every control stays disabled until FinishChange, or a Catch below, calls SetFormState.
             For Each TmpControl As Control In .Controls
                 TmpControl.Enabled = False
             Next
@@ -219,6 +219,7 @@ Module ModuleCommon
                             End With
                         Catch ex As Exception
                             MsgBox("执行应用模块：" + ex.Source + "时发生致命错误：" + vbCrLf + ex.Message + vbCrLf + "执行的工作即将中断！")
+                            Call SetFormState(Owner, True)
                             Exit Sub
                         End Try
                     End If
@@ -240,6 +241,7 @@ Module ModuleCommon
                             End With
                         Catch ex As Exception
                             MsgBox("执行应用模块：" + ex.Source + "时发生致命错误：" + vbCrLf + ex.Message + vbCrLf + "执行的工作即将中断！")
+                            Call SetFormState(Owner, True)
                             Exit Sub
                         End Try
                     End If
@@ -276,8 +278,9 @@ Module ModuleCommon
                     Catch ex As Exception
                         MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！")
                         Interrupted = True
-                        ' After a worker fails, the files not yet processed keep Nothing or a
-                        ' partly built name. The array is still posted back.
+                        ' After a worker fails, this file's partly built name is dropped, so it and
+                        ' the files not yet processed keep Nothing. The array is still posted back.
+                        RtNames(I) = Nothing
                         Exit For
                     End Try
                 End If
@@ -289,7 +292,8 @@ Module ModuleCommon
 
     ''' <summary>
     ''' RtNames is matched to list items by position, walking CheckedItems or SelectedItems just as
-    ''' DoTickCommon does. Its length must equal that item count.
+    ''' DoTickCommon does. Its length must equal that item count. An item whose entry is Nothing
+    ''' keeps its name.
     ''' </summary>
     Private Sub FinishChange(ByRef Owner As FormMain, ByRef RtNames() As String)
         With Owner.ListFiles
@@ -298,14 +302,14 @@ Module ModuleCommon
 
             If Owner.Check.Checked Then
                 For Each ParentItem In .CheckedItems
-                    ParentItem.Text = RtNames(Index)
+                    If RtNames(Index) IsNot Nothing Then ParentItem.Text = RtNames(Index)
                     Index += 1
                 Next
 
             Else
                 Dim SeletecdItem As ListViewItem
                 For Each SeletecdItem In .SelectedItems
-                    SeletecdItem.Text = RtNames(Index)
+                    If RtNames(Index) IsNot Nothing Then SeletecdItem.Text = RtNames(Index)
                     Index += 1
                 Next
             End If
