@@ -110,6 +110,33 @@ Public Class JobSlipTests
     End Sub
 
     <Fact>
+    Public Sub SavingNamesRefusesCaseTwinsAndGivesTheWindowBackWhenNothingOrAFailedMove()
+        Open("a.txt", "A.txt", "b.txt")
+        Dim Save = Sub() GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.ButtonSaveChange, {EventArgs.Empty})
+        ' 该文件名 keeps each name, and a.txt and A.txt are one name on Windows.
+        Click(Main.LinkChangeCommon)
+        MainProgramTests.Pump(Function() Main.ButtonSaveChange.Enabled)
+        Assert.Contains("重复", Messages(Save, 1).Single)
+        ' Nothing ticked: the rename, once confirmed, has nothing to move.
+        For Each Item As ListViewItem In Main.ListFiles.Items
+            Item.Checked = False
+        Next
+        Messages(Save, 1)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled)
+        Assert.True(Main.ListFiles.Enabled)
+        ' a.txt alone onto b.txt, which is there: the move fails and a.txt comes back.
+        Main.ListFiles.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "a.txt").Checked = True
+        Dim Name = CType(Main.ComboListCommon.Lines(1).Combos(0), ComboBox)
+        Name.SelectedIndex = -1 : Name.Text = "b.txt"
+        Click(Main.LinkChangeCommon)
+        MainProgramTests.Pump(Function() Main.ButtonSaveChange.Enabled)
+        Dim Texts = Messages(Save, 2)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled AndAlso Texts.Count = 2)
+        Assert.True(Main.ListFiles.Enabled)
+        Assert.Equal({"A.txt", "a.txt", "b.txt"}, Directory.GetFiles(Root).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n, StringComparer.Ordinal))
+    End Sub
+
+    <Fact>
     Public Sub TextCompressSettingsComeBackUnchanged()
         OnModal(Sub(f)
                     Dim Form = DirectCast(f, FormTXTCompressInf)

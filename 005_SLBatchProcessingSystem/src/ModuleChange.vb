@@ -47,13 +47,14 @@ Module ModuleChange
     End Function
 
     ''' <summary>
-    ''' Any two equal new names cancel the whole rename before any file is touched.
+    ''' Any two new names equal but for letter case, as Windows compares them, cancel the whole
+    ''' rename before any file is touched.
     ''' </summary>
     Friend Sub RegularChange(ByRef Owner As FormMain)
         Dim NewNames As String() = GetNewNames(Owner)
         For IndexI As Integer = 0 To NewNames.Count - 2
             For IndexJ As Integer = IndexI + 1 To NewNames.Count - 1
-                If NewNames(IndexI) = NewNames(IndexJ) Then
+                If String.Equals(NewNames(IndexI), NewNames(IndexJ), StringComparison.OrdinalIgnoreCase) Then
                     MsgBox("修改的文件名有重复，请修改后再开始改名！", , "文件名重复")
                     Exit Sub
                 End If
@@ -61,6 +62,7 @@ Module ModuleChange
         Next
 
         If MsgBox("即将开始改名，确认开始吗？", MsgBoxStyle.YesNo, "开始改名") = MsgBoxResult.No Then Return
+        If NewNames.Count = 0 Then Return
 
         SetFormState(Owner, False)
         Owner.ListFolder.ListViewItemSorter = Nothing
@@ -99,35 +101,46 @@ Module ModuleChange
         ' Built before i is reused as the loop counter below.
         Dim MoveName2 As String = MoveName + i.ToString + "\"
         Dim ChangeName As String = GetP(OldNames(0), "\") + "\"
+        Dim SourceNames As String() = OldNames.Clone
 
-        If IsFile Then
-            '文件
-            '改名成临时名称
-            For i = 0 To OldNames.Count - 1
-                IO.File.Move(OldNames(i), (MoveName2 + i.ToString))
-                OldNames(i) = MoveName2 + i.ToString
-            Next
+        Try
+            If IsFile Then
+                '文件
+                '改名成临时名称
+                For i = 0 To OldNames.Count - 1
+                    IO.File.Move(OldNames(i), (MoveName2 + i.ToString))
+                    OldNames(i) = MoveName2 + i.ToString
+                Next
 
-            '改为实际名称
-            For i = 0 To OldNames.Count - 1
-                IO.File.Move(OldNames(i), (ChangeName + NewNames(i)))
-            Next
-        Else
-            '目录
-            '改名成临时名称
-            For i = 0 To OldNames.Count - 1
-                IO.Directory.Move(OldNames(i), (MoveName2 + i.ToString))
-                OldNames(i) = MoveName2 + i.ToString
-            Next
+                '改为实际名称
+                For i = 0 To OldNames.Count - 1
+                    IO.File.Move(OldNames(i), (ChangeName + NewNames(i)))
+                Next
+            Else
+                '目录
+                '改名成临时名称
+                For i = 0 To OldNames.Count - 1
+                    IO.Directory.Move(OldNames(i), (MoveName2 + i.ToString))
+                    OldNames(i) = MoveName2 + i.ToString
+                Next
 
-            '改为实际名称
-            For i = 0 To OldNames.Count - 1
-                IO.Directory.Move(OldNames(i), (ChangeName + NewNames(i)))
+                '改为实际名称
+                For i = 0 To OldNames.Count - 1
+                    IO.Directory.Move(OldNames(i), (ChangeName + NewNames(i)))
+                Next
+            End If
+            ' The trailing "\" is stripped, and a non-recursive Delete throws if anything is left
+            ' inside.
+            IO.Directory.Delete(Left(MoveName2, MoveName2.Count - 1))
+        Catch ex As Exception
+            ' Whatever is still in the temp folder goes back under its old name, and the folder goes.
+            For i = 0 To SourceNames.Count - 1
+                If IO.File.Exists(MoveName2 + i.ToString) Then IO.File.Move(MoveName2 + i.ToString, SourceNames(i))
+                If IO.Directory.Exists(MoveName2 + i.ToString) Then IO.Directory.Move(MoveName2 + i.ToString, SourceNames(i))
             Next
-        End If
-        ' The trailing "\" is stripped, and a non-recursive Delete throws if anything is left
-        ' inside.
-        IO.Directory.Delete(Left(MoveName2, MoveName2.Count - 1))
+            IO.Directory.Delete(Left(MoveName2, MoveName2.Count - 1))
+            MsgBox("改名时遇到错误：" & vbNewLine & ex.Message & vbNewLine & "尚未改名的项目已恢复原名！", MsgBoxStyle.OkOnly, "错误")
+        End Try
 
         ' Controls may only be touched on the UI thread, so the callback is marshalled there.
         Owner.BeginInvoke(CompleteCallBack, {Owner})
