@@ -95,6 +95,23 @@ Public Class JobSlipTests
         Dim Texts = Messages(Sub() Click(Main.LinkReplaceReplace), 1)
         Assert.Matches("\Wy\W", Texts.Single)
         Assert.True(Main.ListFiles.Enabled)
+        ' In 文件名, 字符（范围） up to x \ (x - 3) fails on the three letters of "a12" on the worker
+        ' thread: its message comes and the name stays.
+        CType(Main.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedItem = "文件名" & Chr(1)
+        OnModal(Sub(f)
+                    Dim Form = DirectCast(f, FormScopeStr)
+                    OnModal(Sub(math)
+                                DirectCast(math, FormMath).TextFormula.Text = "x \ (x - 3)"
+                                DirectCast(math, FormMath).ButtonOK.PerformClick()
+                            End Sub)
+                    Form.ComboTo.SelectedIndex = 2
+                    Form.ButtonOK.PerformClick()
+                End Sub)
+        CType(Main.ComboListReplace.Lines(1).Combos(0), ComboBox).SelectedItem = "字符（范围）" & Chr(1)
+        Texts = Messages(Sub() Click(Main.LinkReplaceReplace), 1)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled AndAlso Texts.Count = 1)
+        Assert.Contains("执行应用模块", Texts.Single)
+        Assert.Equal({"a12.txt"}, Ticked)
     End Sub
 
     <Fact>

@@ -1120,11 +1120,17 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                         Case -1
                             RtNames(i) &= DirectCast(NewF.Data, String)
                         Case Else
-                            RtNames(i) &= DirectCast(CType(NewF.Data, FunctionWorker).DoWork(NowName), String)
+                            Try
+                                RtNames(i) &= DirectCast(CType(NewF.Data, FunctionWorker).DoWork(NowName), String)
+                            Catch ex As Exception
+                                ' The batch ends here; this name's part built so far is dropped.
+                                MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : RtNames(i) = Nothing : GoTo Complete
+                            End Try
                     End Select
                 Next : RtNames(i) = Mid(FileNames(i), 1, StartEndPos(0) - 1) & RtNames(i) & Mid(FileNames(i), StartEndPos(1) + 1, FileNames(i).Count - StartEndPos(1))
             End If
-        Next : Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
+        Next
+Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
     End Sub
 
     ''' <summary>
@@ -1146,9 +1152,10 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                     Dim LVI As ListViewItem
                     For Each LVI In .CheckedItems
                         StartEndPos = CType(ReplaceRangeWorker.DoWork(LVI.Text), Integer())
-                        ' Items whose range is empty or runs past the text keep their text. count
-                        ' still advances, so later results stay paired with their items.
-                        If StartEndPos(1) - StartEndPos(0) + 1 >= 1 AndAlso LVI.Text.Count >= StartEndPos(1) Then
+                        ' Items whose range is empty or runs past the text, or whose result is
+                        ' Nothing (skipped or not reached), keep their text. count still advances,
+                        ' so later results stay paired with their items.
+                        If StartEndPos(1) - StartEndPos(0) + 1 >= 1 AndAlso LVI.Text.Count >= StartEndPos(1) AndAlso RtNames(count) IsNot Nothing Then
                             LVI.Text = Mid(LVI.Text, 1, StartEndPos(0) - 1) & RtNames(count) & Mid(LVI.Text, StartEndPos(1) + 1, LVI.Text.Count - StartEndPos(1))
                         End If : count += 1
                     Next
@@ -1156,7 +1163,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                     Dim LVI As ListViewItem
                     For Each LVI In .CheckedItems
                         StartEndPos = CType(ReplaceRangeWorker.DoWork(LVI.Text), Integer())
-                        If StartEndPos(1) - StartEndPos(0) + 1 >= 1 AndAlso LVI.Text.Count >= StartEndPos(1) Then
+                        If StartEndPos(1) - StartEndPos(0) + 1 >= 1 AndAlso LVI.Text.Count >= StartEndPos(1) AndAlso RtNames(count) IsNot Nothing Then
                             LVI.Text = Mid(LVI.Text, 1, StartEndPos(0) - 1) & RtNames(count) & Mid(LVI.Text, StartEndPos(1) + 1, LVI.Text.Count - StartEndPos(1))
                         End If : count += 1
                     Next
@@ -1166,7 +1173,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                     Dim LVI As ListViewItem
                     For Each LVI In .SelectedItems
                         StartEndPos = CType(ReplaceRangeWorker.DoWork(LVI.Text), Integer())
-                        If StartEndPos(1) - StartEndPos(0) + 1 >= 1 AndAlso LVI.Text.Count >= StartEndPos(1) Then
+                        If StartEndPos(1) - StartEndPos(0) + 1 >= 1 AndAlso LVI.Text.Count >= StartEndPos(1) AndAlso RtNames(count) IsNot Nothing Then
                             LVI.Text = Mid(LVI.Text, 1, StartEndPos(0) - 1) & RtNames(count) & Mid(LVI.Text, StartEndPos(1) + 1, LVI.Text.Count - StartEndPos(1))
                         End If : count += 1
                     Next
@@ -1174,7 +1181,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                     Dim LVI As ListViewItem
                     For Each LVI In .SelectedItems
                         StartEndPos = CType(ReplaceRangeWorker.DoWork(LVI.Text), Integer())
-                        If StartEndPos(1) - StartEndPos(0) + 1 >= 1 AndAlso LVI.Text.Count >= StartEndPos(1) Then
+                        If StartEndPos(1) - StartEndPos(0) + 1 >= 1 AndAlso LVI.Text.Count >= StartEndPos(1) AndAlso RtNames(count) IsNot Nothing Then
                             LVI.Text = Mid(LVI.Text, 1, StartEndPos(0) - 1) & RtNames(count) & Mid(LVI.Text, StartEndPos(1) + 1, LVI.Text.Count - StartEndPos(1))
                         End If : count += 1
                     Next
