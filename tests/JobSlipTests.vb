@@ -95,6 +95,62 @@ Public Class JobSlipTests
         Dim Texts = Messages(Sub() Click(Main.LinkReplaceReplace), 1)
         Assert.Matches("\Wy\W", Texts.Single)
         Assert.True(Main.ListFiles.Enabled)
+        ' In 文件名, 字符（范围） up to x \ (x - 3) fails on the three letters of "a12" on the worker
+        ' thread: its message comes and the name stays.
+        CType(Main.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedItem = "文件名" & Chr(1)
+        OnModal(Sub(f)
+                    Dim Form = DirectCast(f, FormScopeStr)
+                    OnModal(Sub(math)
+                                DirectCast(math, FormMath).TextFormula.Text = "x \ (x - 3)"
+                                DirectCast(math, FormMath).ButtonOK.PerformClick()
+                            End Sub)
+                    Form.ComboTo.SelectedIndex = 2
+                    Form.ButtonOK.PerformClick()
+                End Sub)
+        CType(Main.ComboListReplace.Lines(1).Combos(0), ComboBox).SelectedItem = "字符（范围）" & Chr(1)
+        Texts = Messages(Sub() Click(Main.LinkReplaceReplace), 1)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled AndAlso Texts.Count = 1)
+        Assert.Contains("执行应用模块", Texts.Single)
+        Assert.Equal({"a12.txt"}, Ticked)
+    End Sub
+
+    <Fact>
+    Public Sub APreviewWhoseFunctionFailsKeepsTheNames()
+        Open("a.mp3")
+        OnModal(Sub(f) DirectCast(f, FormMP3Tag).ButtonOK.PerformClick())
+        CType(Main.ComboListCommon.Lines(1).Combos(0), ComboBox).SelectedItem = "MP3信息"
+        ' An empty a.mp3 has no tag to read.
+        Dim Texts = Messages(Sub() Click(Main.LinkChangeCommon), 1)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled AndAlso Texts.Count = 1)
+        Assert.Contains("执行应用模块", Texts.Single)
+        Assert.Equal({"a.mp3"}, Ticked)
+    End Sub
+
+    <Fact>
+    Public Sub SavingNamesRefusesCaseTwinsAndGivesTheWindowBackWhenNothingOrAFailedMove()
+        Open("a.txt", "A.txt", "b.txt")
+        Dim Save = Sub() GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.ButtonSaveChange, {EventArgs.Empty})
+        ' 该文件名 keeps each name, and a.txt and A.txt are one name on Windows.
+        Click(Main.LinkChangeCommon)
+        MainProgramTests.Pump(Function() Main.ButtonSaveChange.Enabled)
+        Assert.Contains("重复", Messages(Save, 1).Single)
+        ' Nothing ticked: the rename, once confirmed, has nothing to move.
+        For Each Item As ListViewItem In Main.ListFiles.Items
+            Item.Checked = False
+        Next
+        Messages(Save, 1)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled)
+        Assert.True(Main.ListFiles.Enabled)
+        ' a.txt alone onto b.txt, which is there: the move fails and a.txt comes back.
+        Main.ListFiles.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "a.txt").Checked = True
+        Dim Name = CType(Main.ComboListCommon.Lines(1).Combos(0), ComboBox)
+        Name.SelectedIndex = -1 : Name.Text = "b.txt"
+        Click(Main.LinkChangeCommon)
+        MainProgramTests.Pump(Function() Main.ButtonSaveChange.Enabled)
+        Dim Texts = Messages(Save, 2)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled AndAlso Texts.Count = 2)
+        Assert.True(Main.ListFiles.Enabled)
+        Assert.Equal({"A.txt", "a.txt", "b.txt"}, Directory.GetFiles(Root).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n, StringComparer.Ordinal))
     End Sub
 
     <Fact>
