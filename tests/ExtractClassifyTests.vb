@@ -100,26 +100,27 @@ Public Class ExtractClassifyTests
     End Sub
 
     <Fact>
-    Public Sub SmartClassifyTakesASingleTickedFolder()
+    Public Sub SmartClassifyCountsTheItemsItTakes()
         Dim Root = Path.Combine(Path.GetTempPath, "sl_one_" & Guid.NewGuid.ToString("N"))
         Dim Initial As FormInitial = Nothing
         Dim Main = Open(Initial, Root, "A/a.txt", "B/b.txt", "C/c.txt")
         Try
             Main.RadioFolder.Checked = True
             MainProgramTests.Pump(Function() Not Main.BackFile.IsBusy AndAlso Main.ListFiles.Items.Count = 3)
-            ' Three folders selected, as 分类 asks, of which only A is ticked.
+            ' Three folders selected, of which only A is ticked: with checkboxes shown, one is too few.
             For Each Item As ListViewItem In Main.ListFiles.Items
                 Item.Selected = True
                 Item.Checked = Item.Text = "A"
             Next
-            For Each Mode In {1, 2, 3}
-                Main.ComboClassifyType2.SelectedIndex = Mode
-                Main.ComboListClassify.Lines(1).Combos(0).Text = "组"
-                Dim Leaves = 0
-                OnModal(Sub(f) Leaves = CType(f, FormClassifyInf).TreeInf.Nodes(0).Nodes.Cast(Of TreeNode).Sum(Function(n) n.Nodes.Count))
-                RunLink(Main, Main.LinkClassify)
-                Assert.Equal(1, Leaves)
-            Next
+            Main.ComboClassifyType2.SelectedIndex = 1
+            Main.ComboListClassify.Lines(1).Combos(0).Text = "组"
+            Assert.Equal({"选定的文件（夹）个数过少，无法进行分类！"}, Messages(Sub() RunLink(Main, Main.LinkClassify), 1))
+            ' Without checkboxes the three selected folders are taken.
+            Main.Check.Checked = False
+            Dim Leaves = 0
+            OnModal(Sub(f) Leaves = CType(f, FormClassifyInf).TreeInf.Nodes(0).Nodes.Cast(Of TreeNode).Sum(Function(n) n.Nodes.Count))
+            RunLink(Main, Main.LinkClassify)
+            Assert.Equal(3, Leaves)
         Finally
             ' A run that never gave the window back leaves the wait picture up, and Close would ask.
             Main.PictureWait.Visible = False : Main.Close()

@@ -427,9 +427,9 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub LinkClassify_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkClassify.LinkClicked
-        ' In file mode, checked items are counted. In folder mode, selected items are counted.
-        ' Fewer than three is refused with a message.
-        If RadioFile.Checked Then
+        ' With checkboxes shown, checked items are counted, otherwise selected items, as the run
+        ' takes them. Fewer than three is refused with a message.
+        If Check.Checked Then
             If ListFiles.CheckedItems.Count < 3 Then MsgBox("选定的文件（夹）个数过少，无法进行分类！") : Exit Sub
         Else
             If ListFiles.SelectedItems.Count < 3 Then MsgBox("选定的文件（夹）个数过少，无法进行分类！") : Exit Sub
