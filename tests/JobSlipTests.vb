@@ -95,6 +95,12 @@ Public Class JobSlipTests
         Dim Texts = Messages(Sub() Click(Main.LinkReplaceReplace), 1)
         Assert.Matches("\Wy\W", Texts.Single)
         Assert.True(Main.ListFiles.Enabled)
+        ' One that fails on the worker thread for 12: its message comes and the name stays whole.
+        Kind.Tag = New MainChooseData With {.Index = Calculate, .Data = "x \ (x - 12)"}
+        Texts = Messages(Sub() Click(Main.LinkReplaceReplace), 1)
+        MainProgramTests.Pump(Function() Main.ListFiles.Enabled AndAlso Texts.Count = 1)
+        Assert.Contains("执行应用模块", Texts.Single)
+        Assert.Equal({"a12.txt"}, Ticked)
         ' In 文件名, 字符（范围） up to x \ (x - 3) fails on the three letters of "a12" on the worker
         ' thread: its message comes and the name stays.
         CType(Main.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedItem = "文件名" & Chr(1)

@@ -554,9 +554,9 @@ StartWork4:
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！")
                                     ' A failing function ends the whole batch. The callback still
-                                    ' runs with the names built so far, and names not yet reached
-                                    ' stay Nothing.
-                                    GoTo Complete
+                                    ' runs with the names built so far; this name's part and names
+                                    ' not yet reached stay Nothing.
+                                    RtNames(i) = Nothing : GoTo Complete
                                 End Try
                         End Select
                     Next : j += (OldString.Count - 1)
@@ -588,7 +588,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                                     RtNames(i) &= DirectCast(CType(NewS.Data, FunctionWorker).DoWork(FileNames(i)(j).ToString), String)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！")
-                                    GoTo Complete
+                                    RtNames(i) = Nothing : GoTo Complete
                                 End Try
                         End Select
                     Next
@@ -616,7 +616,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                                 Try
                                     RtNames(i) &= DirectCast(CType(NewData(k).Data, FunctionWorker).DoWork(FileNames(i)(j).ToString), String)
                                 Catch ex As Exception
-                                    MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : GoTo Complete
+                                    MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : RtNames(i) = Nothing : GoTo Complete
                                 End Try
                         End Select
                     Next
@@ -645,7 +645,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                                     RtNames(i) &= DirectCast(CType(NewS.Data, FunctionWorker).DoWork(FileNames(i)(j).ToString), String)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！")
-                                    GoTo Complete
+                                    RtNames(i) = Nothing : GoTo Complete
                                 End Try
                         End Select
                     Next
@@ -676,7 +676,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                                     RtNames(i) &= DirectCast(CType(NewS.Data, FunctionWorker).DoWork(str), String)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！")
-                                    GoTo Complete
+                                    RtNames(i) = Nothing : GoTo Complete
                                 End Try
                         End Select
                     Next : j += (str.Count - 1)
@@ -706,7 +706,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                                     RtNames(i) &= DirectCast(CType(NewS.Data, FunctionWorker).DoWork(str), String)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！")
-                                    GoTo Complete
+                                    RtNames(i) = Nothing : GoTo Complete
                                 End Try
                         End Select
                     Next : j += (str.Count - 1)
@@ -736,7 +736,7 @@ Complete: Owner.BeginInvoke(CompleteCallBack, Owner, RtNames)
                                     RtNames(i) &= DirectCast(CType(NewS.Data, FunctionWorker).DoWork(str), String)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！")
-                                    GoTo Complete
+                                    RtNames(i) = Nothing : GoTo Complete
                                 End Try
                         End Select
                     Next : j += (str.Count - 1)
@@ -923,7 +923,7 @@ SetLength:              ReplaceArea(k - 1).Length = ReplaceArea(k).StartPos - Re
                         Try
                             RtNames(i) += CType(Strs(v).Data, FunctionWorker).DoWork(MatchStr)
                         Catch ex As Exception
-                            MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : GoTo Complete
+                            MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : RtNames(i) = Nothing : GoTo Complete
                         End Try
                     End If
                 Next : EndPos = ReplaceArea(ReplaceArea.Count - 1).StartPos + ReplaceArea(ReplaceArea.Count - 1).Length
@@ -1095,7 +1095,7 @@ SetLength:          ReplaceArea(count - 1).Length = ReplaceArea(count).StartPos 
                     Try
                         RtNames(i) += CType(Strs(v).Data, FunctionWorker).DoWork(MatchStr)
                     Catch ex As Exception
-                        MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : GoTo Complete
+                        MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : RtNames(i) = Nothing : GoTo Complete
                     End Try
                 End If
             Next
