@@ -93,14 +93,14 @@ Public Class ControlLibraryTests
         Assert.True(line.EnableContextMenu)
         Assert.Equal(ComboBoxStyle.DropDown, line.AddCombo(-1).DropDownStyle)
         line.DefaultComboItems.AddRange({"a", "", "b"})
-        line.DefualtDropDownStyle = ComboBoxStyle.DropDownList
-        line.DefualtForbiddenString = New List(Of Char) From {"?"c}
-        line.DefualtToolTipText = "提示"
+        line.DefaultDropDownStyle = ComboBoxStyle.DropDownList
+        line.DefaultForbiddenString = New List(Of Char) From {"?"c}
+        line.DefaultToolTipText = "提示"
         Dim combo = line.AddCombo(-1)
         line.DefaultComboItems.Clear()
         Assert.Equal({"a", "", "b"}, combo.Items.Cast(Of String))
         Assert.Equal(ComboBoxStyle.DropDownList, combo.DropDownStyle)
-        Assert.Same(line.DefualtForbiddenString, combo.ForbiddenString)
+        Assert.Same(line.DefaultForbiddenString, combo.ForbiddenString)
         Assert.Equal("提示", combo.ToolTipText)
         Assert.Equal(-1, combo.SelectedIndex)
         Assert.Null(combo.Tag)
@@ -147,9 +147,9 @@ Public Class ControlLibraryTests
     <Fact>
     Public Sub ForbiddenCharactersAreRefusedWhenTyped()
         Dim line = List.Lines.Add
-        line.DefualtForbiddenString = New List(Of Char) From {"/"c}
+        line.DefaultForbiddenString = New List(Of Char) From {"/"c}
         Dim limited = line.AddCombo(-1)
-        line.DefualtForbiddenString = Nothing
+        line.DefaultForbiddenString = Nothing
         Dim free = line.AddCombo(-1)
         ' The test's Xvfb has no window manager to give the form the X input focus that typed keys
         ' go to.

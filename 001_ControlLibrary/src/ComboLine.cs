@@ -19,11 +19,11 @@ namespace ControlLibrary
 		/// <summary>新下拉框的列表项</summary>
 		public List<string> DefaultComboItems { get; } = new List<string>();
 		/// <summary>新下拉框的样式</summary>
-		public ComboBoxStyle DefualtDropDownStyle { get; set; } = ComboBoxStyle.DropDown;
+		public ComboBoxStyle DefaultDropDownStyle { get; set; } = ComboBoxStyle.DropDown;
 		/// <summary>新下拉框禁止键入的字符</summary>
-		public List<char> DefualtForbiddenString { get; set; }
+		public List<char> DefaultForbiddenString { get; set; }
 		/// <summary>新下拉框的提示文本</summary>
-		public string DefualtToolTipText { get; set; } = "";
+		public string DefaultToolTipText { get; set; } = "";
 		/// <summary>右键单击下拉框可添加、删除下拉框</summary>
 		public bool EnableContextMenu { get; set; } = true;
 
@@ -97,9 +97,9 @@ namespace ControlLibrary
 		{
 			var Combo = new LimitCombo
 			{
-				DropDownStyle = DefualtDropDownStyle,
-				ForbiddenString = DefualtForbiddenString,
-				ToolTipText = DefualtToolTipText,
+				DropDownStyle = DefaultDropDownStyle,
+				ForbiddenString = DefaultForbiddenString,
+				ToolTipText = DefaultToolTipText,
 				Width = ComboWidth,
 				Top = this.Top
 			};

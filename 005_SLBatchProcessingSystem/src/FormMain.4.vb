@@ -112,25 +112,25 @@ Partial Public Class FormMain
             .Lines(0).Clear() : .Lines(0).DefaultComboItems.Clear()
             .Lines(1).Clear() : .Lines(1).DefaultComboItems.Clear()
             .Lines(2).Clear() : .Lines(2).DefaultComboItems.Clear()
-            .Lines(0).DefualtToolTipText = ""
-            .Lines(1).DefualtToolTipText = ""
-            .Lines(2).DefualtToolTipText = ""
+            .Lines(0).DefaultToolTipText = ""
+            .Lines(1).DefaultToolTipText = ""
+            .Lines(2).DefaultToolTipText = ""
             ' Only index 0 of ComboClassifyType1 builds any lines. Any other index leaves all
             ' three lines empty.
             Select Case ComboClassifyType1.SelectedIndex
                 Case 0
                     Select Case ComboClassifyType2.SelectedIndex
                         Case 0
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDownList
-                            .Lines(1).DefualtDropDownStyle = ComboBoxStyle.DropDown
-                            .Lines(2).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
+                            .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(2).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = True
                             .Lines(1).EnableContextMenu = False
                             .Lines(2).EnableContextMenu = True
                             For Each Item In StrChooseFunctions
                                 .Lines(0).DefaultComboItems.Add(Item.FunctionName)
                             Next
-                            .Lines(1).DefualtToolTipText = RenameFoldToolTip
+                            .Lines(1).DefaultToolTipText = RenameFoldToolTip
                             ' The line starts with a choice selected. Changing is set, so if this
                             ' raises Combo_IndexChanged, that handler returns without calling
                             ' SetInformation.
@@ -138,12 +138,12 @@ Partial Public Class FormMain
                             For Each Item In ReplaceFunctions0
                                 .Lines(2).DefaultComboItems.Add(Item.FunctionName)
                             Next
-                            .Lines(2).DefualtToolTipText = RenameFileToolTip
+                            .Lines(2).DefaultToolTipText = RenameFileToolTip
                             CType(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
                         Case 1
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDownList
-                            .Lines(1).DefualtDropDownStyle = ComboBoxStyle.DropDown
-                            .Lines(2).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
+                            .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(2).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = False
                             .Lines(1).EnableContextMenu = True
                             .Lines(2).EnableContextMenu = True
@@ -163,17 +163,17 @@ Partial Public Class FormMain
                             For Each Item In Classify_ReNameDate_Str
                                 .Lines(1).DefaultComboItems.Add(Item)
                             Next
-                            .Lines(1).DefualtToolTipText = RenameFoldToolTip
+                            .Lines(1).DefaultToolTipText = RenameFoldToolTip
                             For Each Item In ReplaceFunctions0
                                 .Lines(2).DefaultComboItems.Add(Item.FunctionName)
                             Next
-                            .Lines(2).DefualtToolTipText = RenameFileToolTip
+                            .Lines(2).DefaultToolTipText = RenameFileToolTip
                             .Lines(1).AddCombo(-1)
                             CType(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
                         Case 2
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDownList
-                            .Lines(1).DefualtDropDownStyle = ComboBoxStyle.DropDown
-                            .Lines(2).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
+                            .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(2).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = False
                             .Lines(1).EnableContextMenu = True
                             .Lines(2).EnableContextMenu = True
@@ -186,17 +186,17 @@ Partial Public Class FormMain
                             For Each Item In Classify_ReNameFileLength_Str
                                 .Lines(1).DefaultComboItems.Add(Item)
                             Next
-                            .Lines(1).DefualtToolTipText = RenameFoldToolTip
+                            .Lines(1).DefaultToolTipText = RenameFoldToolTip
                             For Each Item In ReplaceFunctions0
                                 .Lines(2).DefaultComboItems.Add(Item.FunctionName)
                             Next
-                            .Lines(2).DefualtToolTipText = RenameFileToolTip
+                            .Lines(2).DefaultToolTipText = RenameFileToolTip
                             .Lines(1).AddCombo(-1)
                             CType(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
                         Case 3
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDownList
-                            .Lines(1).DefualtDropDownStyle = ComboBoxStyle.DropDown
-                            .Lines(2).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
+                            .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(2).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = False
                             .Lines(1).EnableContextMenu = True
                             .Lines(2).EnableContextMenu = True
@@ -209,11 +209,11 @@ Partial Public Class FormMain
                             For Each Item In Classify_ReNameNameLength_Str
                                 .Lines(1).DefaultComboItems.Add(Item)
                             Next
-                            .Lines(1).DefualtToolTipText = RenameFoldToolTip
+                            .Lines(1).DefaultToolTipText = RenameFoldToolTip
                             For Each Item In ReplaceFunctions0
                                 .Lines(2).DefaultComboItems.Add(Item.FunctionName)
                             Next
-                            .Lines(2).DefualtToolTipText = RenameFileToolTip
+                            .Lines(2).DefaultToolTipText = RenameFileToolTip
                             .Lines(1).AddCombo(-1)
                             CType(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
                         Case Else
@@ -242,12 +242,12 @@ Partial Public Class FormMain
                             Else
                                 ComboClassifyType2.Tag = New ChooseData With {.Index = ComboClassifyType2.SelectedIndex, .Data = TempObj}
                             End If
-                            .Lines(0).DefualtDropDownStyle = ComboBoxStyle.DropDown
+                            .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDown
                             .Lines(0).EnableContextMenu = True
                             For Each Item In ReplaceFunctions0
                                 .Lines(0).DefaultComboItems.Add(Item.FunctionName)
                             Next
-                            .Lines(0).DefualtToolTipText = RenameFileToolTip
+                            .Lines(0).DefaultToolTipText = RenameFileToolTip
                             CType(.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
                     End Select
             End Select

@@ -30,9 +30,9 @@ Module ModuleClassify
     Friend Sub InitialClassify(ByRef Owner As FormMain)
         With Owner
             .ComboListClassify.Lines.IntervalValue = 6
-            .ComboListClassify.Lines.Add().DefualtForbiddenString = ForbiddenString
-            .ComboListClassify.Lines.Add().DefualtForbiddenString = ForbiddenString
-            .ComboListClassify.Lines.Add().DefualtForbiddenString = ForbiddenString
+            .ComboListClassify.Lines.Add().DefaultForbiddenString = ForbiddenString
+            .ComboListClassify.Lines.Add().DefaultForbiddenString = ForbiddenString
+            .ComboListClassify.Lines.Add().DefaultForbiddenString = ForbiddenString
 
             .ComboClassifyType1.SelectedIndex = 0
             .ComboClassifyAction.SelectedIndex = 0

@@ -9,7 +9,7 @@ Module ModuleCommon
 
         ' These two combos are drop-down lists, so only listed functions can be chosen.
         With LineTwo
-            .DefualtDropDownStyle = ComboBoxStyle.DropDownList
+            .DefaultDropDownStyle = ComboBoxStyle.DropDownList
             .EnableContextMenu = False
             .AddCombo(-1)
             .AddCombo(-1)
@@ -17,8 +17,8 @@ Module ModuleCommon
 
         With LineThree
             ' Naming combos accept typed text. ForbiddenString limits what may be entered.
-            .DefualtForbiddenString = ForbiddenString
-            .DefualtToolTipText = RenameFileToolTip
+            .DefaultForbiddenString = ForbiddenString
+            .DefaultToolTipText = RenameFileToolTip
         End With
     End Sub
 

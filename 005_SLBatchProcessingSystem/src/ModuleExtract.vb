@@ -40,8 +40,8 @@ Module ModuleExtract
                 For Each str As String In ExtractRenameStr
                     .Lines.Lines(0).DefaultComboItems.Add(str)
                 Next
-                .Lines.Lines(0).DefualtForbiddenString = ForbiddenString
-                .Lines.Lines(0).DefualtToolTipText = RenameFileToolTip
+                .Lines.Lines(0).DefaultForbiddenString = ForbiddenString
+                .Lines.Lines(0).DefaultToolTipText = RenameFileToolTip
                 .Lines.Lines(0).AddCombo(-1)
             End With
             '更名后缀

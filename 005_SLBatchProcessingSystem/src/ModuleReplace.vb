@@ -55,15 +55,15 @@ Module ModuleReplace
     Friend Sub InitialReplace(ByRef Owner As FormMain)
         Owner.ComboListReplace.Lines.IntervalValue = 13
         Dim Line As ControlLibrary.ComboLine : Dim CB As ControlLibrary.LimitCombo
-        Line = Owner.ComboListReplace.Lines.Add : Line.EnableContextMenu = False : Line.DefualtForbiddenString = ForbiddenString
+        Line = Owner.ComboListReplace.Lines.Add : Line.EnableContextMenu = False : Line.DefaultForbiddenString = ForbiddenString
         CType(Line.AddCombo(-1), ComboBox).DropDownStyle = ComboBoxStyle.DropDownList : CB = Line.AddCombo(-1)
         Dim str As String
         For Each str In ReplaceRangeStr
             CType(CB, ComboBox).Items.Add(str)
         Next
         Owner.ComboListReplace.Lines.Add() : Owner.ComboListReplace.Lines.Add()
-        Owner.ComboListReplace.Lines(1).DefualtForbiddenString = ForbiddenString
-        Owner.ComboListReplace.Lines(2).DefualtForbiddenString = ForbiddenString
+        Owner.ComboListReplace.Lines(1).DefaultForbiddenString = ForbiddenString
+        Owner.ComboListReplace.Lines(2).DefaultForbiddenString = ForbiddenString
     End Sub
     ''' <summary>
     ''' Folder mode and file mode offer different range functions. The item order built here in

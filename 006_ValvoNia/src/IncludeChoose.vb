@@ -46,8 +46,8 @@ Public Class IncludeChoose
         Dim Line As ControlLibrary.ComboLine = Me.ComboListChoose.Lines.Add
         Line.SplitLength = 5
         Line.DefaultComboItems.AddRange(ChooseStr)
-        Line.DefualtForbiddenString = Function1.GetForbiddenString()
-        Line.DefualtToolTipText = "输入文字或选择类型；右击可添加或删除项"
+        Line.DefaultForbiddenString = Function1.GetForbiddenString()
+        Line.DefaultToolTipText = "输入文字或选择类型；右击可添加或删除项"
         Return Line
     End Function
 
