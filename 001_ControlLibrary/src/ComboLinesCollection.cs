@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Runtime.CompilerServices;
-using System.CodeDom.Compiler;
 using Microsoft.VisualBasic;
 
 namespace ControlLibrary
@@ -36,7 +35,6 @@ namespace ControlLibrary
 		[IndexerName("Lines")]
 		public ComboLine this[int Index]
 		{
-			[MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
 			get
 			{
 				// Only indexes past the end are checked here. A negative index reaches the list's
@@ -64,7 +62,7 @@ namespace ControlLibrary
 				// A new spacing moves every existing row at once.
 				for (int I = 0; I <= ComboLines.Count - 1; I++)
 				{
-					ComboLines[I].Top = MathOutZ(I + 1);
+					ComboLines[I].Top = RowTop(I + 1);
 				}
 			}
 		}
@@ -74,7 +72,7 @@ namespace ControlLibrary
 		/// Interval below the previous one. With Interval 10 and no scroll, rows land at 10, 40,
 		/// 70.
 		/// </summary>
-		private int MathOutZ(int N)
+		private int RowTop(int N)
 		{
 			return checked((Interval + ComboHeight) * N - ComboHeight + Owner.AutoScrollPosition.Y);
 		}
@@ -85,10 +83,8 @@ namespace ControlLibrary
 		/// <returns>项目对象</returns>
 		/// <param name="BeforeIndex">插入索引</param>
 		/// <remarks>添加新类型为项目的新对象</remarks>
-		[MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
 		public ComboLine Add(int BeforeIndex)
 		{
-			ComboLine Result;
 			//判断是否为最大
 			if (BeforeIndex > ComboLines.Count)
 			{
@@ -96,7 +92,7 @@ namespace ControlLibrary
 			}
 
 			//创建新项目
-			var NewComboLine = new ComboLine(ref Owner, MathOutZ(BeforeIndex + 1));
+			var NewComboLine = new ComboLine(ref Owner, RowTop(BeforeIndex + 1));
 
 			//把新项目插进Collection集合中
 			ComboLines.Insert(BeforeIndex, NewComboLine);
@@ -106,14 +102,13 @@ namespace ControlLibrary
 			// position.
 			for (int I = BeforeIndex + 1; I <= ComboLines.Count - 1; I++)
 			{
-				ComboLines[I].Top = MathOutZ(I + 1);
+				ComboLines[I].Top = RowTop(I + 1);
 			}
 
 
-			Result = NewComboLine;
 			//让集合类添加一个变量
 			Owner.LineAdd(ref NewComboLine, new EventArgs());
-            return Result;
+            return NewComboLine;
 		}
 
 
@@ -153,7 +148,7 @@ namespace ControlLibrary
 				// removed row.
 				for (int I = 0; I <= ComboLines.Count - 1; I++)
 				{
-					ComboLines[I].Top = MathOutZ(I + 1);
+					ComboLines[I].Top = RowTop(I + 1);
 				}
 			}
 		}
