@@ -208,7 +208,7 @@ Public Class BasicFunction
         Next
         For Each myFile In Directory.GetFiles(Folder)
             ' Sizes are summed recursively in Decimal, including all subfolders.
-            MathFolderLength += Decimal.Parse(New FileInfo(myFile).Length)
+            MathFolderLength += New FileInfo(myFile).Length
         Next
     End Function
     Public Shared Sub CopyDirectory(ByRef sourceDirName As String, ByRef destDirName As String)
