@@ -4,15 +4,15 @@ Imports System.CodeDom.Compiler
 
 Public Class FormMain
 
-    Private IsSpecialState As Boolean = False
+    Private IsLoading As Boolean = False
 
     Private Sub FormMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Selecting index 0 below fires SelectedIndexChanged and loads the file at once. This flag
         ' keeps the success boxes quiet during Load, but read errors still show.
-        IsSpecialState = True
+        IsLoading = True
         For Each item As String In Directory.GetFiles(Application.StartupPath)
-            Dim k As String = SLBasicFunction.BasicFunction.GetM(item, ".").ToLower
-            If k = "vb" Then
+            Dim Extension As String = SLBasicFunction.BasicFunction.GetM(item, ".").ToLower
+            If Extension = "vb" Then
                 ComboCodePath.Items.Add(item)
             End If
         Next
@@ -21,7 +21,7 @@ Public Class FormMain
         End If
         TextCodeSave.Text = Application.StartupPath & "\SaveCode"
         ComboGenerateLanguage.SelectedIndex = 0
-        IsSpecialState = False
+        IsLoading = False
     End Sub
 
     Private Sub ButtonExit_Click(sender As Object, e As EventArgs) Handles ButtonExit.Click
@@ -42,7 +42,7 @@ Public Class FormMain
     Private Sub LinkCodePath_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkCodePath.LinkClicked
         Try
             TextCode.Text = File.ReadAllText(ComboCodePath.Text)
-            If Not IsSpecialState Then
+            If Not IsLoading Then
                 MsgBox("文件导入成功！")
             End If
         Catch ex As Exception
@@ -52,8 +52,8 @@ Public Class FormMain
     End Sub
 
     Private Sub LinkCodeViewS_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkCodeViewS.LinkClicked
-        Dim k As Integer = ComboGenerateLanguage.SelectedIndex
-        If k = 0 Then
+        Dim Language As Integer = ComboGenerateLanguage.SelectedIndex
+        If Language = 0 Then
             SaveCodePath.Filter = "vb代码文件(*.vb)|*.vb"
             SaveCodePath.FileName = "Save.vb"
         End If
@@ -67,7 +67,7 @@ Public Class FormMain
     Private Sub LinkCodeSave_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkCodeSave.LinkClicked
         Try
             File.WriteAllText(TextCodeSave.Text, TextCode.Text)
-            If Not IsSpecialState Then
+            If Not IsLoading Then
                 MsgBox("文件保存成功！")
             End If
         Catch ex As Exception
@@ -89,32 +89,32 @@ Public Class FormMain
 
     Private Sub ButtonGenerate_Click(sender As Object, e As EventArgs) Handles ButtonGenerate.Click
         ' 代码生成
-        Dim v As New Microsoft.VisualBasic.VBCodeProvider
-        Dim Pera As New CompilerParameters
-        Pera.MainClass = "RenameFunction"
-        Dim Rs As CompilerResults
-        Dim c As String
+        Dim Provider As New Microsoft.VisualBasic.VBCodeProvider
+        Dim Parameters As New CompilerParameters
+        Parameters.MainClass = "RenameFunction"
+        Dim Results As CompilerResults
+        Dim Code As String
         For Each item As String In ListReference.Items
-            Pera.ReferencedAssemblies.Add(item)
+            Parameters.ReferencedAssemblies.Add(item)
         Next
         ' The library is written next to the program and named from TextDllName.
-        Pera.OutputAssembly = Application.StartupPath & "\" & TextDllName.Text & ".dll"
-        Pera.GenerateExecutable = False
-        Dim k As Integer = ComboGenerateLanguage.SelectedIndex
+        Parameters.OutputAssembly = Application.StartupPath & "\" & TextDllName.Text & ".dll"
+        Parameters.GenerateExecutable = False
+        Dim Language As Integer = ComboGenerateLanguage.SelectedIndex
         ' ComboGenerateLanguage holds only "VB.net" as a drop-down list, so index 0 is the only
         ' choice.
-        If k = 0 Then
-            Dim s As String = TextCode.Text
-            Dim t As String = File.ReadAllText(Application.StartupPath & "\CodeResouces\AssemblyInfo.vb")
+        If Language = 0 Then
+            Dim Source As String = TextCode.Text
+            Dim Template As String = File.ReadAllText(Application.StartupPath & "\CodeResouces\AssemblyInfo.vb")
             Dim Infos() As Object = {TextTitle.Text, TextDescription.Text, TextCompany.Text, TextProduct.Text, TextCopyright.Text, TextBrand.Text, NumericP1.Value.ToString & "." & NumericP2.Value.ToString & "." & NumericP3.Value.ToString & "." & NumericP4.Value.ToString, NumericF1.Value.ToString & "." & NumericF2.Value.ToString & "." & NumericF3.Value.ToString & "." & NumericF4.Value.ToString}
             ' The template is formatted with Infos first, then the result goes into the code as
             ' {0}. So the code marks the info block with {0}, and any other brace in either text
             ' must be doubled ({{ }}) or String.Format throws.
-            c = String.Format(s, String.Format(t, Infos))
+            Code = String.Format(Source, String.Format(Template, Infos))
         End If
-        Rs = v.CompileAssemblyFromSource(Pera, c)
-        If Rs.Errors.Count > 0 Then
-            MsgBox("编译不成功" & vbNewLine & CreateErrorDescription(Rs.Errors))
+        Results = Provider.CompileAssemblyFromSource(Parameters, Code)
+        If Results.Errors.Count > 0 Then
+            MsgBox("编译不成功" & vbNewLine & CreateErrorDescription(Results.Errors))
         Else
             MsgBox("编译成功！")
         End If
