@@ -34,8 +34,8 @@ Public Class MainProgramTests
         Return CType(Combo, ComboBox).Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray
     End Function
 
-    Private Shared Function Data(ByVal ClassLoader As Type) As FunctionData
-        Return New FunctionData(ClassLoader)
+    Private Shared Function Data(ByVal FunctionType As Type) As FunctionData
+        Return New FunctionData(FunctionType)
     End Function
 
     <Fact>

@@ -13,11 +13,11 @@ Public Class ValvoNiaTests
         Dim dll = Assembly.LoadFile(Path.Combine(OutputFolder, "ValvoNia.dll"))
         Dim functions = FunctionData.GetFunctions(dll)
         Dim classes = dll.GetTypes.Where(Function(t) t.Name.EndsWith("SLFunction")).Select(Function(t) t.Name)
-        Assert.Equal(classes.OrderBy(Function(n) n), functions.Select(Function(f) f.ClassLoader.Name).OrderBy(Function(n) n))
+        Assert.Equal(classes.OrderBy(Function(n) n), functions.Select(Function(f) f.FunctionType.Name).OrderBy(Function(n) n))
         Assert.Equal({-1, 0, 1, 2, 3}, functions.Select(Function(f) f.HandleType).Distinct.OrderBy(Function(n) n))
         ' The Function1.4 classes: numbers under 数 (5), letters under 单词 (6).
-        Dim numbers = functions.Where(Function(f) f.ClassLoader.Name Like "*[sr]ReplaceSLFunction" AndAlso f.HandleOption >= 5).
-            ToDictionary(Function(f) f.ClassLoader.Name, Function(f) {f.HandleType, f.HandleTarget, f.HandleOption, f.PriorityLevel})
+        Dim numbers = functions.Where(Function(f) f.FunctionType.Name Like "*[sr]ReplaceSLFunction" AndAlso f.HandleOption >= 5).
+            ToDictionary(Function(f) f.FunctionType.Name, Function(f) {f.HandleType, f.HandleTarget, f.HandleOption, f.PriorityLevel})
         Assert.Equal({2, 0, 5, 160}, numbers("ConvertTraditionalNumberReplaceSLFunction"))
         Assert.Equal({2, 0, 5, 200}, numbers("MathNumberReplaceSLFunction"))
         Assert.Equal({2, 0, 6, 180}, numbers("ExchangeLettersReplaceSLFunction"))

@@ -21,7 +21,7 @@ Public Class ViewerProviderTests
         Assert.Equal({"高", "低"}, list.Select(Function(f) f.FunctionName).ToArray)
         Dim high = list(0)
         Assert.Equal({2, 0, 6, 20}, {high.HandleType, high.HandleTarget, high.HandleOption, high.PriorityLevel})
-        Assert.Same(GetType(HighSLFunction), high.ClassLoader)
+        Assert.Same(GetType(HighSLFunction), high.FunctionType)
     End Sub
 
     <Fact>

@@ -11,25 +11,25 @@ Public Class FunctionData
     Implements IComparable(Of FunctionData)
 
     Public FunctionName As String, HandleType As Integer, HandleTarget As Integer, HandleOption As Integer, PriorityLevel As Integer
-    Public ClassLoader As System.Type
+    Public FunctionType As System.Type
     ''' <summary>
     ''' A Nothing type leaves every field at its default: the name is Nothing and the numbers are 0.
     ''' Otherwise the type must expose all five public static fields. A missing one makes GetField
     ''' return Nothing and GetValue throw, and each value is converted to the field's type at run
     ''' time.
     ''' </summary>
-    Public Sub New(ByVal NewClassLoader As Type)
-        ClassLoader = NewClassLoader
-        If ClassLoader Is Nothing = False Then
-            FunctionName = ClassLoader.GetField("FunctionName").GetValue(Nothing)
-            HandleTarget = ClassLoader.GetField("HandleTarget").GetValue(Nothing)
-            HandleOption = ClassLoader.GetField("HandleOption").GetValue(Nothing)
-            PriorityLevel = ClassLoader.GetField("PriorityLevel").GetValue(Nothing)
-            HandleType = ClassLoader.GetField("HandleType").GetValue(Nothing)
+    Public Sub New(ByVal NewFunctionType As Type)
+        FunctionType = NewFunctionType
+        If FunctionType IsNot Nothing Then
+            FunctionName = FunctionType.GetField("FunctionName").GetValue(Nothing)
+            HandleTarget = FunctionType.GetField("HandleTarget").GetValue(Nothing)
+            HandleOption = FunctionType.GetField("HandleOption").GetValue(Nothing)
+            PriorityLevel = FunctionType.GetField("PriorityLevel").GetValue(Nothing)
+            HandleType = FunctionType.GetField("HandleType").GetValue(Nothing)
         End If
     End Sub
     ''' <summary>
-    ''' Builds an entry with no type behind it. ClassLoader stays Nothing, so SetInformation returns
+    ''' Builds an entry with no type behind it. FunctionType stays Nothing, so SetInformation returns
     ''' Nothing for it.
     ''' </summary>
     Private Sub New(ByVal NewFunctionName As String, ByVal NewHandleType As Integer, ByVal NewHandleTarget As Integer, ByVal NewHandleOption As Integer, ByVal NewPriorityLevel As Integer)
@@ -89,7 +89,7 @@ Public Class FunctionData
         End Try
     End Function
 
-    Public Overloads Function CompareTo1(ByVal other As FunctionData) As Integer Implements IComparable(Of FunctionData).CompareTo
+    Public Function CompareTo(ByVal other As FunctionData) As Integer Implements IComparable(Of FunctionData).CompareTo
         If Me = other Then
             Return 0
         ElseIf Me > other Then
@@ -123,28 +123,25 @@ Public Class FunctionData
 
     '外部访问函数：设置信息
     Public Function SetInformation(ByRef PreviousParameter As Object) As Object
-        If ClassLoader Is Nothing Then Return Nothing
+        If FunctionType Is Nothing Then Return Nothing
         ' The type must declare a single public static SetParameter taking one argument. An
         ' overloaded name makes GetMethod throw AmbiguousMatchException.
-        Dim TempInformation As MethodInfo = ClassLoader.GetMethod("SetParameter")
-        Dim TempArg(0) As Object
-        TempArg(0) = PreviousParameter
-        Return TempInformation.Invoke(Nothing, TempArg)
+        Return FunctionType.GetMethod("SetParameter").Invoke(Nothing, New Object() {PreviousParameter})
     End Function
 
     '外部访问函数：从程序集中获得函数数据列表
-    Public Shared Function GetFunctions(ByVal NewDllLoader As System.Reflection.Assembly) As FunctionData()
+    Public Shared Function GetFunctions(ByVal NewDllAssembly As System.Reflection.Assembly) As FunctionData()
         Dim NewList As New List(Of FunctionData)
-        For Each RenameType As Type In GetRenameTypes(NewDllLoader)
+        For Each RenameType As Type In GetRenameTypes(NewDllAssembly)
             NewList.Add(New FunctionData(RenameType))
         Next
         Return NewList.ToArray
     End Function
 
     '外部访问函数：从dll中获得改名函数列表
-    Public Shared Function GetRenameTypes(ByRef DllLoader As System.Reflection.Assembly) As System.Type()
+    Public Shared Function GetRenameTypes(ByRef DllAssembly As System.Reflection.Assembly) As System.Type()
         Dim NewList As New List(Of System.Type)
-        For Each OneType As Type In DllLoader.GetTypes
+        For Each OneType As Type In DllAssembly.GetTypes
             ' The match is a suffix test on the full name, so a namespaced type such as
             ' Plugins.UpperSLFunction qualifies. Names shorter than the ten-character suffix
             ' cannot match and are skipped.
@@ -165,25 +162,25 @@ Public Class FunctionEXData
     Inherits FunctionData
     Public ImagePath As String, Group As String, ExtensionName As HashSet(Of String), Description As String, RequireFileNames As Boolean
 
-    Public Sub New(ByVal NewClassLoader As Type)
-        MyBase.New(NewClassLoader)
-        ImagePath = ClassLoader.GetField("ImagePath").GetValue(Nothing)
-        Group = ClassLoader.GetField("Group").GetValue(Nothing)
-        ExtensionName = New HashSet(Of String)(CStr(ClassLoader.GetField("ExtensionName").GetValue(Nothing)).ToLower.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
-        Description = ClassLoader.GetField("Description").GetValue(Nothing)
-        RequireFileNames = ClassLoader.GetField("RequireFileNames").GetValue(Nothing)
+    Public Sub New(ByVal NewFunctionType As Type)
+        MyBase.New(NewFunctionType)
+        ImagePath = FunctionType.GetField("ImagePath").GetValue(Nothing)
+        Group = FunctionType.GetField("Group").GetValue(Nothing)
+        ExtensionName = New HashSet(Of String)(CStr(FunctionType.GetField("ExtensionName").GetValue(Nothing)).ToLower.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Description = FunctionType.GetField("Description").GetValue(Nothing)
+        RequireFileNames = FunctionType.GetField("RequireFileNames").GetValue(Nothing)
     End Sub
 
     ''' <summary>
     ''' Every field is read again from the same type rather than copied from OFunctionData. A
-    ''' placeholder with no ClassLoader cannot be converted and fails at the first GetField.
+    ''' placeholder with no FunctionType cannot be converted and fails at the first GetField.
     ''' </summary>
     Public Sub New(ByVal OFunctionData As FunctionData)
-        MyBase.New(OFunctionData.ClassLoader)
-        ImagePath = ClassLoader.GetField("ImagePath").GetValue(Nothing)
-        Group = ClassLoader.GetField("Group").GetValue(Nothing)
-        ExtensionName = New HashSet(Of String)(CStr(ClassLoader.GetField("ExtensionName").GetValue(Nothing)).ToLower.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
-        Description = ClassLoader.GetField("Description").GetValue(Nothing)
-        RequireFileNames = ClassLoader.GetField("RequireFileNames").GetValue(Nothing)
+        MyBase.New(OFunctionData.FunctionType)
+        ImagePath = FunctionType.GetField("ImagePath").GetValue(Nothing)
+        Group = FunctionType.GetField("Group").GetValue(Nothing)
+        ExtensionName = New HashSet(Of String)(CStr(FunctionType.GetField("ExtensionName").GetValue(Nothing)).ToLower.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Description = FunctionType.GetField("Description").GetValue(Nothing)
+        RequireFileNames = FunctionType.GetField("RequireFileNames").GetValue(Nothing)
     End Sub
 End Class

@@ -12,21 +12,21 @@ Public Class FunctionWorker
 
     Public Sub New(ByVal Data As FunctionData, ByVal Parameter As Object, ByVal OptionParameter As Object)
         Me.Data = Data
-        If Data.ClassLoader Is Nothing Then Exit Sub
-        Worker = CreateWorker(Data.ClassLoader, Parameter, OptionParameter)
+        If Data.FunctionType Is Nothing Then Exit Sub
+        Worker = CreateWorker(Data.FunctionType, Parameter, OptionParameter)
         Select Case Data.HandleType
             Case -1
-                Handler = Data.ClassLoader.GetMethod("HandlingFunction_Range", New Type() {GetType(String)})
+                Handler = Data.FunctionType.GetMethod("HandlingFunction_Range", New Type() {GetType(String)})
             Case 0
                 If Data.HandleOption = FunctionHandleOption.FileAndFold Then
-                    Handler = Data.ClassLoader.GetMethod("HandlingFunction_Choose", New Type() {GetType(String())})
+                    Handler = Data.FunctionType.GetMethod("HandlingFunction_Choose", New Type() {GetType(String())})
                 Else
-                    Handler = Data.ClassLoader.GetMethod("HandlingFunction_Choose", New Type() {GetType(String)})
+                    Handler = Data.FunctionType.GetMethod("HandlingFunction_Choose", New Type() {GetType(String)})
                 End If
             Case 1
-                Handler = Data.ClassLoader.GetMethod("HandlingFunction_Common", New Type() {GetType(String)})
+                Handler = Data.FunctionType.GetMethod("HandlingFunction_Common", New Type() {GetType(String)})
             Case 2
-                Handler = Data.ClassLoader.GetMethod("HandlingFunction_Replace", New Type() {GetType(String)})
+                Handler = Data.FunctionType.GetMethod("HandlingFunction_Replace", New Type() {GetType(String)})
         End Select
     End Sub
 
@@ -60,9 +60,9 @@ Public Class FunctionWorker
     ''' <summary>
     ''' 插件构造函数的错误以插件自己的信息到达调用者。
     ''' </summary>
-    Friend Shared Function CreateWorker(ByVal ClassLoader As Type, ByVal Parameter As Object, ByVal OptionParameter As Object) As Object
+    Friend Shared Function CreateWorker(ByVal FunctionType As Type, ByVal Parameter As Object, ByVal OptionParameter As Object) As Object
         Try
-            Return Activator.CreateInstance(ClassLoader, New Object() {Parameter, OptionParameter})
+            Return Activator.CreateInstance(FunctionType, New Object() {Parameter, OptionParameter})
         Catch ex As TargetInvocationException
             ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
             Return Nothing
@@ -93,9 +93,9 @@ Public Class FunctionExWorker
     Public Sub New(ByVal Data As FunctionEXData, ByVal Parameter As Object, ByVal OptionParameter As Object, ByVal Owner As FormMain, ByVal Report As ReportProgressCallBack)
         Me.Owner = Owner
         Me.Report = Report
-        Worker = FunctionWorker.CreateWorker(Data.ClassLoader, Parameter, OptionParameter)
-        Handler = Data.ClassLoader.GetMethod("HandlingFunction_Content", New Type() {GetType(String())})
-        Dim ReportEvent As EventInfo = Data.ClassLoader.GetEvent("ReportProgress")
+        Worker = FunctionWorker.CreateWorker(Data.FunctionType, Parameter, OptionParameter)
+        Handler = Data.FunctionType.GetMethod("HandlingFunction_Content", New Type() {GetType(String())})
+        Dim ReportEvent As EventInfo = Data.FunctionType.GetEvent("ReportProgress")
         If ReportEvent IsNot Nothing Then
             Dim OnReport As MethodInfo = GetType(FunctionExWorker).GetMethod("OnReportProgress", BindingFlags.NonPublic Or BindingFlags.Instance)
             ReportEvent.AddEventHandler(Worker, [Delegate].CreateDelegate(ReportEvent.EventHandlerType, Me, OnReport))
