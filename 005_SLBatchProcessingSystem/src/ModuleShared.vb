@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports ControlLibrary
 Imports Microsoft.VisualBasic
 
-Module Function1
+Module ModuleShared
     Friend DateTypeStr As String() = {"创建日期", "最后更改日期", "最后访问日期"}
 
     Friend RenameFileToolTip As String = "文件重命名数据，右键单击可添加、删除项"

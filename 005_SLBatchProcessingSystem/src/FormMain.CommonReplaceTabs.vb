@@ -250,9 +250,9 @@ Partial Public Class FormMain
     End Sub
 
     Private Sub LinkChangeCommon_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkChangeCommon.LinkClicked
-        ' TmpChangeCommon runs only when Function1.HaveNullCombo returns False for
+        ' TmpChangeCommon runs only when ModuleShared.HaveNullCombo returns False for
         ' ComboListCommon.
-        If Not Function1.HaveNullCombo(ComboListCommon) Then TmpChangeCommon(Me)
+        If Not ModuleShared.HaveNullCombo(ComboListCommon) Then TmpChangeCommon(Me)
     End Sub
 
     ''' <summary>

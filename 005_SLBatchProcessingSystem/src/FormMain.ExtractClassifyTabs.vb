@@ -434,7 +434,7 @@ Partial Public Class FormMain
         Else
             If ListFiles.SelectedItems.Count < 3 Then MsgBox("选定的文件（夹）个数过少，无法进行分类！") : Exit Sub
         End If
-        If Function1.HaveNullCombo(ComboListClassify) Then Exit Sub
+        If ModuleShared.HaveNullCombo(ComboListClassify) Then Exit Sub
         DoClassify(Me)
     End Sub
 
