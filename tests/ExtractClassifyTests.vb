@@ -63,7 +63,7 @@ Public Class ExtractClassifyTests
         Dim Main = Open(Initial, Root, "A/1.txt", "B/2.txt")
         Try
             Directory.CreateDirectory(Path.Combine(Root, "out"))
-            CType(Main.ComboListExtract.Lines.Lines(0).Combos(0), ComboBox).SelectedIndex = 1
+            Main.ComboListExtract.Lines.Lines(0).Combos(0).SelectedIndex = 1
             Main.LimitComboExtractTo.SelectedIndex = -1
             Main.LimitComboExtractTo.Text = Path.Combine(Root, "out")
             Main.ComboExtractAction.SelectedIndex = 1
@@ -87,7 +87,7 @@ Public Class ExtractClassifyTests
                 File.SetLastWriteTime(Path.Combine(Root, T.Item1 & ".txt"), T.Item2)
             Next
             Main.ComboClassifyType2.SelectedIndex = 1
-            CType(Main.ComboListClassify.Lines(0).Combos(0), ComboBox).SelectedIndex = 1
+            Main.ComboListClassify.Lines(0).Combos(0).SelectedIndex = 1
             Main.ComboListClassify.Lines(1).Combos(0).Text = "组"
             Dim Groups As New List(Of String)
             OnModal(Sub(f) Groups.AddRange(CType(f, FormClassifyInf).TreeInf.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) String.Concat(n.Nodes.Cast(Of TreeNode).Select(Function(c) c.Text(0)).OrderBy(Function(c) c)))))

@@ -42,13 +42,13 @@ Public Class JobSlipTests
     Public Sub AndFilterOnTheExtensionSkipsANameWithoutOne()
         Open("a.txt", "b.txt", "Makefile", "c.log")
         Dim Line = Main.ComboListCommon.Lines(0)
-        CType(Line.Combos(0), ComboBox).SelectedItem = "扩展名"
+        Line.Combos(0).SelectedItem = "扩展名"
         OnModal(Sub(f)
                     Dim Form = DirectCast(f, IncludeChoose)
                     Form.ComboListChoose.Lines(0).Combos(0).Text = "txt"
                     Form.ButtonOK.PerformClick()
                 End Sub)
-        CType(Line.Combos(1), ComboBox).SelectedItem = "含有（并和）"
+        Line.Combos(1).SelectedItem = "含有（并和）"
         Click(Main.LinkChooseCommon)
         MainProgramTests.Pump(Function() Main.ListFiles.Enabled)
         Assert.True(Main.ListFiles.Enabled)
@@ -79,8 +79,8 @@ Public Class JobSlipTests
     <Fact>
     Public Sub ReplaceWithAFailingCalculationShowsTheCompilerAndLeavesTheWindowUsable()
         Open("a12.txt")
-        CType(Main.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedItem = "数" & Chr(1)
-        Dim Kind = CType(Main.ComboListReplace.Lines(1).Combos(0), ComboBox)
+        Main.ComboListReplace.Lines(0).Combos(1).SelectedItem = "数" & Chr(1)
+        Dim Kind = Main.ComboListReplace.Lines(1).Combos(0)
         Assert.Equal("数" & Chr(1), Kind.SelectedItem)
         ' The placeholder keeps the numbers as they are.
         Click(Main.LinkReplaceReplace)
@@ -103,7 +103,7 @@ Public Class JobSlipTests
         Assert.Equal({"a12.txt"}, Ticked)
         ' In 文件名, 字符（范围） up to x \ (x - 3) fails on the three letters of "a12" on the worker
         ' thread: its message comes and the name stays.
-        CType(Main.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedItem = "文件名" & Chr(1)
+        Main.ComboListReplace.Lines(0).Combos(1).SelectedItem = "文件名" & Chr(1)
         OnModal(Sub(f)
                     Dim Form = DirectCast(f, FormScopeStr)
                     OnModal(Sub(math)
@@ -113,7 +113,7 @@ Public Class JobSlipTests
                     Form.ComboTo.SelectedIndex = 2
                     Form.ButtonOK.PerformClick()
                 End Sub)
-        CType(Main.ComboListReplace.Lines(1).Combos(0), ComboBox).SelectedItem = "字符（范围）" & Chr(1)
+        Main.ComboListReplace.Lines(1).Combos(0).SelectedItem = "字符（范围）" & Chr(1)
         Texts = Messages(Sub() Click(Main.LinkReplaceReplace), 1)
         MainProgramTests.Pump(Function() Main.ListFiles.Enabled AndAlso Texts.Count = 1)
         Assert.Contains("执行应用模块", Texts.Single)
@@ -124,7 +124,7 @@ Public Class JobSlipTests
     Public Sub APreviewWhoseFunctionFailsKeepsTheNames()
         Open("a.mp3")
         OnModal(Sub(f) DirectCast(f, FormMP3Tag).ButtonOK.PerformClick())
-        CType(Main.ComboListCommon.Lines(1).Combos(0), ComboBox).SelectedItem = "MP3信息"
+        Main.ComboListCommon.Lines(1).Combos(0).SelectedItem = "MP3信息"
         ' An empty a.mp3 has no tag to read.
         Dim Texts = Messages(Sub() Click(Main.LinkChangeCommon), 1)
         MainProgramTests.Pump(Function() Main.ListFiles.Enabled AndAlso Texts.Count = 1)
@@ -149,7 +149,7 @@ Public Class JobSlipTests
         Assert.True(Main.ListFiles.Enabled)
         ' a.txt alone onto b.txt, which is there: the move fails and a.txt comes back.
         Main.ListFiles.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "a.txt").Checked = True
-        Dim Name = CType(Main.ComboListCommon.Lines(1).Combos(0), ComboBox)
+        Dim Name = Main.ComboListCommon.Lines(1).Combos(0)
         Name.SelectedIndex = -1 : Name.Text = "b.txt"
         Click(Main.LinkChangeCommon)
         MainProgramTests.Pump(Function() Main.ButtonSaveChange.Enabled)

@@ -373,7 +373,7 @@ Partial Public Class FormMain
                         End Select
                 End Select
             Case 1
-                Select Case CType(ComboListReplace.Lines.Lines(0).Combos(1), ComboBox).SelectedIndex
+                Select Case ComboListReplace.Lines.Lines(0).Combos(1).SelectedIndex
                     Case -1
                         If tmpCombo.SelectedIndex > -1 Then
                             Value3 = ReplaceFunctions0(tmpCombo.SelectedIndex).SetInformation(tag)
@@ -492,9 +492,9 @@ Partial Public Class FormMain
                         End If
                     Case 6, 7
                         SetComboLine2FormatReplace(Me)
-                        Select Case CType(sender.Lin.Combos(sender.Ind), ComboBox).SelectedIndex
+                        Select Case sender.Lin.Combos(sender.Ind).SelectedIndex
                             Case 6
-                                FormatCode = New FormStrLength(CType(sender.Lin.Combos(sender.Ind), ComboBox))
+                                FormatCode = New FormStrLength(sender.Lin.Combos(sender.Ind))
                                 FormatCode.ShowDialog(Me)
                                 FormatCode.Dispose()
                         End Select
@@ -516,7 +516,7 @@ Partial Public Class FormMain
                         End If
                 End Select
             Case 2
-                Select Case CType(ComboListReplace.Lines.Lines(0).Combos(1), ComboBox).SelectedIndex
+                Select Case ComboListReplace.Lines.Lines(0).Combos(1).SelectedIndex
                     Case 6, 7
                         ' GetFormatTypeReplace maps this line-2 position to a line-1 combo
                         ' (ComboIndex, negative for none) and a table index (SelectIndex). The
@@ -524,7 +524,7 @@ Partial Public Class FormMain
                         ' all using ReplaceFunctions0.
                         tmpFormat = GetFormatTypeReplace(Me, sender.Ind, False)
                         If tmpFormat.ComboIndex >= 0 Then
-                            Select Case CType(ComboListReplace.Lines.Lines(1).Combos(tmpFormat.ComboIndex), ComboBox).SelectedIndex
+                            Select Case ComboListReplace.Lines.Lines(1).Combos(tmpFormat.ComboIndex).SelectedIndex
                                 Case -1, 6, 7
                                     If tmpCombo.SelectedIndex > -1 Then
                                         ' The table is indexed by tmpFormat.SelectIndex, while the
@@ -652,7 +652,7 @@ Partial Public Class FormMain
         ' Text that matches no entry leaves SelectedIndex at -1, so typing is handled as an index
         ' change and reaches the -1 cases. Text set by the index handler itself comes back here
         ' while Changing is True and returns at once.
-        If CType(sender.Lin.Combos(sender.Ind), ComboBox).SelectedIndex = -1 Then
+        If sender.Lin.Combos(sender.Ind).SelectedIndex = -1 Then
             ComboListReplace_Combo_IndexChanged(sender, e)
         End If
     End Sub

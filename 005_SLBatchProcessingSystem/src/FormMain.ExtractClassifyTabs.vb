@@ -11,7 +11,7 @@ Partial Public Class FormMain
             If .Lines.Count < 3 Then Exit Sub
             With .Lines(0)
                 If .ComboCount < 2 Then Exit Sub
-                Select Case CType(.Combos(1), ComboBox).SelectedIndex
+                Select Case .Combos(1).SelectedIndex
                     Case 6, 7
                         Select Case sender.Lin.Index
                             Case 1
@@ -33,7 +33,7 @@ Partial Public Class FormMain
     Private Sub LinkReplaceReplace_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkReplaceReplace.LinkClicked
         ' This assumes the first line already holds a second combo. Empty text there cancels the
         ' replace.
-        If CType(ComboListReplace.Lines(0).Combos(1), ComboBox).Text = "" Then Exit Sub
+        If ComboListReplace.Lines(0).Combos(1).Text = "" Then Exit Sub
         ReplaceReplace(Me)
     End Sub
 
@@ -134,12 +134,12 @@ Partial Public Class FormMain
                             ' The line starts with a choice selected. Changing is set, so if this
                             ' raises Combo_IndexChanged, that handler returns without calling
                             ' SetInformation.
-                            CType(.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(0).AddCombo(-1).SelectedIndex = 0
                             For Each Item In ReplaceFunctions0
                                 .Lines(2).DefaultComboItems.Add(Item.FunctionName)
                             Next
                             .Lines(2).DefaultToolTipText = RenameFileToolTip
-                            CType(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(2).AddCombo(-1).SelectedIndex = 0
                         Case 1
                             .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
                             .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
@@ -149,16 +149,16 @@ Partial Public Class FormMain
                             .Lines(2).EnableContextMenu = True
                             .Lines(0).AddCombo(-1)
                             For Each Item In DateTypeStr
-                                CType(.Lines(0).Combos(0), ComboBox).Items.Add(Item)
+                                .Lines(0).Combos(0).Items.Add(Item)
                             Next
-                            CType(.Lines(0).Combos(0), ComboBox).SelectedIndex = 0
+                            .Lines(0).Combos(0).SelectedIndex = 0
                             .Lines(0).AddCombo(-1)
                             ' Items are the integers 0 to 10, so each item's index equals its
                             ' value. Index 8 therefore selects the value 8.
                             For a As Integer = 0 To 10
-                                CType(.Lines(0).Combos(1), ComboBox).Items.Add(a)
+                                .Lines(0).Combos(1).Items.Add(a)
                             Next
-                            CType(.Lines(0).Combos(1), ComboBox).SelectedIndex = 8
+                            .Lines(0).Combos(1).SelectedIndex = 8
                             .Lines(0).Combos(1).ToolTipText = SensiToopTip
                             For Each Item In Classify_ReNameDate_Str
                                 .Lines(1).DefaultComboItems.Add(Item)
@@ -169,7 +169,7 @@ Partial Public Class FormMain
                             Next
                             .Lines(2).DefaultToolTipText = RenameFileToolTip
                             .Lines(1).AddCombo(-1)
-                            CType(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(2).AddCombo(-1).SelectedIndex = 0
                         Case 2
                             .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
                             .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
@@ -179,9 +179,9 @@ Partial Public Class FormMain
                             .Lines(2).EnableContextMenu = True
                             .Lines(0).AddCombo(-1)
                             For a As Integer = 0 To 10
-                                CType(.Lines(0).Combos(0), ComboBox).Items.Add(a)
+                                .Lines(0).Combos(0).Items.Add(a)
                             Next
-                            CType(.Lines(0).Combos(0), ComboBox).SelectedIndex = 8
+                            .Lines(0).Combos(0).SelectedIndex = 8
                             .Lines(0).Combos(0).ToolTipText = SensiToopTip
                             For Each Item In Classify_ReNameFileLength_Str
                                 .Lines(1).DefaultComboItems.Add(Item)
@@ -192,7 +192,7 @@ Partial Public Class FormMain
                             Next
                             .Lines(2).DefaultToolTipText = RenameFileToolTip
                             .Lines(1).AddCombo(-1)
-                            CType(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(2).AddCombo(-1).SelectedIndex = 0
                         Case 3
                             .Lines(0).DefaultDropDownStyle = ComboBoxStyle.DropDownList
                             .Lines(1).DefaultDropDownStyle = ComboBoxStyle.DropDown
@@ -202,9 +202,9 @@ Partial Public Class FormMain
                             .Lines(2).EnableContextMenu = True
                             .Lines(0).AddCombo(-1)
                             For a As Integer = 0 To 10
-                                CType(.Lines(0).Combos(0), ComboBox).Items.Add(a)
+                                .Lines(0).Combos(0).Items.Add(a)
                             Next
-                            CType(.Lines(0).Combos(0), ComboBox).SelectedIndex = 8
+                            .Lines(0).Combos(0).SelectedIndex = 8
                             .Lines(0).Combos(0).ToolTipText = SensiToopTip
                             For Each Item In Classify_ReNameNameLength_Str
                                 .Lines(1).DefaultComboItems.Add(Item)
@@ -215,7 +215,7 @@ Partial Public Class FormMain
                             Next
                             .Lines(2).DefaultToolTipText = RenameFileToolTip
                             .Lines(1).AddCombo(-1)
-                            CType(.Lines(2).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(2).AddCombo(-1).SelectedIndex = 0
                         Case Else
                             Dim TempObj As Object
                             Dim PreviousObj As Object
@@ -248,7 +248,7 @@ Partial Public Class FormMain
                                 .Lines(0).DefaultComboItems.Add(Item.FunctionName)
                             Next
                             .Lines(0).DefaultToolTipText = RenameFileToolTip
-                            CType(.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
+                            .Lines(0).AddCombo(-1).SelectedIndex = 0
                     End Select
             End Select
         End With
@@ -263,7 +263,7 @@ Partial Public Class FormMain
                         Case 0
                             If sender.Lin.Index <> 0 Then Exit Sub
                             .Lines(1).InsertCombo(sender.Ind, -1)
-                            CType(sender.Lin.Combos(sender.Ind), ComboBox).SelectedIndex = 0
+                            sender.Lin.Combos(sender.Ind).SelectedIndex = 0
                         Case Else
                     End Select
                 Case Else

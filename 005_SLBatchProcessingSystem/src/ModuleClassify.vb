@@ -86,28 +86,28 @@ Module ModuleClassify
                         Case 0
                             Dim Data1(.ComboListClassify.Lines(0).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
-                                Data1(I).Index = CType(.ComboListClassify.Lines(0).Combos(I), ComboBox).SelectedIndex
+                                Data1(I).Index = .ComboListClassify.Lines(0).Combos(I).SelectedIndex
                                 ' The index selects from StrChooseFunctions. The filter's
                                 ' parameters are kept in the combo's Tag.
-                                Data1(I).Data = New FunctionWorker(StrChooseFunctions(Data1(I).Index), CType(CType(.ComboListClassify.Lines(0).Combos(I), Control).Tag, ChooseData).Data, Nothing)
+                                Data1(I).Data = New FunctionWorker(StrChooseFunctions(Data1(I).Index), CType(.ComboListClassify.Lines(0).Combos(I).Tag, ChooseData).Data, Nothing)
                             Next
 
                             Dim Data2(.ComboListClassify.Lines(1).ComboCount - 1) As String
                             For I As Integer = 0 To Data1.Count - 1
-                                Data2(I) = CType(.ComboListClassify.Lines(1).Combos(I), ComboBox).Text
+                                Data2(I) = .ComboListClassify.Lines(1).Combos(I).Text
                             Next
 
                             Dim Data3(.ComboListClassify.Lines(2).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To .ComboListClassify.Lines(2).ComboCount - 1
-                                Data3(I) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(2).Combos(I), ComboBox).SelectedIndex}
+                                Data3(I) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(2).Combos(I).SelectedIndex}
                                 ' SelectedIndex -1 means the user typed free text, which is used
                                 ' as is. Any other index builds a ReplaceFunctions0 worker with
                                 ' the parameters from the Tag.
                                 Select Case Data3(I).Index
                                     Case -1
-                                        Data3(I).Data = CType(.ComboListClassify.Lines(2).Combos(I), ComboBox).Text
+                                        Data3(I).Data = .ComboListClassify.Lines(2).Combos(I).Text
                                     Case Else
-                                        Data3(I).Data = New FunctionWorker(ReplaceFunctions0(Data3(I).Index), CType(CType(.ComboListClassify.Lines(2).Combos(I), Control).Tag, ChooseData).Data, Nothing)
+                                        Data3(I).Data = New FunctionWorker(ReplaceFunctions0(Data3(I).Index), CType(.ComboListClassify.Lines(2).Combos(I).Tag, ChooseData).Data, Nothing)
                                 End Select
                             Next
 
@@ -120,80 +120,80 @@ Module ModuleClassify
                         Case 1
                             Dim Data1(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
-                                Data1(I) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(1).Combos(I), ComboBox).SelectedIndex}
+                                Data1(I) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(1).Combos(I).SelectedIndex}
                                 Select Case Data1(I).Index
                                     Case -1
-                                        Data1(I).Data = CType(.ComboListClassify.Lines(1).Combos(I), ComboBox).Text
+                                        Data1(I).Data = .ComboListClassify.Lines(1).Combos(I).Text
                                     ' In date mode, indices 0 and 1 pick the smallest and largest
                                     ' date. Their Tag data is the format string later passed to
                                     ' Date.ToString.
                                     Case 0, 1
-                                        Data1(I).Data = CType(CType(.ComboListClassify.Lines(1).Combos(I), Control).Tag, ChooseData).Data
+                                        Data1(I).Data = CType(.ComboListClassify.Lines(1).Combos(I).Tag, ChooseData).Data
                                 End Select
                             Next
 
                             Dim Data2(.ComboListClassify.Lines(2).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To .ComboListClassify.Lines(2).ComboCount - 1
-                                Data2(I) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(2).Combos(I), ComboBox).SelectedIndex}
+                                Data2(I) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(2).Combos(I).SelectedIndex}
                                 Select Case Data2(I).Index
                                     Case -1
-                                        Data2(I).Data = CType(.ComboListClassify.Lines(2).Combos(I), ComboBox).Text
+                                        Data2(I).Data = .ComboListClassify.Lines(2).Combos(I).Text
                                     Case Else
-                                        Data2(I).Data = New FunctionWorker(ReplaceFunctions0(Data2(I).Index), CType(CType(.ComboListClassify.Lines(2).Combos(I), Control).Tag, ChooseData).Data, Nothing)
+                                        Data2(I).Data = New FunctionWorker(ReplaceFunctions0(Data2(I).Index), CType(.ComboListClassify.Lines(2).Combos(I).Tag, ChooseData).Data, Nothing)
                                 End Select
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType3(AddressOf Classify_Single_1)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), CType(CType(.ComboListClassify.Lines(0).Combos(0), Control), ComboBox).SelectedIndex, Data1, Data2, CType((10 - CType(CType(.ComboListClassify.Lines(0).Combos(1), Control), ComboBox).SelectedIndex), Integer), .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), .ComboListClassify.Lines(0).Combos(0).SelectedIndex, Data1, Data2, 10 - .ComboListClassify.Lines(0).Combos(1).SelectedIndex, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
                         Case 2
                             Dim Data1(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
-                                Data1(I) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(1).Combos(I), ComboBox).SelectedIndex}
+                                Data1(I) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(1).Combos(I).SelectedIndex}
                                 ' Size and length modes take only typed text from this line. For
                                 ' other indices Data stays empty, and naming decides by Index
                                 ' alone.
                                 Select Case Data1(I).Index
                                     Case -1
-                                        Data1(I).Data = CType(.ComboListClassify.Lines(1).Combos(I), ComboBox).Text
+                                        Data1(I).Data = .ComboListClassify.Lines(1).Combos(I).Text
                                 End Select
                             Next
 
                             Dim Data2(.ComboListClassify.Lines(2).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To .ComboListClassify.Lines(2).ComboCount - 1
-                                Data2(I) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(2).Combos(I), ComboBox).SelectedIndex}
+                                Data2(I) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(2).Combos(I).SelectedIndex}
                                 Select Case Data2(I).Index
                                     Case -1
-                                        Data2(I).Data = CType(.ComboListClassify.Lines(2).Combos(I), ComboBox).Text
+                                        Data2(I).Data = .ComboListClassify.Lines(2).Combos(I).Text
                                     Case Else
-                                        Data2(I).Data = New FunctionWorker(ReplaceFunctions0(Data2(I).Index), CType(CType(.ComboListClassify.Lines(2).Combos(I), Control).Tag, ChooseData).Data, Nothing)
+                                        Data2(I).Data = New FunctionWorker(ReplaceFunctions0(Data2(I).Index), CType(.ComboListClassify.Lines(2).Combos(I).Tag, ChooseData).Data, Nothing)
                                 End Select
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType2(AddressOf Classify_Single_2)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, CType((10 - CType(CType(.ComboListClassify.Lines(0).Combos(0), Control), ComboBox).SelectedIndex), Integer), .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, 10 - .ComboListClassify.Lines(0).Combos(0).SelectedIndex, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
                         Case 3
                             Dim Data1(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
-                                Data1(I) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(1).Combos(I), ComboBox).SelectedIndex}
+                                Data1(I) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(1).Combos(I).SelectedIndex}
                                 Select Case Data1(I).Index
                                     Case -1
-                                        Data1(I).Data = CType(.ComboListClassify.Lines(1).Combos(I), ComboBox).Text
+                                        Data1(I).Data = .ComboListClassify.Lines(1).Combos(I).Text
                                 End Select
                             Next
 
                             Dim Data2(.ComboListClassify.Lines(2).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To .ComboListClassify.Lines(2).ComboCount - 1
-                                Data2(I) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(2).Combos(I), ComboBox).SelectedIndex}
+                                Data2(I) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(2).Combos(I).SelectedIndex}
                                 Select Case Data2(I).Index
                                     Case -1
-                                        Data2(I).Data = CType(.ComboListClassify.Lines(2).Combos(I), ComboBox).Text
+                                        Data2(I).Data = .ComboListClassify.Lines(2).Combos(I).Text
                                     Case Else
-                                        Data2(I).Data = New FunctionWorker(ReplaceFunctions0(Data2(I).Index), CType(CType(.ComboListClassify.Lines(2).Combos(I), Control).Tag, ChooseData).Data, Nothing)
+                                        Data2(I).Data = New FunctionWorker(ReplaceFunctions0(Data2(I).Index), CType(.ComboListClassify.Lines(2).Combos(I).Tag, ChooseData).Data, Nothing)
                                 End Select
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType2(AddressOf Classify_Single_3)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, CType((10 - CType(CType(.ComboListClassify.Lines(0).Combos(0), Control), ComboBox).SelectedIndex), Integer), .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, 10 - .ComboListClassify.Lines(0).Combos(0).SelectedIndex, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
                         Case Else
                             Dim ExtractData As FunctionWorker
                             If Owner.RadioFile.Checked Then
@@ -207,12 +207,12 @@ Module ModuleClassify
                             End If
                             Dim ReNameData(.ComboListClassify.Lines(0).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To .ComboListClassify.Lines(0).ComboCount - 1
-                                ReNameData(I) = New ChooseData With {.Index = CType(Owner.ComboListClassify.Lines(0).Combos(I), ComboBox).SelectedIndex}
+                                ReNameData(I) = New ChooseData With {.Index = Owner.ComboListClassify.Lines(0).Combos(I).SelectedIndex}
                                 Select Case ReNameData(I).Index
                                     Case -1
-                                        ReNameData(I).Data = CType(.ComboListClassify.Lines(0).Combos(I), ComboBox).Text
+                                        ReNameData(I).Data = .ComboListClassify.Lines(0).Combos(I).Text
                                     Case Else
-                                        ReNameData(I).Data = New FunctionWorker(ReplaceFunctions0(ReNameData(I).Index), CType(CType(.ComboListClassify.Lines(0).Combos(I), Control).Tag, ChooseData).Data, Nothing)
+                                        ReNameData(I).Data = New FunctionWorker(ReplaceFunctions0(ReNameData(I).Index), CType(.ComboListClassify.Lines(0).Combos(I).Tag, ChooseData).Data, Nothing)
                                 End Select
                             Next
                             Dim ClassifyWork As New ClassifyWorkType1(AddressOf Classify_Single_Else)

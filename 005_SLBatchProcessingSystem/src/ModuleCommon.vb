@@ -90,11 +90,11 @@ Module ModuleCommon
             End Select
 
             ' Index 0 assumes each function array has at least one entry.
-            CType(.ComboListCommon.Lines(0).Combos(0), ComboBox).SelectedIndex = 0
-            CType(.ComboListCommon.Lines(0).Combos(1), ComboBox).SelectedIndex = 0
+            .ComboListCommon.Lines(0).Combos(0).SelectedIndex = 0
+            .ComboListCommon.Lines(0).Combos(1).SelectedIndex = 0
             ' The naming line was cleared above, so one fresh combo is added with the first
             ' function selected.
-            CType(.ComboListCommon.Lines(1).AddCombo(-1), ComboBox).SelectedIndex = 0
+            .ComboListCommon.Lines(1).AddCombo(-1).SelectedIndex = 0
 
             .TabCommon.Refresh()
         End With
@@ -113,9 +113,9 @@ Module ModuleCommon
         ' the same order RefreshCommon added them.
         With Owner.ComboListCommon.Lines(0)
             If Owner.RadioFile.Checked Then
-                Function1 = RangeFileFunctions(CType(.Combos(0), ComboBox).SelectedIndex)
+                Function1 = RangeFileFunctions(.Combos(0).SelectedIndex)
             Else
-                Function1 = RangeFoldFunctions(CType(.Combos(0), ComboBox).SelectedIndex)
+                Function1 = RangeFoldFunctions(.Combos(0).SelectedIndex)
             End If
 
             ' A combo with no Tag passes Nothing as its limit data.
@@ -126,9 +126,9 @@ Module ModuleCommon
             End If
 
             If Owner.RadioFile.Checked Then
-                Function2 = ChooseFileFunctions(CType(.Combos(1), ComboBox).SelectedIndex)
+                Function2 = ChooseFileFunctions(.Combos(1).SelectedIndex)
             Else
-                Function2 = ChooseFoldFunctions(CType(.Combos(1), ComboBox).SelectedIndex)
+                Function2 = ChooseFoldFunctions(.Combos(1).SelectedIndex)
             End If
 
             If .Combos(1).Tag Is Nothing Then
@@ -199,14 +199,14 @@ Module ModuleCommon
 
             If .RadioFile.Checked Then
                 For I As Integer = 0 To .ComboListCommon.Lines(1).ComboCount - 1
-                    Dim TmpControl As Integer = CType(.ComboListCommon.Lines(1).Combos(I), ComboBox).SelectedIndex
+                    Dim TmpControl As Integer = .ComboListCommon.Lines(1).Combos(I).SelectedIndex
 
                     ' SelectedIndex -1 means the user typed free text rather than picking a
                     ' function, so the text is used as it stands.
                     If TmpControl = -1 Then
                         With DataParameter(I)
                             .Index = -1
-                            .Data = CType(Owner.ComboListCommon.Lines(1).Combos(I), ComboBox).Text
+                            .Data = Owner.ComboListCommon.Lines(1).Combos(I).Text
                         End With
                     Else
                         Try
@@ -215,7 +215,7 @@ Module ModuleCommon
                                 ' The SelectedIndex indexes CommonFileFunctions directly. This
                                 ' relies on the combo items being filled in that same order by
                                 ' RefreshCommon.
-                                .Data = New FunctionWorker(CommonFileFunctions(CType(Owner.ComboListCommon.Lines(1).Combos(I), ComboBox).SelectedIndex), CType(CType(Owner.ComboListCommon.Lines(1).Combos(I), ComboBox).Tag, ChooseData).Data, Nothing)
+                                .Data = New FunctionWorker(CommonFileFunctions(Owner.ComboListCommon.Lines(1).Combos(I).SelectedIndex), CType(Owner.ComboListCommon.Lines(1).Combos(I).Tag, ChooseData).Data, Nothing)
                             End With
                         Catch ex As Exception
                             MsgBox("执行应用模块：" + ex.Source + "时发生致命错误：" + vbCrLf + ex.Message + vbCrLf + "执行的工作即将中断！")
@@ -226,18 +226,18 @@ Module ModuleCommon
                 Next
             Else
                 For I As Integer = 0 To .ComboListCommon.Lines(1).ComboCount - 1
-                    Dim TmpControl As Integer = CType(.ComboListCommon.Lines(1).Combos(I), ComboBox).SelectedIndex
+                    Dim TmpControl As Integer = .ComboListCommon.Lines(1).Combos(I).SelectedIndex
 
                     If TmpControl = -1 Then
                         With DataParameter(I)
                             .Index = -1
-                            .Data = CType(Owner.ComboListCommon.Lines(1).Combos(I), ComboBox).Text
+                            .Data = Owner.ComboListCommon.Lines(1).Combos(I).Text
                         End With
                     Else
                         Try
                             With DataParameter(I)
                                 .Index = 0
-                                .Data = New FunctionWorker(CommonFoldFunctions(CType(Owner.ComboListCommon.Lines(1).Combos(I), ComboBox).SelectedIndex), CType(CType(Owner.ComboListCommon.Lines(1).Combos(I), ComboBox).Tag, ChooseData).Data, Nothing)
+                                .Data = New FunctionWorker(CommonFoldFunctions(Owner.ComboListCommon.Lines(1).Combos(I).SelectedIndex), CType(Owner.ComboListCommon.Lines(1).Combos(I).Tag, ChooseData).Data, Nothing)
                             End With
                         Catch ex As Exception
                             MsgBox("执行应用模块：" + ex.Source + "时发生致命错误：" + vbCrLf + ex.Message + vbCrLf + "执行的工作即将中断！")

@@ -45,7 +45,7 @@ Module ModuleExtract
                 .Lines.Lines(0).AddCombo(-1)
             End With
             '更名后缀
-            CType(.LimitComboExtractTo, ComboBox).SelectedIndex = 0
+            .LimitComboExtractTo.SelectedIndex = 0
             '动作
             .ComboExtractAction.SelectedIndex = 0
         End With
@@ -57,7 +57,7 @@ Module ModuleExtract
                 ' Outside file mode the rename line is reset to a single combo at index 0, the
                 ' item name.
                 .ComboListExtract.Lines.Lines(0).Clear()
-                CType(.ComboListExtract.Lines.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
+                .ComboListExtract.Lines.Lines(0).AddCombo(-1).SelectedIndex = 0
             End If
         End With
     End Sub
@@ -218,9 +218,9 @@ Module ModuleExtract
         Dim ExtractPath As String
         ' Index -1 means a typed path and 0 means the source folder held in TextPath.Tag. Only
         ' these two indices assign ExtractPath.
-        Select Case CType(Owner.LimitComboExtractTo, ComboBox).SelectedIndex
+        Select Case Owner.LimitComboExtractTo.SelectedIndex
             Case -1
-                ExtractPath = CType(Owner.LimitComboExtractTo, ComboBox).Text
+                ExtractPath = Owner.LimitComboExtractTo.Text
             Case 0
                 ExtractPath = DirectCast(Owner.TextPath.Tag, String)
         End Select
@@ -229,10 +229,10 @@ Module ModuleExtract
         For I As Integer = 0 To Owner.ComboListExtract.Lines.Lines(0).ComboCount - 1
             ' Only typed segments (-1) carry text in Data. The others are resolved from each path
             ' in GetRenameName.
-            RenameData(I) = New ChooseData With {.Index = CType(Owner.ComboListExtract.Lines.Lines(0).Combos(I), ComboBox).SelectedIndex}
+            RenameData(I) = New ChooseData With {.Index = Owner.ComboListExtract.Lines.Lines(0).Combos(I).SelectedIndex}
             Select Case RenameData(I).Index
                 Case -1
-                    RenameData(I).Data = CType(Owner.ComboListExtract.Lines.Lines(0).Combos(I), ComboBox).Text
+                    RenameData(I).Data = Owner.ComboListExtract.Lines.Lines(0).Combos(I).Text
             End Select
         Next
         '项目的处理方式
@@ -251,7 +251,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 Else
@@ -261,7 +261,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 End If
@@ -277,7 +277,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 Else
@@ -288,7 +288,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 End If
@@ -302,7 +302,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 Else
@@ -313,7 +313,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 End If
@@ -327,7 +327,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 Else
@@ -338,7 +338,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 End If
@@ -354,7 +354,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 Else
@@ -365,7 +365,7 @@ Module ModuleExtract
                                         ExtractPath, _
                                         CType(Owner.ComboExtractChoose.Tag, ChooseData), _
                                         RenameData, _
-                                        CBool(Owner.ComboExtractAction.SelectedIndex = 0), _
+                                        Owner.ComboExtractAction.SelectedIndex = 0, _
                                         RTAction, _
                                         Nothing, Nothing)
                 End If

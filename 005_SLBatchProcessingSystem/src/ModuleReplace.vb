@@ -56,10 +56,10 @@ Module ModuleReplace
         Owner.ComboListReplace.Lines.IntervalValue = 13
         Dim Line As ControlLibrary.ComboLine : Dim CB As ControlLibrary.LimitCombo
         Line = Owner.ComboListReplace.Lines.Add : Line.EnableContextMenu = False : Line.DefaultForbiddenString = ForbiddenString
-        CType(Line.AddCombo(-1), ComboBox).DropDownStyle = ComboBoxStyle.DropDownList : CB = Line.AddCombo(-1)
+        Line.AddCombo(-1).DropDownStyle = ComboBoxStyle.DropDownList : CB = Line.AddCombo(-1)
         Dim str As String
         For Each str In ReplaceRangeStr
-            CType(CB, ComboBox).Items.Add(str)
+            CB.Items.Add(str)
         Next
         Owner.ComboListReplace.Lines.Add() : Owner.ComboListReplace.Lines.Add()
         Owner.ComboListReplace.Lines(1).DefaultForbiddenString = ForbiddenString
@@ -74,31 +74,31 @@ Module ModuleReplace
             ClearLines12Replace(Owner)
             If Not .RadioFile.Checked Then
                 Dim CB As ControlLibrary.LimitCombo = .ComboListReplace.Lines(0).Combos(0)
-                CType(CB, ComboBox).Items.Clear()
+                CB.Items.Clear()
                 Dim Function0 As FunctionData
-                For Each Function0 In RangeFoldFunctions : CType(CB, ComboBox).Items.Add(Function0.FunctionName) : Next
-                CB = .ComboListReplace.Lines(0).Combos(1) : CType(CB, ComboBox).Items.Clear()
+                For Each Function0 In RangeFoldFunctions : CB.Items.Add(Function0.FunctionName) : Next
+                CB = .ComboListReplace.Lines(0).Combos(1) : CB.Items.Clear()
                 Dim str, str2 As String
                 ' Order matters here: six range kinds at 0 to 5, two format kinds at 6 and 7, then
                 ' range functions from 8.
-                For Each str In ReplaceRangeStr : CType(CB, ComboBox).Items.Add(str & Chr(1)) : Next
-                For Each str2 In ReplaceFormatStr : CType(CB, ComboBox).Items.Add(str2 & Chr(1)) : Next
-                For Each Function0 In RangeFoldFunctions : CType(CB, ComboBox).Items.Add(Function0.FunctionName & Chr(1)) : Next
+                For Each str In ReplaceRangeStr : CB.Items.Add(str & Chr(1)) : Next
+                For Each str2 In ReplaceFormatStr : CB.Items.Add(str2 & Chr(1)) : Next
+                For Each Function0 In RangeFoldFunctions : CB.Items.Add(Function0.FunctionName & Chr(1)) : Next
             ElseIf .RadioFile.Checked = True Then
                 Dim CB As ControlLibrary.LimitCombo = .ComboListReplace.Lines(0).Combos(0)
-                CType(CB, ComboBox).Items.Clear()
+                CB.Items.Clear()
                 Dim Function0 As FunctionData
-                For Each Function0 In RangeFileFunctions : CType(CB, ComboBox).Items.Add(Function0.FunctionName) : Next
-                CB = .ComboListReplace.Lines(0).Combos(1) : CType(CB, ComboBox).Items.Clear()
+                For Each Function0 In RangeFileFunctions : CB.Items.Add(Function0.FunctionName) : Next
+                CB = .ComboListReplace.Lines(0).Combos(1) : CB.Items.Clear()
                 Dim str, str2 As String
-                For Each str In ReplaceRangeStr : CType(CB, ComboBox).Items.Add(str & Chr(1)) : Next
-                For Each str2 In ReplaceFormatStr : CType(CB, ComboBox).Items.Add(str2 & Chr(1)) : Next
-                For Each Function0 In RangeFileFunctions : CType(CB, ComboBox).Items.Add(Function0.FunctionName & Chr(1)) : Next
+                For Each str In ReplaceRangeStr : CB.Items.Add(str & Chr(1)) : Next
+                For Each str2 In ReplaceFormatStr : CB.Items.Add(str2 & Chr(1)) : Next
+                For Each Function0 In RangeFileFunctions : CB.Items.Add(Function0.FunctionName & Chr(1)) : Next
             End If
-            CType(.ComboListReplace.Lines(0).Combos(0), ComboBox).SelectedIndex = 0
+            .ComboListReplace.Lines(0).Combos(0).SelectedIndex = 0
             ' Assigning a space first makes the empty-string assignment a real change even when
             ' the box was already empty, so text-change handling runs every time.
-            CType(.ComboListReplace.Lines(0).Combos(1), ComboBox).Text = " " : CType(.ComboListReplace.Lines(0).Combos(1), ComboBox).Text = ""
+            .ComboListReplace.Lines(0).Combos(1).Text = " " : .ComboListReplace.Lines(0).Combos(1).Text = ""
             .TabCommon.Refresh()
         End With
     End Sub
@@ -107,49 +107,49 @@ Module ModuleReplace
         With Owner.ComboListReplace.Lines(1) : ClearLines12Replace(Owner)
             Dim Function0 As FunctionData
             For Each Function0 In ReplaceFunctions0 : .DefaultComboItems.Add(Function0.FunctionName & Chr(1)) : Next
-            CType(.AddCombo(-1), ComboBox).SelectedIndex = 0
+            .AddCombo(-1).SelectedIndex = 0
         End With
     End Sub
     Friend Sub SetComboLine1_Ch_Replace(ByRef Owner As FormMain)
         With Owner.ComboListReplace.Lines(1) : ClearLines12Replace(Owner)
             Dim Function0 As FunctionData
             For Each Function0 In ReplaceFunctions1 : .DefaultComboItems.Add(Function0.FunctionName & Chr(1)) : Next
-            CType(.AddCombo(-1), ComboBox).SelectedIndex = 0
+            .AddCombo(-1).SelectedIndex = 0
         End With
     End Sub
     Friend Sub SetComboLine1_Num_Replace(ByRef Owner As FormMain)
         With Owner.ComboListReplace.Lines(1) : ClearLines12Replace(Owner)
             Dim Function0 As FunctionData
             For Each Function0 In ReplaceFunctions2 : .DefaultComboItems.Add(Function0.FunctionName & Chr(1)) : Next
-            CType(.AddCombo(-1), ComboBox).SelectedIndex = 0
+            .AddCombo(-1).SelectedIndex = 0
         End With
     End Sub
     Friend Sub SetComboLine1_Letter_Replace(ByRef Owner As FormMain)
         With Owner.ComboListReplace.Lines(1) : ClearLines12Replace(Owner)
             Dim Function0 As FunctionData
             For Each Function0 In ReplaceFunctions3 : .DefaultComboItems.Add(Function0.FunctionName & Chr(1)) : Next
-            CType(.AddCombo(-1), ComboBox).SelectedIndex = 0
+            .AddCombo(-1).SelectedIndex = 0
         End With
     End Sub
     Friend Sub SetComboLine1_Sentence_Replace(ByRef Owner As FormMain)
         With Owner.ComboListReplace.Lines(1) : ClearLines12Replace(Owner)
             Dim Function0 As FunctionData
             For Each Function0 In ReplaceFunctions4 : .DefaultComboItems.Add(Function0.FunctionName & Chr(1)) : Next
-            CType(.AddCombo(-1), ComboBox).SelectedIndex = 0
+            .AddCombo(-1).SelectedIndex = 0
         End With
     End Sub
     Friend Sub SetComboLine1_Number_Replace(ByRef Owner As FormMain)
         With Owner.ComboListReplace.Lines(1) : ClearLines12Replace(Owner)
             Dim Function0 As FunctionData
             For Each Function0 In ReplaceFunctions5 : .DefaultComboItems.Add(Function0.FunctionName & Chr(1)) : Next
-            CType(.AddCombo(-1), ComboBox).SelectedIndex = 0
+            .AddCombo(-1).SelectedIndex = 0
         End With
     End Sub
     Friend Sub SetComboLine1_Letters_Replace(ByRef Owner As FormMain)
         With Owner.ComboListReplace.Lines(1) : ClearLines12Replace(Owner)
             Dim Function0 As FunctionData
             For Each Function0 In ReplaceFunctions6 : .DefaultComboItems.Add(Function0.FunctionName & Chr(1)) : Next
-            CType(.AddCombo(-1), ComboBox).SelectedIndex = 0
+            .AddCombo(-1).SelectedIndex = 0
         End With
     End Sub
     Friend Sub SetComboLine1_Format_Replace(ByRef Owner As FormMain)
@@ -159,7 +159,7 @@ Module ModuleReplace
             For Each str2 In ReplaceRandomStr : .DefaultComboItems.Add(str2 & Chr(1)) : Next
             ' The same space-then-empty assignment as in RefreshReplace, so the change is always
             ' seen.
-            CType(.AddCombo(-1), ComboBox).Text = " " : CType(.Combos(0), ComboBox).Text = ""
+            .AddCombo(-1).Text = " " : .Combos(0).Text = ""
         End With
     End Sub
 
@@ -177,8 +177,8 @@ Module ModuleReplace
     ''' </summary>
     Friend Function GetFormatTypeReplace(ByRef Owner As FormMain, ByVal ComboIndex As Integer, ByVal GetData As Boolean) As ReplaceL3Format
         Dim Index1 As Integer, Index2 As Integer, i As Integer
-        With Owner.ComboListReplace : Index1 = CType(.Lines(2).Combos(ComboIndex), ComboBox).SelectedIndex
-            If Index1 = -1 Then Return New ReplaceL3Format With {.ComboIndex = -1, .Data = CType(Owner.ComboListReplace.Lines(2).Combos(ComboIndex), ComboBox).Text}
+        With Owner.ComboListReplace : Index1 = .Lines(2).Combos(ComboIndex).SelectedIndex
+            If Index1 = -1 Then Return New ReplaceL3Format With {.ComboIndex = -1, .Data = Owner.ComboListReplace.Lines(2).Combos(ComboIndex).Text}
             ' num holds the flat index of the separator slot that closes the current group. It
             ' starts at -1 and grows by the group size plus one. Example with groups of 3 and 2
             ' items: after group 0 num is 3, so index 1 gives SelectIndex 3 - 3 + 1 = 1 and index
@@ -186,7 +186,7 @@ Module ModuleReplace
             ' 6 + 4 = 0.
             Dim num As Integer = -1
             For i = 0 To .Lines(1).ComboCount - 1 : Index2 = 0
-                Select Case CType(.Lines(1).Combos(i), ComboBox).SelectedIndex
+                Select Case .Lines(1).Combos(i).SelectedIndex
                     ' Typed text (-1) and the two any-character entries (6, 7) use
                     ' ReplaceFunctions0. Pattern kinds 0 to 5 use ReplaceFunctions1 to
                     ' ReplaceFunctions6 in order. The same mapping is repeated in
@@ -212,7 +212,7 @@ Module ModuleReplace
                     ' With GetData False, or when the combo has no Tag, only the position is
                     ' returned and Data stays Nothing.
                     If GetData AndAlso .Lines(2).Combos(ComboIndex).Tag IsNot Nothing Then
-                        Select Case CType(.Lines(1).Combos(i), ComboBox).SelectedIndex
+                        Select Case .Lines(1).Combos(i).SelectedIndex
                             Case -1, 6, 7
                                 ReplaceL3Format.Data = New FunctionWorker(ReplaceFunctions0(ReplaceL3Format.SelectIndex), CType(.Lines(2).Combos(ComboIndex).Tag, ChooseData).Data, Nothing)
                             Case 0
@@ -236,7 +236,7 @@ Module ModuleReplace
         Dim i As Integer : Dim Function0, Function1, Function2 As FunctionData, Function3, Function4, Function5, Function6 As FunctionData
         With Owner.ComboListReplace.Lines(2) : .Clear() : .DefaultComboItems.Clear()
             For i = 0 To Owner.ComboListReplace.Lines(1).ComboCount - 1
-                Select Case CType(Owner.ComboListReplace.Lines(1).Combos(i), ComboBox).SelectedIndex
+                Select Case Owner.ComboListReplace.Lines(1).Combos(i).SelectedIndex
                     Case -1, 6, 7
                         For Each Function0 In ReplaceFunctions0 : .DefaultComboItems.Add(Function0.FunctionName & " " & i.ToString) : Next
                     Case 0
@@ -268,9 +268,9 @@ Module ModuleReplace
                     ' The Tag's stored parameters are used only when they were saved for the
                     ' function selected now. Otherwise the worker gets Nothing as its data.
                     If .Combos(0).Tag IsNot Nothing Then
-                        If CType(.Combos(0).Tag, ChooseData).Index = CType(.Combos(0), ComboBox).SelectedIndex Then GoTo CreateWorker
-                    End If : ReplaceRangeWorker = New FunctionWorker(RangeFileFunctions(CType(.Combos(0), ComboBox).SelectedIndex), Nothing, Nothing) : GoTo StartWork
-CreateWorker: ReplaceRangeWorker = New FunctionWorker(RangeFileFunctions(CType(.Combos(0), ComboBox).SelectedIndex), CType(.Combos(0).Tag, ChooseData).Data, Nothing)
+                        If CType(.Combos(0).Tag, ChooseData).Index = .Combos(0).SelectedIndex Then GoTo CreateWorker
+                    End If : ReplaceRangeWorker = New FunctionWorker(RangeFileFunctions(.Combos(0).SelectedIndex), Nothing, Nothing) : GoTo StartWork
+CreateWorker: ReplaceRangeWorker = New FunctionWorker(RangeFileFunctions(.Combos(0).SelectedIndex), CType(.Combos(0).Tag, ChooseData).Data, Nothing)
 StartWork:
                     Dim LVI As ListViewItem : Dim StartEndPos() As Integer
                     For Each LVI In Owner.ListFiles.CheckedItems
@@ -281,9 +281,9 @@ StartWork:
                     Next
                 Else
                     If .Combos(0).Tag IsNot Nothing Then
-                        If CType(.Combos(0).Tag, ChooseData).Index = CType(.Combos(0), ComboBox).SelectedIndex Then GoTo CreateWorker2
-                    End If : ReplaceRangeWorker = New FunctionWorker(RangeFoldFunctions(CType(.Combos(0), ComboBox).SelectedIndex), Nothing, Nothing) : GoTo StartWork2
-CreateWorker2: ReplaceRangeWorker = New FunctionWorker(RangeFoldFunctions(CType(.Combos(0), ComboBox).SelectedIndex), CType(.Combos(0).Tag, ChooseData).Data, Nothing)
+                        If CType(.Combos(0).Tag, ChooseData).Index = .Combos(0).SelectedIndex Then GoTo CreateWorker2
+                    End If : ReplaceRangeWorker = New FunctionWorker(RangeFoldFunctions(.Combos(0).SelectedIndex), Nothing, Nothing) : GoTo StartWork2
+CreateWorker2: ReplaceRangeWorker = New FunctionWorker(RangeFoldFunctions(.Combos(0).SelectedIndex), CType(.Combos(0).Tag, ChooseData).Data, Nothing)
 StartWork2:
                     Dim LVI As ListViewItem : Dim StartEndPos() As Integer
                     For Each LVI In Owner.ListFiles.CheckedItems
@@ -295,9 +295,9 @@ StartWork2:
                 ReDim RtNames(Owner.ListFiles.SelectedItems.Count - 1)
                 If Owner.RadioFile.Checked Then
                     If .Combos(0).Tag IsNot Nothing Then
-                        If CType(.Combos(0).Tag, ChooseData).Index = CType(.Combos(0), ComboBox).SelectedIndex Then GoTo CreateWorker3
-                    End If : ReplaceRangeWorker = New FunctionWorker(RangeFileFunctions(CType(.Combos(0), ComboBox).SelectedIndex), Nothing, Nothing) : GoTo StartWork3
-CreateWorker3: ReplaceRangeWorker = New FunctionWorker(RangeFileFunctions(CType(.Combos(0), ComboBox).SelectedIndex), CType(.Combos(0).Tag, ChooseData).Data, Nothing)
+                        If CType(.Combos(0).Tag, ChooseData).Index = .Combos(0).SelectedIndex Then GoTo CreateWorker3
+                    End If : ReplaceRangeWorker = New FunctionWorker(RangeFileFunctions(.Combos(0).SelectedIndex), Nothing, Nothing) : GoTo StartWork3
+CreateWorker3: ReplaceRangeWorker = New FunctionWorker(RangeFileFunctions(.Combos(0).SelectedIndex), CType(.Combos(0).Tag, ChooseData).Data, Nothing)
 StartWork3:
                     Dim LVI As ListViewItem : Dim StartEndPos() As Integer
                     For Each LVI In Owner.ListFiles.SelectedItems
@@ -306,9 +306,9 @@ StartWork3:
                     Next
                 Else
                     If .Combos(0).Tag IsNot Nothing Then
-                        If CType(.Combos(0).Tag, ChooseData).Index = CType(.Combos(0), ComboBox).SelectedIndex Then GoTo CreateWorker4
-                    End If : ReplaceRangeWorker = New FunctionWorker(RangeFoldFunctions(CType(.Combos(0), ComboBox).SelectedIndex), Nothing, Nothing) : GoTo StartWork4
-CreateWorker4: ReplaceRangeWorker = New FunctionWorker(RangeFoldFunctions(CType(.Combos(0), ComboBox).SelectedIndex), CType(.Combos(0).Tag, ChooseData).Data, Nothing)
+                        If CType(.Combos(0).Tag, ChooseData).Index = .Combos(0).SelectedIndex Then GoTo CreateWorker4
+                    End If : ReplaceRangeWorker = New FunctionWorker(RangeFoldFunctions(.Combos(0).SelectedIndex), Nothing, Nothing) : GoTo StartWork4
+CreateWorker4: ReplaceRangeWorker = New FunctionWorker(RangeFoldFunctions(.Combos(0).SelectedIndex), CType(.Combos(0).Tag, ChooseData).Data, Nothing)
 StartWork4:
                     Dim LVI As ListViewItem : Dim StartEndPos() As Integer
                     For Each LVI In Owner.ListFiles.SelectedItems
@@ -322,7 +322,7 @@ StartWork4:
     Friend Sub ReplaceReplace(ByVal Owner As FormMain)
         With Owner.ComboListReplace.Lines(1)
             Dim FileNames() As String = GetFileNames(Owner)
-            Select Case CType(Owner.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedIndex
+            Select Case Owner.ComboListReplace.Lines(0).Combos(1).SelectedIndex
                 Case -1
                     ' Each line-1 combo becomes one output piece, in combo order. With no pick the
                     ' piece is the typed text; otherwise it is a FunctionWorker from this kind's
@@ -331,34 +331,34 @@ StartWork4:
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case Else
                                 Try
-                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions0(CType(.Combos(i), ComboBox).SelectedIndex),
-                                                                         CType(CType(.Combos(i), Control).Tag, ChooseData).Data, Nothing)
+                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions0(.Combos(i).SelectedIndex),
+                                                                         CType(.Combos(i).Tag, ChooseData).Data, Nothing)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : Exit Sub
                                 End Try
                         End Select
                     Next : Dim DelDelMethod As New DoReplaceStr(AddressOf Replacef1)
                     Dim DelCompleteMethod As New ModuleCommon.DoTmpChangeName(AddressOf FinishChange)
-                    DelDelMethod.BeginInvoke(Owner, FileNames, CType(Owner.ComboListReplace.Lines(0).Combos(1), ComboBox).Text, NewData, DelCompleteMethod, Nothing, Nothing)
+                    DelDelMethod.BeginInvoke(Owner, FileNames, Owner.ComboListReplace.Lines(0).Combos(1).Text, NewData, DelCompleteMethod, Nothing, Nothing)
                 Case 0
                     Dim NewData(.ComboCount - 1) As ChooseData
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case Else
                                 Try
-                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions1(CType(.Combos(i), ComboBox).SelectedIndex),
-                                                                         CType(CType(.Combos(i), Control).Tag, ChooseData).Data, Nothing)
+                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions1(.Combos(i).SelectedIndex),
+                                                                         CType(.Combos(i).Tag, ChooseData).Data, Nothing)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : Exit Sub
                                 End Try
@@ -371,14 +371,14 @@ StartWork4:
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case Else
                                 Try
-                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions2(CType(.Combos(i), ComboBox).SelectedIndex),
-                                                                         CType(CType(.Combos(i), Control).Tag, ChooseData).Data, Nothing)
+                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions2(.Combos(i).SelectedIndex),
+                                                                         CType(.Combos(i).Tag, ChooseData).Data, Nothing)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : Exit Sub
                                 End Try
@@ -391,14 +391,14 @@ StartWork4:
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case Else
                                 Try
-                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions3(CType(.Combos(i), ComboBox).SelectedIndex),
-                                                                         CType(CType(.Combos(i), Control).Tag, ChooseData).Data, Nothing)
+                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions3(.Combos(i).SelectedIndex),
+                                                                         CType(.Combos(i).Tag, ChooseData).Data, Nothing)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : Exit Sub
                                 End Try
@@ -411,14 +411,14 @@ StartWork4:
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case Else
                                 Try
-                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions4(CType(.Combos(i), ComboBox).SelectedIndex),
-                                                                         CType(CType(.Combos(i), Control).Tag, ChooseData).Data, Nothing)
+                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions4(.Combos(i).SelectedIndex),
+                                                                         CType(.Combos(i).Tag, ChooseData).Data, Nothing)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : Exit Sub
                                 End Try
@@ -431,14 +431,14 @@ StartWork4:
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case Else
                                 Try
-                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions5(CType(.Combos(i), ComboBox).SelectedIndex),
-                                                                         CType(CType(.Combos(i), Control).Tag, ChooseData).Data, Nothing)
+                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions5(.Combos(i).SelectedIndex),
+                                                                         CType(.Combos(i).Tag, ChooseData).Data, Nothing)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : Exit Sub
                                 End Try
@@ -451,14 +451,14 @@ StartWork4:
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case Else
                                 Try
-                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions6(CType(.Combos(i), ComboBox).SelectedIndex),
-                                                                         CType(CType(.Combos(i), Control).Tag, ChooseData).Data, Nothing)
+                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions6(.Combos(i).SelectedIndex),
+                                                                         CType(.Combos(i).Tag, ChooseData).Data, Nothing)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : Exit Sub
                                 End Try
@@ -471,12 +471,12 @@ StartWork4:
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case 6
-                                NewData(i).Data = CType(CType(.Combos(i), Control).Tag, ChooseData).Data
+                                NewData(i).Data = CType(.Combos(i).Tag, ChooseData).Data
                         End Select
                     Next : Dim SelectString(Owner.ComboListReplace.Lines(2).ComboCount - 1) As ReplaceL3Format
                     For i = 0 To Owner.ComboListReplace.Lines(2).ComboCount - 1 : SelectString(i) = GetFormatTypeReplace(Owner, i, True) : Next
@@ -488,12 +488,12 @@ StartWork4:
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case 6
-                                NewData(i).Data = CType(CType(.Combos(i), Control).Tag, ChooseData).Data
+                                NewData(i).Data = CType(.Combos(i).Tag, ChooseData).Data
                         End Select
                     Next : Dim SelectString(Owner.ComboListReplace.Lines(2).ComboCount - 1) As ReplaceL3Format
                     For i = 0 To Owner.ComboListReplace.Lines(2).ComboCount - 1 : SelectString(i) = GetFormatTypeReplace(Owner, i, True) : Next
@@ -505,22 +505,22 @@ StartWork4:
                     If Owner.RadioFile.Checked Then
                         ' The range functions come after eight fixed entries in Combos(1), hence
                         ' the offset of 8.
-                        SelectRange = New FunctionWorker(RangeFileFunctions(CType(Owner.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedIndex - 8), CType(Owner.ComboListReplace.Lines(0).Combos(1).Tag, ChooseData).Data, Nothing)
+                        SelectRange = New FunctionWorker(RangeFileFunctions(Owner.ComboListReplace.Lines(0).Combos(1).SelectedIndex - 8), CType(Owner.ComboListReplace.Lines(0).Combos(1).Tag, ChooseData).Data, Nothing)
                     Else
-                        SelectRange = New FunctionWorker(RangeFoldFunctions(CType(Owner.ComboListReplace.Lines(0).Combos(1), ComboBox).SelectedIndex - 8), CType(Owner.ComboListReplace.Lines(0).Combos(1).Tag, ChooseData).Data, Nothing)
+                        SelectRange = New FunctionWorker(RangeFoldFunctions(Owner.ComboListReplace.Lines(0).Combos(1).SelectedIndex - 8), CType(Owner.ComboListReplace.Lines(0).Combos(1).Tag, ChooseData).Data, Nothing)
                     End If
                     Dim NewData(.ComboCount - 1) As ChooseData
                     Dim i As Integer
                     For i = 0 To .ComboCount - 1
                         NewData(i) = New ChooseData()
-                        NewData(i).Index = CType(.Combos(i), ComboBox).SelectedIndex
+                        NewData(i).Index = .Combos(i).SelectedIndex
                         Select Case NewData(i).Index
                             Case -1
-                                NewData(i).Data = CType(.Combos(i), ComboBox).Text
+                                NewData(i).Data = .Combos(i).Text
                             Case Else
                                 Try
-                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions0(CType(.Combos(i), ComboBox).SelectedIndex),
-                                                                         CType(CType(.Combos(i), Control).Tag, ChooseData).Data, Nothing)
+                                    NewData(i).Data = New FunctionWorker(ReplaceFunctions0(.Combos(i).SelectedIndex),
+                                                                         CType(.Combos(i).Tag, ChooseData).Data, Nothing)
                                 Catch ex As Exception
                                     MsgBox("执行应用模块：" & ex.Source & "时发生致命错误：" & vbCrLf & ex.Message & vbCrLf & "执行的工作即将中断！") : Exit Sub
                                 End Try

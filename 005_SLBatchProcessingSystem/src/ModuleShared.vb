@@ -71,7 +71,7 @@ Module ModuleShared
         With CheckComboList
             For i As Integer = 0 To .Lines.Count - 1
                 For j As Integer = 0 To .Lines(i).ComboCount - 1
-                    If CType(.Lines(i).Combos(j), ComboBox).Text = "" Then
+                    If .Lines(i).Combos(j).Text = "" Then
                         Return True
                     End If
                 Next
