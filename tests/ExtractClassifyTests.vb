@@ -63,7 +63,7 @@ Public Class ExtractClassifyTests
         Dim Main = Open(Initial, Root, "A/1.txt", "B/2.txt")
         Try
             Directory.CreateDirectory(Path.Combine(Root, "out"))
-            Main.ComboListExtract.Lines.Lines(0).Combos(0).SelectedIndex = 1
+            Main.ComboListExtract.Lines(0).Combos(0).SelectedIndex = 1
             Main.LimitComboExtractTo.SelectedIndex = -1
             Main.LimitComboExtractTo.Text = Path.Combine(Root, "out")
             Main.ComboExtractAction.SelectedIndex = 1

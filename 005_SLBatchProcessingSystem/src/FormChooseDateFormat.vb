@@ -16,7 +16,7 @@ Public Class FormChooseDateFormat
 
 
 #End Region
-    Private Sub FormChooseDateType_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormChooseDateFormat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If CallCom.Tag Is Nothing Then Exit Sub
         ' The saved format is restored only when the caller still selects the same item it was
@@ -26,7 +26,7 @@ Public Class FormChooseDateFormat
         End If
     End Sub
 
-    Private Sub FormChooseDateType_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FormChooseDateFormat_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Runs on every close, so the caller's Tag always gets the current text and selection.
         Dim tempData As ModuleInitial.ChooseData
         tempData.Index = Me.CallCom.SelectedIndex

@@ -34,7 +34,7 @@ Partial Public Class FormMain
 
         Dim tmpItem As ListViewItem
 
-        Dim targetIndexVar As Integer
+        Dim insertIndex As Integer
 
         Dim targetPoint As Point
 
@@ -66,21 +66,21 @@ Partial Public Class FormMain
 
         For i = 0 To ListFiles.SelectedItems.Count - 1
             matchItem = tmpItems(i)
-            targetIndexVar = targetIndex
+            insertIndex = targetIndex
             ' Dropping onto one of the dragged items ends the move there. Items handled earlier in
             ' the loop stay where they were moved.
-            If targetIndexVar = matchItem.Index Then Exit Sub
+            If insertIndex = matchItem.Index Then Exit Sub
 
             ' An item above the target is inserted one slot past it, because removing the original
             ' afterwards shifts the rest up by one. Example: with A,B,C,D and A dropped on C
             ' (index 2), the clone goes to 3, giving A,B,C,A,D; removing A leaves B,C,A,D.
-            If matchItem.Index < targetIndexVar Then
-                targetIndexVar += 1
+            If matchItem.Index < insertIndex Then
+                insertIndex += 1
             Else
                 ' An item below the target goes to targetIndex + i, so several dragged items keep
                 ' their order. Example: C and D dropped on A (index 0) put C at 0, then D at 1,
                 ' ending C,D,A,B.
-                targetIndexVar = targetIndex + i
+                insertIndex = targetIndex + i
             End If
             ' An item that still belongs to a ListView cannot be inserted again, so a clone is
             ' placed and matchItem is then removed.
@@ -94,7 +94,7 @@ Partial Public Class FormMain
 
             ' The clone is inserted before the original is removed; the index arithmetic above
             ' assumes the original still holds its old slot.
-            ListFiles.Items.Insert(targetIndexVar, tmpItem)
+            ListFiles.Items.Insert(insertIndex, tmpItem)
 
             ListFiles.Items.Remove(matchItem)
 
@@ -110,19 +110,19 @@ Partial Public Class FormMain
     Private Sub ComboListCommon_Combo_IndexChanged(ByRef sender As ControlLibrary.ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListCommon.Combo_IndexChanged
         Dim tmpCombo As ComboBox
 
-        Dim tag As Object
+        Dim PreviousObj As Object
 
-        Dim Value0 As Object
+        Dim RangeFileResult As Object
 
-        Dim Value1 As Object
+        Dim RangeFoldResult As Object
 
-        Dim Value2 As Object
+        Dim ChooseFileResult As Object
 
-        Dim Value3 As Object
+        Dim ChooseFoldResult As Object
 
-        Dim Value4 As Object
+        Dim CommonFileResult As Object
 
-        Dim Value5 As Object
+        Dim CommonFoldResult As Object
 
         If Changing Then Exit Sub
 
@@ -132,8 +132,8 @@ Partial Public Class FormMain
 
         tmpCombo = sender.Lin.Combos(sender.Ind)
 
-        ' tag is handed to the settings dialog, and it also decides below what a cancel does.
-        tag = GetPreviousParameter(tmpCombo)
+        ' PreviousObj is handed to the settings dialog, and it also decides below what a cancel does.
+        PreviousObj = GetPreviousParameter(tmpCombo)
 
         Select Case sender.Lin.Index
             Case 0
@@ -142,13 +142,13 @@ Partial Public Class FormMain
                         ' A cleared combo (SelectedIndex -1) opens no dialog and leaves Tag as it
                         ' was.
                         If RadioFile.Checked AndAlso tmpCombo.SelectedIndex > -1 Then
-                            Value0 = RangeFileFunctions(tmpCombo.SelectedIndex).SetInformation(tag)
+                            RangeFileResult = RangeFileFunctions(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
                             ' A result of "exit", in any letter case, is treated as a cancel and
                             ' nothing is stored in Tag. With no earlier parameter, the combo falls
                             ' back to the index from GetLastIndex, or to 0 when that is negative.
                             ' With one, the selection is left as it is.
-                            If Not Value0 Is Nothing AndAlso Value0.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            If Not RangeFileResult Is Nothing AndAlso RangeFileResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -158,12 +158,12 @@ Partial Public Class FormMain
                             Else
                                 ' Tag records the chosen index together with the data
                                 ' SetInformation returned.
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value0}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = RangeFileResult}
                             End If
                         ElseIf Not RadioFile.Checked AndAlso tmpCombo.SelectedIndex > -1 Then
-                            Value1 = RangeFoldFunctions(tmpCombo.SelectedIndex).SetInformation(tag)
-                            If Not Value1 Is Nothing AndAlso Value1.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            RangeFoldResult = RangeFoldFunctions(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
+                            If Not RangeFoldResult Is Nothing AndAlso RangeFoldResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -171,14 +171,14 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value1}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = RangeFoldResult}
                             End If
                         End If
                     Case 1
                         If RadioFile.Checked AndAlso tmpCombo.SelectedIndex > -1 Then
-                            Value2 = ChooseFileFunctions(tmpCombo.SelectedIndex).SetInformation(tag)
-                            If Not Value2 Is Nothing AndAlso Value2.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            ChooseFileResult = ChooseFileFunctions(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
+                            If Not ChooseFileResult Is Nothing AndAlso ChooseFileResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -186,13 +186,13 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value2}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ChooseFileResult}
                             End If
                         ElseIf Not RadioFile.Checked AndAlso tmpCombo.SelectedIndex > -1 Then
-                            Value3 = ChooseFoldFunctions(tmpCombo.SelectedIndex).SetInformation(tag)
+                            ChooseFoldResult = ChooseFoldFunctions(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
 
-                            If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            If Not ChooseFoldResult Is Nothing AndAlso ChooseFoldResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -200,15 +200,15 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ChooseFoldResult}
                             End If
                         End If
                 End Select
             Case 1
                 If RadioFile.Checked AndAlso tmpCombo.SelectedIndex > -1 Then
-                    Value4 = CommonFileFunctions(tmpCombo.SelectedIndex).SetInformation(tag)
-                    If Not Value4 Is Nothing AndAlso Value4.ToString.ToLower = "exit" Then
-                        If tag Is Nothing Then
+                    CommonFileResult = CommonFileFunctions(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
+                    If Not CommonFileResult Is Nothing AndAlso CommonFileResult.ToString.ToLower = "exit" Then
+                        If PreviousObj Is Nothing Then
                             If GetLastIndex(tmpCombo) > -1 Then
                                 tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                             Else
@@ -216,12 +216,12 @@ Partial Public Class FormMain
                             End If
                         End If
                     Else
-                        tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value4}
+                        tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = CommonFileResult}
                     End If
                 ElseIf Not RadioFile.Checked AndAlso tmpCombo.SelectedIndex > -1 Then
-                    Value5 = CommonFoldFunctions(tmpCombo.SelectedIndex).SetInformation(tag)
-                    If Not Value5 Is Nothing AndAlso Value5.ToString.ToLower = "exit" Then
-                        If tag Is Nothing Then
+                    CommonFoldResult = CommonFoldFunctions(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
+                    If Not CommonFoldResult Is Nothing AndAlso CommonFoldResult.ToString.ToLower = "exit" Then
+                        If PreviousObj Is Nothing Then
                             If GetLastIndex(tmpCombo) > -1 Then
                                 tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                             Else
@@ -229,7 +229,7 @@ Partial Public Class FormMain
                             End If
                         End If
                     Else
-                        tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value5}
+                        tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = CommonFoldResult}
                     End If
                 End If
         End Select
@@ -262,17 +262,17 @@ Partial Public Class FormMain
     Private Sub ComboListReplace_Combo_IndexChanged(ByRef sender As ControlLibrary.ComboList.ComboPos, ByVal e As System.EventArgs) Handles ComboListReplace.Combo_IndexChanged
         Dim tmpCombo As ComboBox
 
-        Dim tag As Object
+        Dim PreviousObj As Object
 
-        Dim Value0 As Object
+        Dim RangeFileResult As Object
 
-        Dim Value1 As Object
+        Dim RangeFoldResult As Object
 
-        Dim Value2 As Object
+        Dim RangeResult As Object
 
-        Dim Value3 As Object
+        Dim ReplaceResult As Object
 
-        Dim FormatCode As FormStrLength
+        Dim NewForm As FormStrLength
 
         Dim tmpFormat As ReplaceL3Format
 
@@ -288,7 +288,7 @@ Partial Public Class FormMain
             tmpCombo.Text = tmpCombo.SelectedItem
         End If
 
-        tag = GetPreviousParameter(tmpCombo)
+        PreviousObj = GetPreviousParameter(tmpCombo)
 
         Select Case sender.Lin.Index
             Case 0
@@ -297,9 +297,9 @@ Partial Public Class FormMain
                         Select Case sender.Ind
                             Case 0
                                 If RadioFile.Checked Then
-                                    Value0 = RangeFileFunctions(tmpCombo.SelectedIndex).SetInformation(tag)
-                                    If Not Value0 Is Nothing AndAlso Value0.ToString.ToLower = "exit" Then
-                                        If tag Is Nothing Then
+                                    RangeFileResult = RangeFileFunctions(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
+                                    If Not RangeFileResult Is Nothing AndAlso RangeFileResult.ToString.ToLower = "exit" Then
+                                        If PreviousObj Is Nothing Then
                                             If GetLastIndex(tmpCombo) > -1 Then
                                                 tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                             Else
@@ -307,13 +307,13 @@ Partial Public Class FormMain
                                             End If
                                         End If
                                     Else
-                                        tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value0}
+                                        tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = RangeFileResult}
                                     End If
                                 Else
-                                    Value1 = RangeFoldFunctions(tmpCombo.SelectedIndex).SetInformation(tag)
+                                    RangeFoldResult = RangeFoldFunctions(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
 
-                                    If Not Value1 Is Nothing AndAlso Value1.ToString.ToLower = "exit" Then
-                                        If tag Is Nothing Then
+                                    If Not RangeFoldResult Is Nothing AndAlso RangeFoldResult.ToString.ToLower = "exit" Then
+                                        If PreviousObj Is Nothing Then
                                             If GetLastIndex(tmpCombo) > -1 Then
                                                 tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                             Else
@@ -321,7 +321,7 @@ Partial Public Class FormMain
                                             End If
                                         End If
                                     Else
-                                        tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value1}
+                                        tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = RangeFoldResult}
                                     End If
                                 End If
                         End Select
@@ -349,14 +349,14 @@ Partial Public Class FormMain
                             Case Else
                                 SetComboLine1_Str_Replace(Me)
                                 If RadioFile.Checked Then
-                                    Value2 = RangeFileFunctions(tmpCombo.SelectedIndex - 8).SetInformation(tag)
+                                    RangeResult = RangeFileFunctions(tmpCombo.SelectedIndex - 8).SetInformation(PreviousObj)
                                 Else
-                                    Value2 = RangeFoldFunctions(tmpCombo.SelectedIndex - 8).SetInformation(tag)
+                                    RangeResult = RangeFoldFunctions(tmpCombo.SelectedIndex - 8).SetInformation(PreviousObj)
 
                                 End If
 
-                                If Not Value2 Is Nothing AndAlso Value2.ToString.ToLower = "exit" Then
-                                    If tag Is Nothing Then
+                                If Not RangeResult Is Nothing AndAlso RangeResult.ToString.ToLower = "exit" Then
+                                    If PreviousObj Is Nothing Then
                                         If GetLastIndex(tmpCombo) > -1 Then
                                             tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                         Else
@@ -368,17 +368,17 @@ Partial Public Class FormMain
                                         End If
                                     End If
                                 Else
-                                    tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value2}
+                                    tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = RangeResult}
                                 End If
                         End Select
                 End Select
             Case 1
-                Select Case ComboListReplace.Lines.Lines(0).Combos(1).SelectedIndex
+                Select Case ComboListReplace.Lines(0).Combos(1).SelectedIndex
                     Case -1
                         If tmpCombo.SelectedIndex > -1 Then
-                            Value3 = ReplaceFunctions0(tmpCombo.SelectedIndex).SetInformation(tag)
-                            If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            ReplaceResult = ReplaceFunctions0(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
+                            If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -387,14 +387,14 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                             End If
                         End If
                     Case 0
                         If tmpCombo.SelectedIndex > -1 Then
-                            Value3 = ReplaceFunctions1(tmpCombo.SelectedIndex).SetInformation(tag)
-                            If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            ReplaceResult = ReplaceFunctions1(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
+                            If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -403,15 +403,15 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                             End If
                         End If
                     Case 1
                         If tmpCombo.SelectedIndex > -1 Then
-                            Value3 = ReplaceFunctions2(tmpCombo.SelectedIndex).SetInformation(tag)
+                            ReplaceResult = ReplaceFunctions2(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
 
-                            If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -420,15 +420,15 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                             End If
                         End If
                     Case 2
                         If tmpCombo.SelectedIndex > -1 Then
-                            Value3 = ReplaceFunctions3(tmpCombo.SelectedIndex).SetInformation(tag)
+                            ReplaceResult = ReplaceFunctions3(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
 
-                            If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -437,15 +437,15 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                             End If
                         End If
                     Case 3
                         If tmpCombo.SelectedIndex > -1 Then
-                            Value3 = ReplaceFunctions4(tmpCombo.SelectedIndex).SetInformation(tag)
+                            ReplaceResult = ReplaceFunctions4(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
 
-                            If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -454,15 +454,15 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                             End If
                         End If
                     Case 4
                         If tmpCombo.SelectedIndex > -1 Then
-                            Value3 = ReplaceFunctions5(tmpCombo.SelectedIndex).SetInformation(tag)
+                            ReplaceResult = ReplaceFunctions5(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
 
-                            If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -471,14 +471,14 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                             End If
                         End If
                     Case 5
                         If tmpCombo.SelectedIndex > -1 Then
-                            Value3 = ReplaceFunctions6(tmpCombo.SelectedIndex).SetInformation(tag)
-                            If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            ReplaceResult = ReplaceFunctions6(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
+                            If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -487,22 +487,22 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                             End If
                         End If
                     Case 6, 7
                         SetComboLine2FormatReplace(Me)
                         Select Case sender.Lin.Combos(sender.Ind).SelectedIndex
                             Case 6
-                                FormatCode = New FormStrLength(sender.Lin.Combos(sender.Ind))
-                                FormatCode.ShowDialog(Me)
-                                FormatCode.Dispose()
+                                NewForm = New FormStrLength(sender.Lin.Combos(sender.Ind))
+                                NewForm.ShowDialog(Me)
+                                NewForm.Dispose()
                         End Select
                     Case Else
                         If tmpCombo.SelectedIndex > -1 Then
-                            Value3 = ReplaceFunctions0(tmpCombo.SelectedIndex).SetInformation(tag)
-                            If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                If tag Is Nothing Then
+                            ReplaceResult = ReplaceFunctions0(tmpCombo.SelectedIndex).SetInformation(PreviousObj)
+                            If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                If PreviousObj Is Nothing Then
                                     If GetLastIndex(tmpCombo) > -1 Then
                                         tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                     Else
@@ -511,12 +511,12 @@ Partial Public Class FormMain
                                     End If
                                 End If
                             Else
-                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                             End If
                         End If
                 End Select
             Case 2
-                Select Case ComboListReplace.Lines.Lines(0).Combos(1).SelectedIndex
+                Select Case ComboListReplace.Lines(0).Combos(1).SelectedIndex
                     Case 6, 7
                         ' GetFormatTypeReplace maps this line-2 position to a line-1 combo
                         ' (ComboIndex, negative for none) and a table index (SelectIndex). The
@@ -524,15 +524,15 @@ Partial Public Class FormMain
                         ' all using ReplaceFunctions0.
                         tmpFormat = GetFormatTypeReplace(Me, sender.Ind, False)
                         If tmpFormat.ComboIndex >= 0 Then
-                            Select Case ComboListReplace.Lines.Lines(1).Combos(tmpFormat.ComboIndex).SelectedIndex
+                            Select Case ComboListReplace.Lines(1).Combos(tmpFormat.ComboIndex).SelectedIndex
                                 Case -1, 6, 7
                                     If tmpCombo.SelectedIndex > -1 Then
                                         ' The table is indexed by tmpFormat.SelectIndex, while the
                                         ' ChooseData stored below keeps this combo's own
                                         ' SelectedIndex.
-                                        Value3 = ReplaceFunctions0(tmpFormat.SelectIndex).SetInformation(tag)
-                                        If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                            If tag Is Nothing Then
+                                        ReplaceResult = ReplaceFunctions0(tmpFormat.SelectIndex).SetInformation(PreviousObj)
+                                        If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                            If PreviousObj Is Nothing Then
                                                 If GetLastIndex(tmpCombo) > -1 Then
                                                     tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                                 Else
@@ -541,14 +541,14 @@ Partial Public Class FormMain
                                                 End If
                                             End If
                                         Else
-                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                                         End If
                                     End If
                                 Case 0
                                     If tmpCombo.SelectedIndex > -1 Then
-                                        Value3 = ReplaceFunctions1(tmpFormat.SelectIndex).SetInformation(tag)
-                                        If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                            If tag Is Nothing Then
+                                        ReplaceResult = ReplaceFunctions1(tmpFormat.SelectIndex).SetInformation(PreviousObj)
+                                        If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                            If PreviousObj Is Nothing Then
                                                 If GetLastIndex(tmpCombo) > -1 Then
                                                     tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                                 Else
@@ -557,14 +557,14 @@ Partial Public Class FormMain
                                                 End If
                                             End If
                                         Else
-                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                                         End If
                                     End If
                                 Case 1
                                     If tmpCombo.SelectedIndex > -1 Then
-                                        Value3 = ReplaceFunctions2(tmpFormat.SelectIndex).SetInformation(tag)
-                                        If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                            If tag Is Nothing Then
+                                        ReplaceResult = ReplaceFunctions2(tmpFormat.SelectIndex).SetInformation(PreviousObj)
+                                        If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                            If PreviousObj Is Nothing Then
                                                 If GetLastIndex(tmpCombo) > -1 Then
                                                     tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                                 Else
@@ -573,14 +573,14 @@ Partial Public Class FormMain
                                                 End If
                                             End If
                                         Else
-                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                                         End If
                                     End If
                                 Case 2
                                     If tmpCombo.SelectedIndex > -1 Then
-                                        Value3 = ReplaceFunctions3(tmpFormat.SelectIndex).SetInformation(tag)
-                                        If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                            If tag Is Nothing Then
+                                        ReplaceResult = ReplaceFunctions3(tmpFormat.SelectIndex).SetInformation(PreviousObj)
+                                        If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                            If PreviousObj Is Nothing Then
                                                 If GetLastIndex(tmpCombo) > -1 Then
                                                     tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                                 Else
@@ -589,14 +589,14 @@ Partial Public Class FormMain
                                                 End If
                                             End If
                                         Else
-                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                                         End If
                                     End If
                                 Case 3
                                     If tmpCombo.SelectedIndex > -1 Then
-                                        Value3 = ReplaceFunctions4(tmpFormat.SelectIndex).SetInformation(tag)
-                                        If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                            If tag Is Nothing Then
+                                        ReplaceResult = ReplaceFunctions4(tmpFormat.SelectIndex).SetInformation(PreviousObj)
+                                        If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                            If PreviousObj Is Nothing Then
                                                 If GetLastIndex(tmpCombo) > -1 Then
                                                     tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                                 Else
@@ -605,14 +605,14 @@ Partial Public Class FormMain
                                                 End If
                                             End If
                                         Else
-                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                                         End If
                                     End If
                                 Case 4
                                     If tmpCombo.SelectedIndex > -1 Then
-                                        Value3 = ReplaceFunctions5(tmpFormat.SelectIndex).SetInformation(tag)
-                                        If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                            If tag Is Nothing Then
+                                        ReplaceResult = ReplaceFunctions5(tmpFormat.SelectIndex).SetInformation(PreviousObj)
+                                        If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                            If PreviousObj Is Nothing Then
                                                 If GetLastIndex(tmpCombo) > -1 Then
                                                     tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                                 Else
@@ -621,14 +621,14 @@ Partial Public Class FormMain
                                                 End If
                                             End If
                                         Else
-                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                                         End If
                                     End If
                                 Case 5
                                     If tmpCombo.SelectedIndex > -1 Then
-                                        Value3 = ReplaceFunctions6(tmpFormat.SelectIndex).SetInformation(tag)
-                                        If Not Value3 Is Nothing AndAlso Value3.ToString.ToLower = "exit" Then
-                                            If tag Is Nothing Then
+                                        ReplaceResult = ReplaceFunctions6(tmpFormat.SelectIndex).SetInformation(PreviousObj)
+                                        If Not ReplaceResult Is Nothing AndAlso ReplaceResult.ToString.ToLower = "exit" Then
+                                            If PreviousObj Is Nothing Then
                                                 If GetLastIndex(tmpCombo) > -1 Then
                                                     tmpCombo.SelectedIndex = GetLastIndex(tmpCombo)
                                                 Else
@@ -637,7 +637,7 @@ Partial Public Class FormMain
                                                 End If
                                             End If
                                         Else
-                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = Value3}
+                                            tmpCombo.Tag = New ChooseData With {.Index = tmpCombo.SelectedIndex, .Data = ReplaceResult}
                                         End If
                                     End If
                             End Select

@@ -111,9 +111,9 @@ Partial Public Class FormMain
                     Case FunctionCanRename.Order
                         Select Case ComboContentRange.SelectedIndex
                             Case 0
-                                Dim SelectFromTo As New FormFloorPos(ComboContentRange)
-                                SelectFromTo.ShowDialog(Me)
-                                SelectFromTo.Dispose()
+                                Dim SelectFloor As New FormFloorPos(ComboContentRange)
+                                SelectFloor.ShowDialog(Me)
+                                SelectFloor.Dispose()
                                 If Not RadioFile.Checked Then
                                     If CDec(CType(ComboContentRange.Tag, ChooseData).Data) = 1 Then
                                         ComboContentChoose.Enabled = False
@@ -133,17 +133,17 @@ Partial Public Class FormMain
         Changing = True
 
         Dim CallCom As ComboBox = sender
-        Dim PPVar As Object = GetPreviousParameter(CallCom)
+        Dim PreviousObj As Object = GetPreviousParameter(CallCom)
 
         If CallCom.SelectedIndex > -1 Then
-            Dim CheckReturn As Object = StrChooseFunctions(CallCom.SelectedIndex).SetInformation(PPVar)
+            Dim CheckReturn As Object = StrChooseFunctions(CallCom.SelectedIndex).SetInformation(PreviousObj)
 
             ' A result of "exit", in any letter case, means the input was cancelled.
             If CheckReturn IsNot Nothing AndAlso CheckReturn.ToString.ToLower = "exit" Then
                 ' Only a first-time cancel rolls the selection back, to the last accepted index or
                 ' else to 0. A cancel while editing saved data keeps both the selection and the
                 ' saved Tag.
-                If PPVar Is Nothing Then
+                If PreviousObj Is Nothing Then
                     If GetLastIndex(CallCom) > -1 Then
                         CallCom.SelectedIndex = GetLastIndex(CallCom)
                     Else

@@ -53,7 +53,7 @@ Partial Public Class FormMain
         End Select
     End Sub
 
-    Private Sub ComboExtractChoosse_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboExtractChoose.SelectedIndexChanged
+    Private Sub ComboExtractChoose_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboExtractChoose.SelectedIndexChanged
         If Changing Then Exit Sub
         Changing = True
         Dim TempObj As Object
@@ -159,7 +159,7 @@ Partial Public Class FormMain
                                 .Lines(0).Combos(1).Items.Add(a)
                             Next
                             .Lines(0).Combos(1).SelectedIndex = 8
-                            .Lines(0).Combos(1).ToolTipText = SensiToopTip
+                            .Lines(0).Combos(1).ToolTipText = SensiToolTip
                             For Each Item In Classify_ReNameDate_Str
                                 .Lines(1).DefaultComboItems.Add(Item)
                             Next
@@ -182,7 +182,7 @@ Partial Public Class FormMain
                                 .Lines(0).Combos(0).Items.Add(a)
                             Next
                             .Lines(0).Combos(0).SelectedIndex = 8
-                            .Lines(0).Combos(0).ToolTipText = SensiToopTip
+                            .Lines(0).Combos(0).ToolTipText = SensiToolTip
                             For Each Item In Classify_ReNameFileLength_Str
                                 .Lines(1).DefaultComboItems.Add(Item)
                             Next
@@ -205,7 +205,7 @@ Partial Public Class FormMain
                                 .Lines(0).Combos(0).Items.Add(a)
                             Next
                             .Lines(0).Combos(0).SelectedIndex = 8
-                            .Lines(0).Combos(0).ToolTipText = SensiToopTip
+                            .Lines(0).Combos(0).ToolTipText = SensiToolTip
                             For Each Item In Classify_ReNameNameLength_Str
                                 .Lines(1).DefaultComboItems.Add(Item)
                             Next

@@ -143,7 +143,7 @@ Partial Public Class FormMain
         PictureWait.Visible = False
         ' The sorter is set only once loading ends, so items are not re-sorted as each batch is
         ' added.
-        ListFolder.ListViewItemSorter = LSorter0
+        ListFolder.ListViewItemSorter = TextSorter
         ' The watcher watches the path in the text box, not the path the load was given. It only
         ' starts after the load, so no event meets a half-filled dictionary.
         Watcher.Path = TextPath.Text
@@ -230,7 +230,7 @@ Partial Public Class FormMain
     Private Sub BackFile_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackFile.RunWorkerCompleted
         ListFiles.Refresh()
         PictureWait.Visible = False
-        ListFiles.ListViewItemSorter = LSorter0
+        ListFiles.ListViewItemSorter = TextSorter
         Watcher.Path = TextPath.Text
         Watcher.EnableRaisingEvents = True
     End Sub
@@ -367,27 +367,27 @@ Partial Public Class FormMain
     Private Sub ListFiles_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListFiles.ColumnClick
         Select Case e.Column
             Case 0
-                LSorter0._Col = e.Column
+                TextSorter._Col = e.Column
                 ' Each click flips the order, so repeated clicks alternate ascending and
                 ' descending.
-                If LSorter0._Order = SortOrder.Ascending Then
-                    LSorter0._Order = SortOrder.Descending
+                If TextSorter._Order = SortOrder.Ascending Then
+                    TextSorter._Order = SortOrder.Descending
                 Else
-                    LSorter0._Order = SortOrder.Ascending
+                    TextSorter._Order = SortOrder.Ascending
                 End If
                 '更改排序器
-                ListFiles.ListViewItemSorter = LSorter0
+                ListFiles.ListViewItemSorter = TextSorter
             Case 1
                 ' The size column exists only in file mode. In folder mode a click re-sorts with
                 ' the current sorter.
                 If Me.RadioFile.Checked Then
-                    If LSorter1._Order = SortOrder.Ascending Then
-                        LSorter1._Order = SortOrder.Descending
+                    If LengthSorter._Order = SortOrder.Ascending Then
+                        LengthSorter._Order = SortOrder.Descending
                     Else
-                        LSorter1._Order = SortOrder.Ascending
+                        LengthSorter._Order = SortOrder.Ascending
                     End If
                     '更改排序器
-                    ListFiles.ListViewItemSorter = LSorter1
+                    ListFiles.ListViewItemSorter = LengthSorter
                 End If
         End Select
         ListFiles.Sort()

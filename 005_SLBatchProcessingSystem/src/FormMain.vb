@@ -41,8 +41,8 @@ Partial Public Class FormMain
     ''' <summary>
     ''' One comparer of each kind is created with each form instance.
     ''' </summary>
-    Friend LSorter0 As New ListViewSubItemComparerText()
-    Friend LSorter1 As New ListViewSubItemComparerFileLength()
+    Friend TextSorter As New ListViewSubItemComparerText()
+    Friend LengthSorter As New ListViewSubItemComparerFileLength()
 
     ''' <summary>
     ''' InitializeComponent must run before any control field is read, because every WithEvents

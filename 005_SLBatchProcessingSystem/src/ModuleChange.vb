@@ -76,8 +76,8 @@ Module ModuleChange
 
     Private Sub RegularChanged(ByRef Owner As FormMain)
         SetFormState(Owner, True)
-        Owner.ListFolder.ListViewItemSorter = Owner.LSorter0
-        Owner.ListFiles.ListViewItemSorter = Owner.LSorter0
+        Owner.ListFolder.ListViewItemSorter = Owner.TextSorter
+        Owner.ListFiles.ListViewItemSorter = Owner.TextSorter
         Owner.ButtonSaveChange.Enabled = False
     End Sub
 

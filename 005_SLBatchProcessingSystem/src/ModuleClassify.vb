@@ -79,7 +79,7 @@ Module ModuleClassify
             .ListFolder.ListViewItemSorter = Nothing
             .ListFiles.ListViewItemSorter = Nothing
 
-            Dim CompletClassifyAction As New ClassifyRTAction(AddressOf CompleteClassifyAction)
+            Dim CompleteCallBack As New ClassifyRTAction(AddressOf CompleteClassifyAction)
             Select Case .ComboClassifyType1.SelectedIndex
                 Case 0
                     Select Case .ComboClassifyType2.SelectedIndex
@@ -116,7 +116,7 @@ Module ModuleClassify
                             ' index copies. The work runs on a thread pool thread through the
                             ' delegate's BeginInvoke. The last two Nothing arguments are the async
                             ' callback and the state.
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, Data3, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, Data3, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompleteCallBack, Nothing, Nothing)
                         Case 1
                             Dim Data1(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
@@ -144,7 +144,7 @@ Module ModuleClassify
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType3(AddressOf Classify_Single_1)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), .ComboListClassify.Lines(0).Combos(0).SelectedIndex, Data1, Data2, 10 - .ComboListClassify.Lines(0).Combos(1).SelectedIndex, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), .ComboListClassify.Lines(0).Combos(0).SelectedIndex, Data1, Data2, 10 - .ComboListClassify.Lines(0).Combos(1).SelectedIndex, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompleteCallBack, Nothing, Nothing)
                         Case 2
                             Dim Data1(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
@@ -170,7 +170,7 @@ Module ModuleClassify
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType2(AddressOf Classify_Single_2)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, 10 - .ComboListClassify.Lines(0).Combos(0).SelectedIndex, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, 10 - .ComboListClassify.Lines(0).Combos(0).SelectedIndex, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompleteCallBack, Nothing, Nothing)
                         Case 3
                             Dim Data1(.ComboListClassify.Lines(1).ComboCount - 1) As ChooseData
                             For I As Integer = 0 To Data1.Count - 1
@@ -193,7 +193,7 @@ Module ModuleClassify
                             Next
 
                             Dim ClassifyWork As New ClassifyWorkType2(AddressOf Classify_Single_3)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, 10 - .ComboListClassify.Lines(0).Combos(0).SelectedIndex, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), Data1, Data2, 10 - .ComboListClassify.Lines(0).Combos(0).SelectedIndex, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompleteCallBack, Nothing, Nothing)
                         Case Else
                             Dim ExtractData As FunctionWorker
                             If Owner.RadioFile.Checked Then
@@ -216,7 +216,7 @@ Module ModuleClassify
                                 End Select
                             Next
                             Dim ClassifyWork As New ClassifyWorkType1(AddressOf Classify_Single_Else)
-                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), ExtractData, ReNameData, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompletClassifyAction, Nothing, Nothing)
+                            ClassifyWork.BeginInvoke(Owner, GetFileNames(Owner), ExtractData, ReNameData, .RadioFile.Checked, Not CType(.ComboClassifyAction.SelectedIndex, Boolean), CompleteCallBack, Nothing, Nothing)
                     End Select
                 Case Else
                     ' 按字符分类 has no worker, so the form is given back at once.
@@ -229,8 +229,8 @@ Module ModuleClassify
     Private Sub CompleteClassifyAction(ByRef Owner As FormMain)
         SetFormState(Owner, True)
 
-        Owner.ListFolder.ListViewItemSorter = Owner.LSorter0
-        Owner.ListFiles.ListViewItemSorter = Owner.LSorter0
+        Owner.ListFolder.ListViewItemSorter = Owner.TextSorter
+        Owner.ListFiles.ListViewItemSorter = Owner.TextSorter
     End Sub
 
     '分类类型0
@@ -775,18 +775,18 @@ Finish:
     End Function
 
     Private Function ReName_Classify(ByRef ReNameData As ChooseData(), ByRef MName As String) As String
-        Dim ReuslrtString As String = ""
+        Dim ResultString As String = ""
         For I As Integer = 0 To ReNameData.Count - 1
             ' Index -1 appends the stored text. Any other index runs the FunctionWorker on the
             ' name and appends its result. An empty array gives an empty string.
             Select Case ReNameData(I).Index
                 Case -1
-                    ReuslrtString += CType(ReNameData(I).Data, String)
+                    ResultString += CType(ReNameData(I).Data, String)
                 Case Else
-                    ReuslrtString += CType(ReNameData(I).Data, FunctionWorker).DoWork(New Object() {MName})
+                    ResultString += CType(ReNameData(I).Data, FunctionWorker).DoWork(New Object() {MName})
             End Select
         Next
-        Return ReuslrtString
+        Return ResultString
     End Function
 
     '获取时间间隔秒数

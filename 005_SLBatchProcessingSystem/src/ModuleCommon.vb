@@ -27,31 +27,25 @@ Module ModuleCommon
     ''' depending on RadioFile.
     ''' </summary>
     Friend Sub RefreshCommon(ByRef Owner As FormMain)
-        Dim SaveComboListFolder As ControlLibrary.ComboLine
-        Dim SaveComboListFile As ControlLibrary.LimitCombo
-        Dim SaveFunctionsFolder As FunctionData
-        Dim SaveFunctionsFile As FunctionData
-        Dim ChooseFunctionsFolder As FunctionData
-        Dim ChooseFunctionsFile As FunctionData
         Dim Line As ControlLibrary.ComboLine
         Dim LimitCombo As ControlLibrary.LimitCombo
-        Dim FolderFunction As FunctionData
-        Dim FileFunction As FunctionData
-        Dim CommonFoler As FunctionData
+        Dim RangeFunction As FunctionData
+        Dim ChooseFunction As FunctionData
+        Dim CommonFunction As FunctionData
 
         With Owner
             Select Case .RadioFile.Checked
                 Case False
                     LimitCombo = .ComboListCommon.Lines(0).Combos(0)
                     LimitCombo.Items.Clear()
-                    For Each FileFunction In RangeFoldFunctions
-                        LimitCombo.Items.Add(FileFunction.FunctionName)
+                    For Each RangeFunction In RangeFoldFunctions
+                        LimitCombo.Items.Add(RangeFunction.FunctionName)
                     Next
 
                     LimitCombo = .ComboListCommon.Lines(0).Combos(1)
                     LimitCombo.Items.Clear()
-                    For Each FolderFunction In ChooseFoldFunctions
-                        LimitCombo.Items.Add(FolderFunction.FunctionName)
+                    For Each ChooseFunction In ChooseFoldFunctions
+                        LimitCombo.Items.Add(ChooseFunction.FunctionName)
                     Next
                     LimitCombo.SelectedIndex = 0
 
@@ -60,31 +54,31 @@ Module ModuleCommon
                     ' The default items feed every combo added to the naming line later, so they
                     ' are replaced before a combo is added.
                     Line.DefaultComboItems.Clear()
-                    For Each CommonFoler In CommonFoldFunctions
-                        Line.DefaultComboItems.Add(CommonFoler.FunctionName)
+                    For Each CommonFunction In CommonFoldFunctions
+                        Line.DefaultComboItems.Add(CommonFunction.FunctionName)
                     Next
 
                 Case True
                     With Owner
                         LimitCombo = .ComboListCommon.Lines(0).Combos(0)
                         LimitCombo.Items.Clear()
-                        For Each SaveFunctionsFile In RangeFileFunctions
-                            LimitCombo.Items.Add(SaveFunctionsFile.FunctionName)
+                        For Each RangeFunction In RangeFileFunctions
+                            LimitCombo.Items.Add(RangeFunction.FunctionName)
                         Next
 
                         LimitCombo = .ComboListCommon.Lines(0).Combos(1)
                         LimitCombo.Items.Clear()
-                        For Each ChooseFunctionsFile In ChooseFileFunctions
-                            LimitCombo.Items.Add(ChooseFunctionsFile.FunctionName)
+                        For Each ChooseFunction In ChooseFileFunctions
+                            LimitCombo.Items.Add(ChooseFunction.FunctionName)
                         Next
 
                         LimitCombo.SelectedIndex = 0
 
-                        SaveComboListFolder = .ComboListCommon.Lines(1)
-                        SaveComboListFolder.Clear()
-                        SaveComboListFolder.DefaultComboItems.Clear()
-                        For Each FileFunction In CommonFileFunctions
-                            SaveComboListFolder.DefaultComboItems.Add(FileFunction.FunctionName)
+                        Line = .ComboListCommon.Lines(1)
+                        Line.Clear()
+                        Line.DefaultComboItems.Clear()
+                        For Each CommonFunction In CommonFileFunctions
+                            Line.DefaultComboItems.Add(CommonFunction.FunctionName)
                         Next
                     End With
             End Select
@@ -104,42 +98,42 @@ Module ModuleCommon
         ' Disabled here and re-enabled in DoTickCommon once the background choose completes.
         Call SetFormState(Owner, False)
         Dim CompleteCallBack As New ModuleChoose.DoTickName(AddressOf DoTickCommon)
-        Dim LimitData1 As Object
-        Dim LimitData2 As Object
-        Dim Function1 As FunctionData
-        Dim Function2 As FunctionData
+        Dim RangeLimitData As Object
+        Dim ChooseLimitData As Object
+        Dim RangeFunction As FunctionData
+        Dim ChooseFunction As FunctionData
 
         ' SelectedIndex indexes the Range and Choose arrays directly. The combo items must stay in
         ' the same order RefreshCommon added them.
         With Owner.ComboListCommon.Lines(0)
             If Owner.RadioFile.Checked Then
-                Function1 = RangeFileFunctions(.Combos(0).SelectedIndex)
+                RangeFunction = RangeFileFunctions(.Combos(0).SelectedIndex)
             Else
-                Function1 = RangeFoldFunctions(.Combos(0).SelectedIndex)
+                RangeFunction = RangeFoldFunctions(.Combos(0).SelectedIndex)
             End If
 
             ' A combo with no Tag passes Nothing as its limit data.
             If .Combos(0).Tag Is Nothing Then
-                LimitData1 = Nothing
+                RangeLimitData = Nothing
             Else
-                LimitData1 = CType(.Combos(0).Tag, ChooseData).Data
+                RangeLimitData = CType(.Combos(0).Tag, ChooseData).Data
             End If
 
             If Owner.RadioFile.Checked Then
-                Function2 = ChooseFileFunctions(.Combos(1).SelectedIndex)
+                ChooseFunction = ChooseFileFunctions(.Combos(1).SelectedIndex)
             Else
-                Function2 = ChooseFoldFunctions(.Combos(1).SelectedIndex)
+                ChooseFunction = ChooseFoldFunctions(.Combos(1).SelectedIndex)
             End If
 
             If .Combos(1).Tag Is Nothing Then
-                LimitData2 = Nothing
+                ChooseLimitData = Nothing
             Else
-                LimitData2 = CType(.Combos(1).Tag, ChooseData).Data
+                ChooseLimitData = CType(.Combos(1).Tag, ChooseData).Data
             End If
         End With
 
         Dim DoChooseInstance As New DoChooseDelegate(AddressOf ChooseChoose)
-        DoChooseInstance.BeginInvoke(Owner, GetFileNames(Owner), Function1, Function2, LimitData1, LimitData2, CompleteCallBack, Nothing, Nothing)
+        DoChooseInstance.BeginInvoke(Owner, GetFileNames(Owner), RangeFunction, ChooseFunction, RangeLimitData, ChooseLimitData, CompleteCallBack, Nothing, Nothing)
     End Sub
 
     ''' <summary>
@@ -162,9 +156,9 @@ Module ModuleCommon
                 Next
 
             Else
-                Dim SeletecdItem As ListViewItem
-                For Each SeletecdItem In .SelectedItems
-                    With SeletecdItem
+                Dim SelectedItem As ListViewItem
+                For Each SelectedItem In .SelectedItems
+                    With SelectedItem
                         .Checked = TickName(Index)
                         .Selected = TickName(Index)
                     End With
@@ -199,11 +193,11 @@ Module ModuleCommon
 
             If .RadioFile.Checked Then
                 For I As Integer = 0 To .ComboListCommon.Lines(1).ComboCount - 1
-                    Dim TmpControl As Integer = .ComboListCommon.Lines(1).Combos(I).SelectedIndex
+                    Dim TmpIndex As Integer = .ComboListCommon.Lines(1).Combos(I).SelectedIndex
 
                     ' SelectedIndex -1 means the user typed free text rather than picking a
                     ' function, so the text is used as it stands.
-                    If TmpControl = -1 Then
+                    If TmpIndex = -1 Then
                         With DataParameter(I)
                             .Index = -1
                             .Data = Owner.ComboListCommon.Lines(1).Combos(I).Text
@@ -226,9 +220,9 @@ Module ModuleCommon
                 Next
             Else
                 For I As Integer = 0 To .ComboListCommon.Lines(1).ComboCount - 1
-                    Dim TmpControl As Integer = .ComboListCommon.Lines(1).Combos(I).SelectedIndex
+                    Dim TmpIndex As Integer = .ComboListCommon.Lines(1).Combos(I).SelectedIndex
 
-                    If TmpControl = -1 Then
+                    If TmpIndex = -1 Then
                         With DataParameter(I)
                             .Index = -1
                             .Data = Owner.ComboListCommon.Lines(1).Combos(I).Text
@@ -307,9 +301,9 @@ Module ModuleCommon
                 Next
 
             Else
-                Dim SeletecdItem As ListViewItem
-                For Each SeletecdItem In .SelectedItems
-                    If RtNames(Index) IsNot Nothing Then SeletecdItem.Text = RtNames(Index)
+                Dim SelectedItem As ListViewItem
+                For Each SelectedItem In .SelectedItems
+                    If RtNames(Index) IsNot Nothing Then SelectedItem.Text = RtNames(Index)
                     Index += 1
                 Next
             End If

@@ -300,7 +300,7 @@ Module ModuleContent
 
         With Owner
             SetFormState(Owner, False)
-            ' Sorting stays off for the whole run and is set back to LSorter0 only in
+            ' Sorting stays off for the whole run and is set back to TextSorter only in
             ' CompleteContentAction, so these two steps must stay paired.
             .ListFolder.ListViewItemSorter = Nothing
             .ListFiles.ListViewItemSorter = Nothing
@@ -413,8 +413,8 @@ Module ModuleContent
         With Owner
             .LabelContentProgressText.Text = "准备中"
             .LabelContentProgress.Text = "0%"
-            .ListFolder.ListViewItemSorter = .LSorter0
-            .ListFiles.ListViewItemSorter = .LSorter0
+            .ListFolder.ListViewItemSorter = .TextSorter
+            .ListFiles.ListViewItemSorter = .TextSorter
         End With
     End Sub
 #End Region

@@ -38,11 +38,11 @@ Module ModuleExtract
                 .Lines.IntervalValue = 6
                 .Lines.Add()
                 For Each str As String In ExtractRenameStr
-                    .Lines.Lines(0).DefaultComboItems.Add(str)
+                    .Lines(0).DefaultComboItems.Add(str)
                 Next
-                .Lines.Lines(0).DefaultForbiddenString = ForbiddenString
-                .Lines.Lines(0).DefaultToolTipText = RenameFileToolTip
-                .Lines.Lines(0).AddCombo(-1)
+                .Lines(0).DefaultForbiddenString = ForbiddenString
+                .Lines(0).DefaultToolTipText = RenameFileToolTip
+                .Lines(0).AddCombo(-1)
             End With
             '更名后缀
             .LimitComboExtractTo.SelectedIndex = 0
@@ -56,8 +56,8 @@ Module ModuleExtract
             Else
                 ' Outside file mode the rename line is reset to a single combo at index 0, the
                 ' item name.
-                .ComboListExtract.Lines.Lines(0).Clear()
-                .ComboListExtract.Lines.Lines(0).AddCombo(-1).SelectedIndex = 0
+                .ComboListExtract.Lines(0).Clear()
+                .ComboListExtract.Lines(0).AddCombo(-1).SelectedIndex = 0
             End If
         End With
     End Sub
@@ -67,48 +67,48 @@ Module ModuleExtract
     '获取所选复选框状态
     Private Function GetChooseTicks(ByRef FileNames As List(Of String), _
                                     ByVal CData As ChooseData) As Boolean()
-        Dim RetureValue(FileNames.Count - 1) As Boolean
+        Dim ReturnValue(FileNames.Count - 1) As Boolean
         Dim TIndex As Integer = 0
         Dim SubFun As New FunctionWorker(StrChooseFunctions(CData.Index), CData.Data, Nothing)
         For Each str As String In FileNames
-            RetureValue(TIndex) = DirectCast(SubFun.DoWork(SLBasicFunction.BasicFunction.GetM(str, "\")), Boolean)
+            ReturnValue(TIndex) = DirectCast(SubFun.DoWork(SLBasicFunction.BasicFunction.GetM(str, "\")), Boolean)
             TIndex = TIndex + 1
         Next
-        Return RetureValue
+        Return ReturnValue
     End Function
     '获取更名后文件路径
     Private Function GetRenameName(ByRef FileName As String, _
                                    ByRef SavePath As String, _
                                    ByRef ReNameData As ChooseData()) As String
-        Dim RetureValue As String = SavePath & "\"
+        Dim ReturnValue As String = SavePath & "\"
         Dim Count As Integer = ReNameData.Count - 1
         For I As Integer = 0 To Count
             Select Case ReNameData(I).Index
                 Case -1
-                    RetureValue = RetureValue & DirectCast(ReNameData(I).Data, String)
+                    ReturnValue = ReturnValue & DirectCast(ReNameData(I).Data, String)
                 Case 0
-                    RetureValue = RetureValue & SLBasicFunction.BasicFunction.GetM(FileName, "\")
+                    ReturnValue = ReturnValue & SLBasicFunction.BasicFunction.GetM(FileName, "\")
                 Case 1
-                    RetureValue = RetureValue & GetFoldName(FileName)
+                    ReturnValue = ReturnValue & GetFoldName(FileName)
             End Select
         Next
-        Return RetureValue
+        Return ReturnValue
     End Function
     '获取指定文件夹内文件，不定层数
     Private Function GetFiles(ByVal Root As String) As List(Of String)
-        Dim RetureValue As New List(Of String)
+        Dim ReturnValue As New List(Of String)
         For Each FoldName As String In System.IO.Directory.GetDirectories(Root)
-            RetureValue.AddRange(GetFilesContinue(FoldName))
+            ReturnValue.AddRange(GetFilesContinue(FoldName))
         Next
-        Return RetureValue
+        Return ReturnValue
     End Function
     '获取指定文件夹内指定文件夹内文件，不定层数
     Private Function GetFiles(ByVal Root As String, ByVal FoldNames() As String) As List(Of String)
-        Dim RetureValue As New List(Of String)
+        Dim ReturnValue As New List(Of String)
         For Each FoldName As String In FoldNames
-            RetureValue.AddRange(GetFilesContinue(FoldName))
+            ReturnValue.AddRange(GetFilesContinue(FoldName))
         Next
-        Return RetureValue
+        Return ReturnValue
     End Function
     Private Delegate Sub ExtractSubNull( _
                                 ByRef Owner As FormMain, _
@@ -121,34 +121,34 @@ Module ModuleExtract
                                 ByVal CompleteCallBack As ExtractRTAction)
     '获取指定文件夹内文件，不定层数，继续
     Private Function GetFilesContinue(ByVal Root As String) As List(Of String)
-        Dim RetureValue As New List(Of String)
+        Dim ReturnValue As New List(Of String)
         For Each FileName As String In System.IO.Directory.GetFiles(Root)
-            RetureValue.Add(FileName)
+            ReturnValue.Add(FileName)
         Next
         For Each FoldName As String In System.IO.Directory.GetDirectories(Root)
-            RetureValue.AddRange(GetFilesContinue(FoldName))
+            ReturnValue.AddRange(GetFilesContinue(FoldName))
         Next
-        Return RetureValue
+        Return ReturnValue
     End Function
     '获取指定文件夹内指定层数的文件
     Private Function GetFiles(ByVal Root As String, ByVal FromDeep As Decimal, ByVal ToDeep As Decimal) As List(Of String)
-        Dim RetureValue As New List(Of String)
+        Dim ReturnValue As New List(Of String)
         If ToDeep > 0 Then
             For Each FoldName As String In System.IO.Directory.GetDirectories(Root)
-                RetureValue.AddRange(GetFilesContinue(FoldName, FromDeep - 1, ToDeep - 1))
+                ReturnValue.AddRange(GetFilesContinue(FoldName, FromDeep - 1, ToDeep - 1))
             Next
         End If
-        Return RetureValue
+        Return ReturnValue
     End Function
     '获取指定文件夹内指定文件夹内指定层数的文件
     Private Function GetFiles(ByVal Root As String, ByVal FoldNames() As String, ByVal FromDeep As Decimal, ByVal ToDeep As Decimal) As List(Of String)
-        Dim RetureValue As New List(Of String)
+        Dim ReturnValue As New List(Of String)
         If ToDeep > 0 Then
             For Each FoldName As String In FoldNames
-                RetureValue.AddRange(GetFilesContinue(FoldName, FromDeep - 1, ToDeep - 1))
+                ReturnValue.AddRange(GetFilesContinue(FoldName, FromDeep - 1, ToDeep - 1))
             Next
         End If
-        Return RetureValue
+        Return ReturnValue
     End Function
     Private Delegate Sub ExtractSubData( _
                                 ByRef Owner As FormMain, _
@@ -165,46 +165,46 @@ Module ModuleExtract
         ' Both depths drop by one per level. Files are collected once FromDeep falls below 1, and
         ' descent stops once ToDeep reaches 0. Called with (0, 2), it takes the files here and two
         ' levels further down, three levels in all.
-        Dim RetureValue As New List(Of String)
+        Dim ReturnValue As New List(Of String)
         If FromDeep < 1 Then
             For Each FileName As String In System.IO.Directory.GetFiles(Root)
-                RetureValue.Add(FileName)
+                ReturnValue.Add(FileName)
             Next
         End If
         If ToDeep > 0 Then
             For Each FoldName As String In System.IO.Directory.GetDirectories(Root)
-                RetureValue.AddRange(GetFilesContinue(FoldName, FromDeep - 1, ToDeep - 1))
+                ReturnValue.AddRange(GetFilesContinue(FoldName, FromDeep - 1, ToDeep - 1))
             Next
         End If
-        Return RetureValue
+        Return ReturnValue
     End Function
     '获取指定文件夹内所有（单）文件夹，指定层数
     Private Function GetFolders(ByVal Root As String, ByVal Deep As Decimal) As List(Of String)
-        Dim RetureValue As New List(Of String)
+        Dim ReturnValue As New List(Of String)
         If Deep = 0 Then
             For Each FoldName As String In System.IO.Directory.GetDirectories(Root)
-                RetureValue.Add(FoldName)
+                ReturnValue.Add(FoldName)
             Next
         Else
             For Each FoldName As String In System.IO.Directory.GetDirectories(Root)
-                RetureValue.AddRange(GetFolders(FoldName, Deep - 1))
+                ReturnValue.AddRange(GetFolders(FoldName, Deep - 1))
             Next
         End If
-        Return RetureValue
+        Return ReturnValue
     End Function
     '获取指定文件夹内指定文件夹内所有（单）文件夹，指定层数
     Private Function GetFolders(ByVal Root As String, ByVal FoldNames() As String, ByVal Deep As Decimal) As List(Of String)
-        Dim RetureValue As New List(Of String)
+        Dim ReturnValue As New List(Of String)
         If Deep = 0 Then
             For Each FoldName As String In FoldNames
-                RetureValue.Add(FoldName)
+                ReturnValue.Add(FoldName)
             Next
         Else
             For Each FoldName As String In FoldNames
-                RetureValue.AddRange(GetFolders(FoldName, Deep - 1))
+                ReturnValue.AddRange(GetFolders(FoldName, Deep - 1))
             Next
         End If
-        Return RetureValue
+        Return ReturnValue
     End Function
 
     '提取
@@ -225,14 +225,14 @@ Module ModuleExtract
                 ExtractPath = DirectCast(Owner.TextPath.Tag, String)
         End Select
         '更名部分
-        Dim RenameData(Owner.ComboListExtract.Lines.Lines(0).ComboCount - 1) As ChooseData
-        For I As Integer = 0 To Owner.ComboListExtract.Lines.Lines(0).ComboCount - 1
+        Dim RenameData(Owner.ComboListExtract.Lines(0).ComboCount - 1) As ChooseData
+        For I As Integer = 0 To Owner.ComboListExtract.Lines(0).ComboCount - 1
             ' Only typed segments (-1) carry text in Data. The others are resolved from each path
             ' in GetRenameName.
-            RenameData(I) = New ChooseData With {.Index = Owner.ComboListExtract.Lines.Lines(0).Combos(I).SelectedIndex}
+            RenameData(I) = New ChooseData With {.Index = Owner.ComboListExtract.Lines(0).Combos(I).SelectedIndex}
             Select Case RenameData(I).Index
                 Case -1
-                    RenameData(I).Data = Owner.ComboListExtract.Lines.Lines(0).Combos(I).Text
+                    RenameData(I).Data = Owner.ComboListExtract.Lines(0).Combos(I).Text
             End Select
         Next
         '项目的处理方式
@@ -376,8 +376,8 @@ Module ModuleExtract
                                 ByRef Owner As FormMain)
     Private Sub CompleteExtractAction(ByRef Owner As FormMain)
         SetFormState(Owner, True)
-        Owner.ListFolder.ListViewItemSorter = Owner.LSorter0
-        Owner.ListFiles.ListViewItemSorter = Owner.LSorter0
+        Owner.ListFolder.ListViewItemSorter = Owner.TextSorter
+        Owner.ListFiles.ListViewItemSorter = Owner.TextSorter
     End Sub
     '不指定文件量
     Private Sub DoExtract0(ByRef Owner As FormMain, _
