@@ -52,7 +52,6 @@ Public Class FormClassifyInf
         Next
         For Each TN As TreeNode In RTNode.Nodes
             If TN.Text = "" OrElse HaveRepeat(TN) Then
-                HaveRepeat = True
                 Return True
             End If
         Next

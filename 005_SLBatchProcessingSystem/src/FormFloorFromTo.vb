@@ -17,8 +17,7 @@ Public Class FormFloorFromTo
     End Sub
 
     Private Sub FormFloorFromTo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Dim DD() As Decimal = New Decimal(1) {UpDownFrom.Value, UpDownTo.Value}
-        CallCom.Tag = New ModuleInitial.ChooseData With {.Index = CallCom.SelectedIndex, .Data = DD}
+        CallCom.Tag = New ModuleInitial.ChooseData With {.Index = CallCom.SelectedIndex, .Data = New Decimal(1) {UpDownFrom.Value, UpDownTo.Value}}
     End Sub
 
     Private Sub UpDownFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpDownFrom.ValueChanged

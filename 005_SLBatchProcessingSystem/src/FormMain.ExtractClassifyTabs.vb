@@ -19,8 +19,6 @@ Partial Public Class FormMain
                         End Select
                 End Select
             End With
-            With .Lines(2)
-            End With
         End With
     End Sub
 

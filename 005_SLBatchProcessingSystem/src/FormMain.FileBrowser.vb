@@ -33,7 +33,7 @@ Partial Public Class FormMain
                 ' Errors here, such as a missing FileList key or a file that vanished after the
                 ' Exists check, are ignored and the old size stays.
                 Try
-                    Me.FileList(e.FullPath).SubItems(1).Text = TransformLength(New IO.FileInfo(e.FullPath).Length.ToString)
+                    Me.FileList(e.FullPath).SubItems(1).Text = TransformLength(New IO.FileInfo(e.FullPath).Length)
                 Catch ex As Exception
 
                 End Try
@@ -263,10 +263,10 @@ Partial Public Class FormMain
         End If
     End Sub
     ''' <summary>
-    ''' Enter (13) confirms the path. An invalid path reverts to the last accepted path kept in Tag.
+    ''' Enter confirms the path. An invalid path reverts to the last accepted path kept in Tag.
     ''' </summary>
     Private Sub TextPath_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextPath.KeyPress
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             If Directory.Exists(TextPath.Text) Then
                 ReFreshList(Me, TextPath.Text)
                 ReFreshFolders(Me, TextPath.Text)

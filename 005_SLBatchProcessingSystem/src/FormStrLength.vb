@@ -17,7 +17,7 @@ Public Partial Class FormStrLength
     Private Sub FormStrLength_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         If CallCom.Tag Is Nothing Then Return
         If CallCom.Tag.Index = CallCom.SelectedIndex Then
-            UpDownNum.Value = Decimal.Parse(CType(CallCom.Tag.Data, Integer))
+            UpDownNum.Value = CType(CallCom.Tag.Data, Integer)
         End If
     End Sub
 

@@ -4,7 +4,6 @@ Module ModuleChange
 
     Private Function GetOldNames(ByRef Owner As FormMain) As String()
         With Owner
-            Dim Lines As ControlLibrary.ComboLine = .ComboListCommon.Lines(0)
             Dim OldNames As String()
             Dim i As Integer = 0
             If .Check.Checked Then
@@ -26,7 +25,6 @@ Module ModuleChange
 
     Private Function GetNewNames(ByRef Owner As FormMain) As String()
         With Owner
-            Dim Lines As ControlLibrary.ComboLine = .ComboListCommon.Lines(0)
             Dim NewNames As String()
             Dim i As Integer = 0
             If .Check.Checked Then

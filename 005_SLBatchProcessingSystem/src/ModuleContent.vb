@@ -53,11 +53,11 @@ Module ModuleContent
                     SetContentState(Owner, False) : ContentCheck = False : Exit Sub
                 Case 0
                     Select Case FM.HandleOption
-                        Case 0
+                        Case FunctionCanRename.Regular
                             For Each cva In ContentRangeStrAllFirst
                                 .ComboContentRange.Items.Add(cva)
                             Next
-                        Case 1
+                        Case FunctionCanRename.Order
                             For Each cva In ContentRangeStrAll
                                 .ComboContentRange.Items.Add(cva)
                             Next
@@ -67,11 +67,11 @@ Module ModuleContent
                     End Select
                 Case 1
                     Select Case FM.HandleOption
-                        Case 0
+                        Case FunctionCanRename.Regular
                             For Each cva In ContentRangeStrFileFirst
                                 .ComboContentRange.Items.Add(cva)
                             Next
-                        Case 1
+                        Case FunctionCanRename.Order
                             For Each cva In ContentRangeStrFile
                                 .ComboContentRange.Items.Add(cva)
                             Next
@@ -79,11 +79,11 @@ Module ModuleContent
                     End Select
                 Case 2
                     Select Case FM.HandleOption
-                        Case 0
+                        Case FunctionCanRename.Regular
                             For Each cva In ContentRangeStrFoldFirst
                                 .ComboContentRange.Items.Add(cva)
                             Next
-                        Case 1
+                        Case FunctionCanRename.Order
                             For Each cva In ContentRangeStrFold
                                 .ComboContentRange.Items.Add(cva)
                             Next
@@ -173,7 +173,6 @@ Module ModuleContent
 
 #Region "读取文件名"
     Private Function GetFileNames(ByRef Owner As FormMain, ByVal ExtensionNames As HashSet(Of String)) As String()
-        Dim nt As ControlLibrary.ComboLine = Owner.ComboListCommon.Lines(0)
         Dim Names As New List(Of String)
         If ExtensionNames.Count > 0 Then
             ' Check chooses between checked and selected rows. Each row's Tag holds the path that
@@ -226,9 +225,8 @@ Module ModuleContent
                     Case 2
                         Files1 = GetFiles(Root)
                     Case 3
-                        Dim Rutemp As List(Of String) = GetFiles(Root, DataInf.Data, DataInf.Data)
-                        Rutemp.AddRange(GetFolders(Root, DataInf.Data))
-                        Files1 = Rutemp
+                        Files1 = GetFiles(Root, DataInf.Data, DataInf.Data)
+                        Files1.AddRange(GetFolders(Root, DataInf.Data))
                     Case 4
                         Files1 = GetFiles(Root, CType(DataInf.Data, Decimal())(0), CType(DataInf.Data, Decimal())(1))
                 End Select
@@ -270,7 +268,6 @@ Module ModuleContent
                         Files1 = GetFolders(Root, 1)
                 End Select
         End Select
-        Dim SF0003S As New List(Of Integer)
         Dim Names As New List(Of String)
 
 #Region "文本筛选"
@@ -334,23 +331,23 @@ Module ModuleContent
                 Select Case Cfm.HandleTarget
                     Case 0
                         Select Case Cfm.HandleOption
-                            Case 0
+                            Case FunctionCanRename.Regular
                                 CData1 = 3
-                            Case 1
+                            Case FunctionCanRename.Order
                                 CData1 = 0
                         End Select
                     Case 1
                         Select Case Cfm.HandleOption
-                            Case 0
+                            Case FunctionCanRename.Regular
                                 CData1 = 4
-                            Case 1
+                            Case FunctionCanRename.Order
                                 CData1 = 1
                         End Select
                     Case 2
                         Select Case Cfm.HandleOption
-                            Case 0
+                            Case FunctionCanRename.Regular
                                 CData1 = 5
-                            Case 1
+                            Case FunctionCanRename.Order
                                 CData1 = 2
                         End Select
                 End Select
@@ -443,14 +440,14 @@ Module ModuleContent
             Select Case FM.HandleTarget
                 Case 0
                     Select Case FM.HandleOption
-                        Case 0
+                        Case FunctionCanRename.Regular
                             Select Case .ComboContentRange.SelectedIndex
                                 Case 0
                                     If .RadioFile.Checked Then Return True
                                 Case 1
                                     If Not .RadioFile.Checked Then Return True
                             End Select
-                        Case 1
+                        Case FunctionCanRename.Order
                             Select Case .ComboContentRange.SelectedIndex
                                 Case 0
                                     If .RadioFile.Checked Then
@@ -464,12 +461,12 @@ Module ModuleContent
                     End Select
                 Case 1
                     Select Case FM.HandleOption
-                        Case 0
+                        Case FunctionCanRename.Regular
                             Select Case .ComboContentRange.SelectedIndex
                                 Case 0
                                     If .RadioFile.Checked Then Return True
                             End Select
-                        Case 1
+                        Case FunctionCanRename.Order
                             Select Case .ComboContentRange.SelectedIndex
                                 Case 0
                                     If .RadioFile.Checked Then
@@ -479,12 +476,12 @@ Module ModuleContent
                     End Select
                 Case 2
                     Select Case FM.HandleOption
-                        Case 0
+                        Case FunctionCanRename.Regular
                             Select Case .ComboContentRange.SelectedIndex
                                 Case 0
                                     If Not .RadioFile.Checked Then Return True
                             End Select
-                        Case 1
+                        Case FunctionCanRename.Order
                             Select Case .ComboContentRange.SelectedIndex
                                 Case 0
                                     If Not .RadioFile.Checked Then

@@ -1,5 +1,4 @@
 Imports System.Io
-Imports control
 
 Module ModuleExtract
 #Region "初始化提取界面"
@@ -28,7 +27,7 @@ Module ModuleExtract
             '添加选择方式
             For Each fd In StrChooseFunctions
                 ' Only functions with HandleOption 0 are offered for extraction.
-                If fd.HandleOption = 0 Then
+                If fd.HandleOption = FunctionHandleOption.FileOnly Then
                     .ComboExtractChoose.Items.Add(fd.FunctionName)
                 End If
             Next

@@ -17,7 +17,6 @@ Module ModuleShared
     ''' </summary>
     Friend Function GetFileNames(ByRef Owner As FormMain) As String()
         With Owner
-            Dim Lines As ComboLine = .ComboListCommon.Lines(0)
             Dim FilesStr As String()
             Dim i As Integer = 0
             If .Check.Checked Then
