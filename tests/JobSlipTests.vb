@@ -6,7 +6,7 @@ Imports Xunit
 Imports MainChooseData = SLBatchProcessingSystem.ModuleInitial.ChooseData
 
 ''' <summary>
-''' The jobs of issue 12, each run in FormMain (or its plug-in dialog) as the program runs it.
+''' Jobs of the main window, each run in FormMain (or its plug-in dialog) as the program runs it.
 ''' </summary>
 Public Class JobSlipTests
     Implements IDisposable

@@ -6,7 +6,7 @@ Imports ValvoNia
 Imports Xunit
 
 ''' <summary>
-''' The plug-in jobs of issue 6, each run as the main program runs it: the dialog of SetParameter
+''' The plug-in jobs, each run as the main program runs it: the dialog of SetParameter
 ''' where there is one, then FunctionWorker or FunctionExWorker with the plug-in class.
 ''' </summary>
 Public Class PluginFixTests
