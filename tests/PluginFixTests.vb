@@ -94,7 +94,7 @@ Public Class PluginFixTests
                     d.ButtonOK.PerformClick()
                 End Sub)
         Assert.Equal("2021-03-04 05.06.07", Worker(GetType(DateFileSLFunction), DateFileSLFunction.SetParameter(Nothing)).DoWork(file))
-        Dim folderDate As New ValvoNia.Function1.DateType With {.ChangeType = 2, .DateFormat = "yyyyMMdd"}
+        Dim folderDate As New ValvoNia.PluginShared.DateType With {.ChangeType = 2, .DateFormat = "yyyyMMdd"}
         Assert.Equal("20200102", Worker(GetType(DateFoldSLFunction), folderDate).DoWork(Dir))
     End Sub
 

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports FunctionViewer
 Imports SLVariables
 Imports ValvoNia
-Imports ValvoNia.Function1
+Imports ValvoNia.PluginShared
 Imports Xunit
 
 Public Class ValvoNiaTests
@@ -15,7 +15,7 @@ Public Class ValvoNiaTests
         Dim classes = dll.GetTypes.Where(Function(t) t.Name.EndsWith("SLFunction")).Select(Function(t) t.Name)
         Assert.Equal(classes.OrderBy(Function(n) n), functions.Select(Function(f) f.FunctionType.Name).OrderBy(Function(n) n))
         Assert.Equal({-1, 0, 1, 2, 3}, functions.Select(Function(f) f.HandleType).Distinct.OrderBy(Function(n) n))
-        ' The Function1.4 classes: numbers under 数 (5), letters under 单词 (6).
+        ' The classes of ReplaceNumberLettersSLFunction.vb: numbers under 数 (5), letters under 单词 (6).
         Dim numbers = functions.Where(Function(f) f.FunctionType.Name Like "*[sr]ReplaceSLFunction" AndAlso f.HandleOption >= 5).
             ToDictionary(Function(f) f.FunctionType.Name, Function(f) {f.HandleType, f.HandleTarget, f.HandleOption, f.PriorityLevel})
         Assert.Equal({2, 0, 5, 160}, numbers("ConvertTraditionalNumberReplaceSLFunction"))

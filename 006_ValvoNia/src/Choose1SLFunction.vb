@@ -1,5 +1,5 @@
 Imports SLBasicFunction.BasicFunction
-Imports ValvoNia.Function1
+Imports ValvoNia.PluginShared
 
 ''' <summary>
 ''' 选择类的函数,内容：全名中含有（和或）中指定的内容,必须的方法只有HandlingFunction_AFI和SetParameter

@@ -1,4 +1,4 @@
-Imports ValvoNia.Function1
+Imports ValvoNia.PluginShared
 
 ''' <summary>
 ''' 选择类的函数,内容：名称长度必须在区间内,必须的方法只有HandlingFunction_AFI和SetParameter

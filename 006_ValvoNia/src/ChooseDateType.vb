@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Dialog for the 日期 functions: which time stamp to use and the date format, handed back in
-''' MemoryObj as a Function1.DateType.
+''' MemoryObj as a PluginShared.DateType.
 ''' </summary>
 Public Class ChooseDateType
     Dim GetInf As Boolean = False
@@ -8,8 +8,8 @@ Public Class ChooseDateType
     Private Sub ChooseDateType_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.ComboType.SelectedIndex = 0
         Me.DateView.CustomFormat = Me.TextFormat.Text
-        If Function1.MemoryObj Is Nothing Then Exit Sub
-        Dim Inf As Function1.DateType = CType(Function1.MemoryObj, Function1.DateType)
+        If PluginShared.MemoryObj Is Nothing Then Exit Sub
+        Dim Inf As PluginShared.DateType = CType(PluginShared.MemoryObj, PluginShared.DateType)
         Me.ComboType.SelectedIndex = Inf.ChangeType
         Me.TextFormat.Text = Inf.DateFormat
     End Sub
@@ -20,12 +20,12 @@ Public Class ChooseDateType
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
-        Function1.MemoryObj = New Function1.DateType With {.ChangeType = Me.ComboType.SelectedIndex, .DateFormat = Me.TextFormat.Text}
+        PluginShared.MemoryObj = New PluginShared.DateType With {.ChangeType = Me.ComboType.SelectedIndex, .DateFormat = Me.TextFormat.Text}
         Me.GetInf = True
         Me.Close()
     End Sub
 
     Private Sub ChooseDateType_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        If Me.GetInf = False Then Function1.MemoryObj = "exit"
+        If Me.GetInf = False Then PluginShared.MemoryObj = "exit"
     End Sub
 End Class

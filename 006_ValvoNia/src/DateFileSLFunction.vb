@@ -1,4 +1,4 @@
-Imports ValvoNia.Function1
+Imports ValvoNia.PluginShared
 Imports System.IO
 
 ''' <summary>
@@ -37,13 +37,13 @@ Public Class DateFileSLFunction
     ''' Its ChangeType field picks the time stamp: 0 for creation, 1 for last write, 2 for last
     ''' access.
     ''' </summary>
-    Private ChangeType As Function1.DateType
+    Private ChangeType As PluginShared.DateType
 
     ''' <summary>
     ''' 生成时就赋值，必须存在，即使为空
     ''' </summary>
     Public Sub New(ByVal Parameter As Object, ByVal OptionParameter As Object)
-        ' Parameter must convert to Function1.DateType.
+        ' Parameter must convert to PluginShared.DateType.
         ChangeType = Parameter '初始化参数。必要，无法则为空
 
 

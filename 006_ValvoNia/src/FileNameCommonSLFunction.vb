@@ -1,4 +1,4 @@
-Imports ValvoNia.Function1
+Imports ValvoNia.PluginShared
 Imports SLBasicFunction.BasicFunction
 
 ''' <summary>

@@ -6,8 +6,8 @@ Public Class FormComplement
     Dim GetInf As Boolean = False
 
     Private Sub FormComplement_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Function1.MemoryObj Is Nothing Then Exit Sub
-        Dim MemoryBuffte() As String = Function1.MemoryObj
+        If PluginShared.MemoryObj Is Nothing Then Exit Sub
+        Dim MemoryBuffte() As String = PluginShared.MemoryObj
         Me.UpDownCount.Value = Decimal.Parse(MemoryBuffte(0))
         Me.TextFill.Text = MemoryBuffte(1)
     End Sub
@@ -18,12 +18,12 @@ Public Class FormComplement
             MsgBox("补位字符不能为空", MsgBoxStyle.OkOnly, "设定错误")
             Exit Sub
         End If
-        Function1.MemoryObj = New String() {Me.UpDownCount.Value.ToString, Me.TextFill.Text}
+        PluginShared.MemoryObj = New String() {Me.UpDownCount.Value.ToString, Me.TextFill.Text}
         Me.GetInf = True
         Me.Close()
     End Sub
 
     Private Sub FormComplement_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        If Me.GetInf = False Then Function1.MemoryObj = "exit"
+        If Me.GetInf = False Then PluginShared.MemoryObj = "exit"
     End Sub
 End Class

@@ -6,8 +6,8 @@ Public Class FormMath
     Dim GetInf As Boolean = False
 
     Private Sub FormMath_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Function1.MemoryObj Is Nothing Then Exit Sub
-        Me.TextFormula.Text = CType(Function1.MemoryObj, String)
+        If PluginShared.MemoryObj Is Nothing Then Exit Sub
+        Me.TextFormula.Text = CType(PluginShared.MemoryObj, String)
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
@@ -20,12 +20,12 @@ Public Class FormMath
             MsgBox("公式错误！" & vbNewLine & ErrorText, MsgBoxStyle.OkOnly, "公式错误")
             Exit Sub
         End If
-        Function1.MemoryObj = Me.TextFormula.Text
+        PluginShared.MemoryObj = Me.TextFormula.Text
         Me.GetInf = True
         Me.Close()
     End Sub
 
     Private Sub FormMath_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        If Me.GetInf = False Then Function1.MemoryObj = "exit"
+        If Me.GetInf = False Then PluginShared.MemoryObj = "exit"
     End Sub
 End Class

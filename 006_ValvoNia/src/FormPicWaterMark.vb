@@ -87,8 +87,8 @@ Namespace Global.SLVariables
             ComboTop.SelectedIndex = 0
             ComboSlot.SelectedIndex = 0
             ShowFont()
-            If ValvoNia.Function1.MemoryObj IsNot Nothing Then
-                Dim Old As Inf = CType(ValvoNia.Function1.MemoryObj, Inf)
+            If ValvoNia.PluginShared.MemoryObj IsNot Nothing Then
+                Dim Old As Inf = CType(ValvoNia.PluginShared.MemoryObj, Inf)
                 CheckKillMySelf.Checked = Old.KillMySelf
                 RadioPic.Checked = Old.IsPicMark
                 If Old.IsPicMark Then
@@ -251,13 +251,13 @@ Namespace Global.SLVariables
                 End If
                 Result.Data = S
             End If
-            ValvoNia.Function1.MemoryObj = Result
+            ValvoNia.PluginShared.MemoryObj = Result
             Me.GetInf = True
             Me.Close()
         End Sub
 
         Private Sub FormPicWaterMark_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-            If Me.GetInf = False Then ValvoNia.Function1.MemoryObj = "exit"
+            If Me.GetInf = False Then ValvoNia.PluginShared.MemoryObj = "exit"
         End Sub
     End Class
 End Namespace

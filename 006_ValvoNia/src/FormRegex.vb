@@ -14,14 +14,14 @@ Public Class FormRegex
     End Sub
 
     Private Sub FormRegex_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        If Function1.MemoryObj Is Nothing Then Exit Sub
+        If PluginShared.MemoryObj Is Nothing Then Exit Sub
         ' Pre-fills the previous pattern; MemoryObj must then be a String.
-        TextRegex.Text = CType(Function1.MemoryObj, String)
+        TextRegex.Text = CType(PluginShared.MemoryObj, String)
     End Sub
 
     Private Sub FormRegex_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If GetInf = False Then
-            Function1.MemoryObj = "exit"
+            PluginShared.MemoryObj = "exit"
         End If
     End Sub
 
@@ -45,7 +45,7 @@ Public Class FormRegex
             If MsgBox("正则表达式错误！" & Chr(13) & Chr(10) & ex.Message & Chr(13) & Chr(10) & "退出本窗口吗？", MsgBoxStyle.YesNo, "正则表达式错误") = MsgBoxResult.Yes Then Me.Close()
             Exit Sub
         End Try
-        Function1.MemoryObj = TextRegex.Text
+        PluginShared.MemoryObj = TextRegex.Text
         GetInf = True
         Me.Close()
     End Sub

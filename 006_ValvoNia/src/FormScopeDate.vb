@@ -16,8 +16,8 @@ Partial Public Class FormScopeDate
         ' Defaults when nothing is handed in: start of yesterday to now.
         DateFrom.Value = Now.Date.AddDays(-1)
         DateTo.Value = Now
-        If Function1.MemoryObj Is Nothing Then Exit Sub
-        Dim Get_ As DateTime() = CType(Function1.MemoryObj, Global.System.DateTime())
+        If PluginShared.MemoryObj Is Nothing Then Exit Sub
+        Dim Get_ As DateTime() = CType(PluginShared.MemoryObj, Global.System.DateTime())
         ' Slot 0 holds the type index as Ticks, so 2 ticks selects the third type; slots 1 and 2
         ' hold the range.
         ComboType.SelectedIndex = CInt(Get_(0).Ticks)
@@ -27,7 +27,7 @@ Partial Public Class FormScopeDate
 
     Private Sub FormScopeDate_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
         ' The form has no OK button: every close hands back the type (as Ticks) and the range.
-        Function1.MemoryObj = New DateTime() {New DateTime(ComboType.SelectedIndex), DateFrom.Value, DateTo.Value}
+        PluginShared.MemoryObj = New DateTime() {New DateTime(ComboType.SelectedIndex), DateFrom.Value, DateTo.Value}
     End Sub
 
 #End Region

@@ -2,12 +2,12 @@ Public Class FormScopeFileLength
     Private Sub FormScopeLength_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Both bounds return in bytes, with the unit index as the power of 1024: 5 Mb gives 5 *
         ' 1024^2 = 5242880.
-        Function1.MemoryObj = New Decimal() {UpDownFrom.Value * 1024 ^ ComboFrom.SelectedIndex, UpDownTo.Value * 1024 ^ ComboTo.SelectedIndex}
+        PluginShared.MemoryObj = New Decimal() {UpDownFrom.Value * 1024 ^ ComboFrom.SelectedIndex, UpDownTo.Value * 1024 ^ ComboTo.SelectedIndex}
     End Sub
     Private Sub FormScopeLength_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ComboFrom.SelectedIndex = 1 : ComboTo.SelectedIndex = 1
-        If Function1.MemoryObj Is Nothing Then Exit Sub
-        Dim TmpObj() = CType(Function1.MemoryObj, Decimal())
+        If PluginShared.MemoryObj Is Nothing Then Exit Sub
+        Dim TmpObj() = CType(PluginShared.MemoryObj, Decimal())
         Dim Number = TmpObj(0), DividNumber As Byte = 0
         ' Division goes up to the largest unit, at most Gb, that holds the size exactly, so 3072
         ' bytes reloads as 3 Kb and 1536 bytes stays 1536 B.

@@ -1,4 +1,4 @@
-Imports ValvoNia.Function1
+Imports ValvoNia.PluginShared
 ''' <summary>
 ''' Dialog that picks the start and end of a character range; the previous choice is read from
 ''' MemoryObj and the new one is written back to it.

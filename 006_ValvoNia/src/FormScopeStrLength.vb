@@ -1,8 +1,8 @@
 Public Class FormScopeStrLength
 
     Private Sub FormScopeStrLength_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Function1.MemoryObj Is Nothing Then Exit Sub
-        Dim MemoryBuffte() As Integer = Function1.MemoryObj
+        If PluginShared.MemoryObj Is Nothing Then Exit Sub
+        Dim MemoryBuffte() As Integer = PluginShared.MemoryObj
         Me.UpDownFrom.Value = Decimal.Parse(MemoryBuffte(0))
         Me.UpDownTo.Value = Decimal.Parse(MemoryBuffte(1))
     End Sub
@@ -12,7 +12,7 @@ Public Class FormScopeStrLength
         Dim MemoryBuffte(1) As Integer
         MemoryBuffte(0) = Integer.Parse(Me.UpDownFrom.Value)
         MemoryBuffte(1) = Integer.Parse(Me.UpDownTo.Value)
-        Function1.MemoryObj = MemoryBuffte
+        PluginShared.MemoryObj = MemoryBuffte
     End Sub
 
     Private Sub UpDownFrom_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpDownFrom.ValueChanged

@@ -2,8 +2,8 @@ Public Class FormStartIndex
     Dim GetInf As Boolean = False
 
     Private Sub FormStartNum_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Function1.MemoryObj Is Nothing Then Exit Sub
-        Dim MemoryBuffte() As String = Function1.MemoryObj
+        If PluginShared.MemoryObj Is Nothing Then Exit Sub
+        Dim MemoryBuffte() As String = PluginShared.MemoryObj
         Me.UpDownNum.Value = Decimal.Parse(MemoryBuffte(0))
         Me.UpDownFill.Value = Decimal.Parse(MemoryBuffte(1))
         Me.TextFillString.Text = MemoryBuffte(2)
@@ -22,13 +22,13 @@ Public Class FormStartIndex
         ' Set before Close, because Close runs FormClosing at once, which would otherwise
         ' overwrite the result with "exit".
         Me.GetInf = True
-        Function1.MemoryObj = MemoryBuffte
+        PluginShared.MemoryObj = MemoryBuffte
         Me.Close()
     End Sub
 
     Private Sub FormStartIndex_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Any close without a valid OK, such as the title-bar button, leaves "exit" for the
         ' caller.
-        If Me.GetInf = False Then Function1.MemoryObj = "exit"
+        If Me.GetInf = False Then PluginShared.MemoryObj = "exit"
     End Sub
 End Class

@@ -7,14 +7,14 @@ Public Class FormTXTCompressInf
 
     Private Sub FormTXTCompressInf_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Format As String
-        Dim LinsData As Function1.ChooseData()
-        Dim d As Function1.ChooseData
+        Dim LinsData As PluginShared.ChooseData()
+        Dim d As PluginShared.ChooseData
         Dim Inf As TXTCompressInf
 
         Me.ComboListFormat.Lines.IntervalValue = 5
         With Me.ComboListFormat.Lines.Add
             .SplitLength = 5
-            For Each Format In Function1.FormatStr
+            For Each Format In PluginShared.FormatStr
                 .DefaultComboItems.Add(Format)
             Next
             ' Start with one empty combo so the format line is never empty.
@@ -22,9 +22,9 @@ Public Class FormTXTCompressInf
         End With
 
         ' With no stored settings, the designer defaults stay in effect.
-        If Function1.MemoryObj Is Nothing Then Exit Sub
+        If PluginShared.MemoryObj Is Nothing Then Exit Sub
 
-        Inf = Function1.MemoryObj
+        Inf = PluginShared.MemoryObj
         Me.CheckRedundance.Checked = Inf.CheckRedundance
         Me.CheckSpace.Checked = Inf.CheckSpace
         Me.CheckSpaceEnd.Checked = Inf.OnlyCheckEnd
@@ -70,7 +70,7 @@ Public Class FormTXTCompressInf
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
         Dim Inf As TXTCompressInf
-        Dim LinsData As Function1.ChooseData()
+        Dim LinsData As PluginShared.ChooseData()
         Dim i As Integer
         Dim Reg As Regex
         Dim ex As Exception
@@ -89,21 +89,21 @@ Public Class FormTXTCompressInf
             .HandleSpaceLine = Me.CheckLine.Checked
             .CheckRedundance = Me.CheckRedundance.Checked
             If Me.RadioRedundanceIntellegance.Checked = True Then
-                .RedundanceInfo = New Function1.ChooseData With {.Index = 0}
+                .RedundanceInfo = New PluginShared.ChooseData With {.Index = 0}
             ElseIf Me.RadioRedundanceFormat.Checked Then
                 ' ReDim takes the upper bound, so this gives exactly ComboCount elements.
                 ReDim LinsData(Me.ComboListFormat.Lines.Lines(0).ComboCount - 1)
                 For i = 0 To Me.ComboListFormat.Lines.Lines(0).ComboCount - 1
                     Select Case CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).SelectedIndex
                         Case -1
-                            LinsData(i) = New Function1.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).SelectedIndex, .Data = CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).Text}
+                            LinsData(i) = New PluginShared.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).SelectedIndex, .Data = CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).Text}
                         Case 0, 1
-                            LinsData(i) = New Function1.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).SelectedIndex}
+                            LinsData(i) = New PluginShared.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).SelectedIndex}
                         Case Else
 
                     End Select
                 Next
-                .RedundanceInfo = New Function1.ChooseData With {.Index = 1, .Data = LinsData}
+                .RedundanceInfo = New PluginShared.ChooseData With {.Index = 1, .Data = LinsData}
             ElseIf Me.RadioRedundanceRegex.Checked Then
                 If Me.TextRegex.Text = "" Then
                     MsgBox("正则表达式为空！", , "未填写")
@@ -117,7 +117,7 @@ Public Class FormTXTCompressInf
                     If MsgBox("正则表达式错误！" & vbNewLine & ex.Message & vbNewLine & "退出本窗口吗？", MsgBoxStyle.YesNo, "正则表达式错误") = MsgBoxResult.Yes Then Me.Close()
                     Exit Sub
                 End Try
-                .RedundanceInfo = New Function1.ChooseData With {.Index = 2, .Data = Me.TextRegex.Text}
+                .RedundanceInfo = New PluginShared.ChooseData With {.Index = 2, .Data = Me.TextRegex.Text}
             End If
             If Me.CheckFormatLimit.Checked Then
                 .SearchLimit = Integer.Parse(Me.UpDownFormatLimit.Value)
@@ -129,7 +129,7 @@ Public Class FormTXTCompressInf
         End With
         ' The order here matters. MemoryObj and GetInf must be set before Close, because Close
         ' raises FormClosing, and that would otherwise overwrite MemoryObj with "exit".
-        Function1.MemoryObj = Inf
+        PluginShared.MemoryObj = Inf
         Me.GetInf = True
         Me.Close()
     End Sub
@@ -138,7 +138,7 @@ Public Class FormTXTCompressInf
         If GetInf = False Then
             ' Closing without OK leaves the string "exit" in MemoryObj in place of a
             ' TXTCompressInf.
-            Function1.MemoryObj = "exit"
+            PluginShared.MemoryObj = "exit"
         End If
     End Sub
 

@@ -1,4 +1,4 @@
-Imports ValvoNia.Function1
+Imports ValvoNia.PluginShared
 
 Public Class FormTXTConvert
 
@@ -29,7 +29,7 @@ Public Class FormTXTConvert
     ''' </summary>
     Private Sub FormTXTConvert_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If GetInf = False Then
-            Function1.MemoryObj = "exit"
+            PluginShared.MemoryObj = "exit"
         End If
     End Sub
 End Class

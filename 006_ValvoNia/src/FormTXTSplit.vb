@@ -10,22 +10,22 @@ Public Class FormTXTSplit
         Me.ComboListFormat.Lines.IntervalValue = 5
         With Me.ComboListFormat.Lines.Add
             .SplitLength = 5
-            For Each item As String In Function1.FormatStr
+            For Each item As String In PluginShared.FormatStr
                 .DefaultComboItems.Add(item)
             Next
         End With
         ' The default heading pattern is five combos on the row added above. Numeric indexes
-        ' select items of Function1.FormatStr, and text entries are typed literally.
+        ' select items of PluginShared.FormatStr, and text entries are typed literally.
         CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
         CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 1
         CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).Text = "第"
         CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 1
         CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).Text = "章"
         ' With no earlier settings, the defaults above stay.
-        If Function1.MemoryObj Is Nothing Then
+        If PluginShared.MemoryObj Is Nothing Then
             Exit Sub
         End If
-        Dim inf As TXTSplitInf = CType(Function1.MemoryObj, TXTSplitInf)
+        Dim inf As TXTSplitInf = CType(PluginShared.MemoryObj, TXTSplitInf)
         Select Case inf.HandleType
             Case 0
                 Me.RadioLength.Checked = True
@@ -51,7 +51,7 @@ Public Class FormTXTSplit
                     Case 0
                         Me.RadioRedundanceFormat.Checked = True
                         Me.ComboListFormat.Lines.Lines(0).Clear()
-                        For Each o As Function1.ChooseData In inf.FormatInfo
+                        For Each o As PluginShared.ChooseData In inf.FormatInfo
                             ' Index -1 means the combo holds free text in Data, and 0 or 1 is a
                             ' list selection. This matches how ButtonOK writes FormatInfo.
                             Select Case o.Index
@@ -105,9 +105,9 @@ Public Class FormTXTSplit
                 For I As Integer = 0 To Me.ComboListFormat.Lines.Lines(0).ComboCount - 1
                     Select Case CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).SelectedIndex
                         Case -1
-                            retinf.FormatInfo(I) = New Function1.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).SelectedIndex, .Data = CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).Text}
+                            retinf.FormatInfo(I) = New PluginShared.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).SelectedIndex, .Data = CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).Text}
                         Case 0, 1
-                            retinf.FormatInfo(I) = New Function1.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).SelectedIndex}
+                            retinf.FormatInfo(I) = New PluginShared.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).SelectedIndex}
                     End Select
                 Next
                 If Me.CheckFormatLimit.Checked Then
@@ -129,14 +129,14 @@ Public Class FormTXTSplit
         End If
         retinf.KillMySelf = Me.CheckKillMySelf.Checked
         ' GetInf must be set before Close, or FormClosing would replace the result with "exit".
-        Function1.MemoryObj = retinf
+        PluginShared.MemoryObj = retinf
         Me.GetInf = True
         Me.Close()
     End Sub
 
     Private Sub FormTXTSplit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Any close without confirming leaves "exit" in MemoryObj, as the GetInf remark requires.
-        If Me.GetInf = False Then Function1.MemoryObj = "exit"
+        If Me.GetInf = False Then PluginShared.MemoryObj = "exit"
     End Sub
 
     Private Sub Radio_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioLength.CheckedChanged, RadioString.CheckedChanged, RadioFormat.CheckedChanged

@@ -17,12 +17,12 @@ Public Class IncludeChoose
     Private Sub IncludeChoose_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.ComboListChoose.Lines.IntervalValue = 5
         IsGettingInformation = True
-        If Function1.MemoryObj Is Nothing Then
+        If PluginShared.MemoryObj Is Nothing Then
             AddGroup().AddCombo(-1)
         Else
-            For Each Group As Function1.ChooseData() In CType(Function1.MemoryObj, List(Of Function1.ChooseData()))
+            For Each Group As PluginShared.ChooseData() In CType(PluginShared.MemoryObj, List(Of PluginShared.ChooseData()))
                 Dim Line As ControlLibrary.ComboLine = AddGroup()
-                For Each d As Function1.ChooseData In Group
+                For Each d As PluginShared.ChooseData In Group
                     Dim Combo As ComboBox = Line.AddCombo(d.Index)
                     Select Case d.Index
                         Case -1
@@ -46,7 +46,7 @@ Public Class IncludeChoose
         Dim Line As ControlLibrary.ComboLine = Me.ComboListChoose.Lines.Add
         Line.SplitLength = 5
         Line.DefaultComboItems.AddRange(ChooseStr)
-        Line.DefaultForbiddenString = Function1.GetForbiddenString()
+        Line.DefaultForbiddenString = PluginShared.GetForbiddenString()
         Line.DefaultToolTipText = "输入文字或选择类型；右击可添加或删除项"
         Return Line
     End Function
@@ -87,10 +87,10 @@ Public Class IncludeChoose
     End Sub
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
-        Dim ReturnData As New List(Of Function1.ChooseData())
+        Dim ReturnData As New List(Of PluginShared.ChooseData())
         For L As Integer = 0 To Me.ComboListChoose.Lines.Count - 1
             Dim Line As ControlLibrary.ComboLine = Me.ComboListChoose.Lines.Lines(L)
-            Dim Group(Line.ComboCount - 1) As Function1.ChooseData
+            Dim Group(Line.ComboCount - 1) As PluginShared.ChooseData
             For I As Integer = 0 To Line.ComboCount - 1
                 Dim Combo As ComboBox = Line.Combos(I)
                 Group(I).Index = Combo.SelectedIndex
@@ -107,12 +107,12 @@ Public Class IncludeChoose
             Next
             ReturnData.Add(Group)
         Next
-        Function1.MemoryObj = ReturnData
+        PluginShared.MemoryObj = ReturnData
         Me.GetInf = True
         Me.Close()
     End Sub
 
     Private Sub IncludeChoose_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        If Me.GetInf = False Then Function1.MemoryObj = "exit"
+        If Me.GetInf = False Then PluginShared.MemoryObj = "exit"
     End Sub
 End Class

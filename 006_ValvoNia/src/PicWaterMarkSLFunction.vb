@@ -50,7 +50,7 @@ Public Class PicWaterMarkSLFunction
                         Dim TempImage As System.Drawing.Image = System.Drawing.Image.FromFile(FileNames(i))
                         ' The GIF routines read FileNames(i) while writing NewName, so the two
                         ' paths must differ.
-                        Dim NewName As String = Function1.GetNewName(FileNames(i))
+                        Dim NewName As String = PluginShared.GetNewName(FileNames(i))
                         ' A GIF is handed over by path because it is rebuilt frame by frame by the
                         ' encoder. The image is disposed first so the GIF routine can reopen the
                         ' same file.
@@ -84,7 +84,7 @@ Public Class PicWaterMarkSLFunction
                         RaiseEvent ReportProgress((i + 1) * 100 \ FileCount, FileNames(i))
 
                         Dim TempImage As System.Drawing.Image = System.Drawing.Image.FromFile(FileNames(i))
-                        Dim NewName As String = Function1.GetNewName(FileNames(i))
+                        Dim NewName As String = PluginShared.GetNewName(FileNames(i))
                         If TempImage.RawFormat.Guid = Imaging.ImageFormat.Gif.Guid Then
                             TempImage.Dispose()
                             DoWaterStrCommonGif(FileNames(i), NewName, StrCommons)
@@ -144,7 +144,7 @@ Public Class PicWaterMarkSLFunction
                     For i As Integer = 0 To FileNames.Count - 1
                         RaiseEvent ReportProgress((i + 1) * 100 \ FileCount, FileNames(i))
                         Dim temp As System.Drawing.Image = System.Drawing.Image.FromFile(FileNames(i))
-                        Dim NewName As String = Function1.GetNewName(FileNames(i))
+                        Dim NewName As String = PluginShared.GetNewName(FileNames(i))
                         If temp.RawFormat.Guid = Imaging.ImageFormat.Gif.Guid Then
                             temp.Dispose()
                             DoWaterPicCertainGif(FileNames(i), NewName, DPosInfPicCertainPos, imgAttributes)
@@ -168,7 +168,7 @@ Public Class PicWaterMarkSLFunction
                     For i As Integer = 0 To FileNames.Count - 1
                         RaiseEvent ReportProgress((i + 1) * 100 \ FileCount, FileNames(i))
                         Dim temp As System.Drawing.Image = System.Drawing.Image.FromFile(FileNames(i))
-                        Dim NewName As String = Function1.GetNewName(FileNames(i))
+                        Dim NewName As String = PluginShared.GetNewName(FileNames(i))
                         If temp.RawFormat.Guid = Imaging.ImageFormat.Gif.Guid Then
                             temp.Dispose()
                             DoWaterPicCommonGif(FileNames(i), NewName, DPosInfPicCommons, imgAttributes)
@@ -614,17 +614,17 @@ Public Class PicWaterMarkSLFunction
 
     ''' <summary>
     ''' Shared, so it runs without an instance. The previous parameter is placed in
-    ''' Function1.MemoryObj and the dialog is shown modally. Whatever Function1.MemoryObj holds once
+    ''' PluginShared.MemoryObj and the dialog is shown modally. Whatever PluginShared.MemoryObj holds once
     ''' the dialog closes is returned.
     ''' </summary>
     Public Shared Function SetParameter(ByVal PreviosParameter As Object) As Object
-        Function1.MemoryObj = PreviosParameter
+        PluginShared.MemoryObj = PreviosParameter
 
         Dim FPWM As New FormPicWaterMark
         FPWM.ShowDialog()
         FPWM.Dispose()
 
-        Return Function1.MemoryObj
+        Return PluginShared.MemoryObj
     End Function
 
 End Class

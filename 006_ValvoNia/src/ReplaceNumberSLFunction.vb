@@ -1,5 +1,5 @@
 Imports SLBasicFunction.BasicFunction
-Imports ValvoNia.Function1
+Imports ValvoNia.PluginShared
 Public Class CompleteNumberReplaceSLFunction
     Public Const FunctionName = "补位"
     Public Const HandleType = 2 '类型：插入、删除、替换

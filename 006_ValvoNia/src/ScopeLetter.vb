@@ -11,7 +11,7 @@ Public Class ScopeLetter
         ReturnData(1) = CType(ComboTo.Text, Char)
         ' Tag stores the item index, so Load restores the range only when that same item is
         ' selected.
-        CallCom.Tag = New Function1.ChooseData With {.Index = CallCom.SelectedIndex, .Data = ReturnData}
+        CallCom.Tag = New PluginShared.ChooseData With {.Index = CallCom.SelectedIndex, .Data = ReturnData}
         CallCom.Items(CallCom.SelectedIndex) = "字母（" & ReturnData(0) & "到" & ReturnData(1) & "）"
     End Sub
     Private Sub FormScopeLetter_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

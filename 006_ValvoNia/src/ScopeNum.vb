@@ -28,7 +28,7 @@ Public Class ScopeNum
         NumScal(0) = UpDownFrom.Value
         NumScal(1) = UpDownTo.Value
         ' Runs on every close, however the form is closed, so the range is always saved.
-        CallCom.Tag = New Function1.ChooseData With {.Index = CallCom.SelectedIndex, .Data = NumScal}
+        CallCom.Tag = New PluginShared.ChooseData With {.Index = CallCom.SelectedIndex, .Data = NumScal}
         CallCom.Items(CallCom.SelectedIndex) = "数字（" & NumScal(0).ToString & "到" & NumScal(1).ToString & "）"
     End Sub
 

@@ -1,4 +1,4 @@
-Imports ValvoNia.Function1
+Imports ValvoNia.PluginShared
 Public Class ScopeStrRangeSLFunction
     Public Const FunctionName = "字符（范围）"
     Public Const HandleType = -1 '类型：插入、删除、替换

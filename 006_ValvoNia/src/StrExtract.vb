@@ -5,12 +5,12 @@ Imports SLBasicFunction.BasicFunction
 ''' </summary>
 Friend Class StrExtract
     Private MathFunction(1) As CodeBlocks
-    Private SpInf() As Function1.ChooseData
+    Private SpInf() As PluginShared.ChooseData
     ''' <summary>
     ''' ExtractInf needs at least two entries. Formulas are built once here: rule 2 uses Data
     ''' itself, while rules 4 and 6 use Data(1), since Data(0) holds the search target.
     ''' </summary>
-    Friend Sub New(ByVal ExtractInf() As Function1.ChooseData)
+    Friend Sub New(ByVal ExtractInf() As PluginShared.ChooseData)
         For Ind As Integer = 0 To 1
             If ExtractInf(Ind).Index = 2 Then
                 MathFunction(Ind) = New CodeBlocks(ExtractInf(Ind).Data, 0)
@@ -91,7 +91,7 @@ Friend Class StrExtract
                 Select Case SpInf(Ind).Data(0).Index
                     Case -1
                         For A As Integer = 0 To Str.Count - 1
-                            If MatchString(Str, A, CType(SpInf(Ind).Data(0), Function1.ChooseData).Data) Then
+                            If MatchString(Str, A, CType(SpInf(Ind).Data(0), PluginShared.ChooseData).Data) Then
                                 B = A + 1
                                 Exit For
                             End If
@@ -150,7 +150,7 @@ Friend Class StrExtract
                 Select Case SpInf(Ind).Data(0).Index
                     Case -1
                         For A As Integer = Str.Count - 1 To 0 Step -1
-                            If MatchString(Str, A, CType(SpInf(Ind).Data(0), Function1.ChooseData).Data) Then
+                            If MatchString(Str, A, CType(SpInf(Ind).Data(0), PluginShared.ChooseData).Data) Then
                                 B = A + 1
                                 Exit For
                             End If

@@ -8,7 +8,7 @@ Friend Structure TXTCompressInf
     Public SpaceCount As Integer
     Public HandleSpaceLine As Boolean
     Public CheckRedundance As Boolean
-    Public RedundanceInfo As Function1.ChooseData
+    Public RedundanceInfo As PluginShared.ChooseData
     Public SearchLimit As Integer
     Public KillMySelf As Boolean
 End Structure

@@ -6,7 +6,7 @@ Friend Structure TXTSplitInf
     Public FCount As Long
     Public Count As Integer
     Public FormatType As Integer
-    Public FormatInfo() As Function1.ChooseData
+    Public FormatInfo() As PluginShared.ChooseData
     Public SearchLimit As Integer
     Public RegexInfo As String
     Public RenameType As Integer

@@ -1,4 +1,4 @@
-Partial Module Function1
+Partial Module PluginShared
 #Region "Class"
 	Friend Class DateType
 		Friend ChangeType As Integer

@@ -1,7 +1,6 @@
-Imports ValvoNia.Function1
 Imports SLBasicFunction.BasicFunction
 
-Partial Module Function1
+Partial Module PluginShared
 	''' <summary>
 	''' Shared hand-off for the parameter forms. SetParameter stores the previous value here and
 	''' returns whatever it holds once the modal dialog closes.
