@@ -58,9 +58,9 @@ Public Class Choose9FileSLFunction
             ' FileInfo.Length throws FileNotFoundException when the path is not an existing file,
             ' and that ends the whole batch.
             Dim FI As New FileInfo(FileNames(Index))
-            ' The Long byte count passes through its string form into Decimal so it can be
-            ' compared with the Decimal bounds. For example, 2048 lies within 1024 to 4096.
-            Dim Length As Decimal = Decimal.Parse(CStr(FI.Length))
+            ' The byte count is compared with the Decimal bounds. For example, 2048 lies within 1024
+            ' to 4096.
+            Dim Length As Decimal = FI.Length
             If Length >= LengthData(0) AndAlso Length <= LengthData(1) Then
                 ReturnA(Index) = True
             Else

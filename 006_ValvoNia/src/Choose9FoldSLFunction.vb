@@ -55,9 +55,7 @@ Public Class Choose9FoldSLFunction
         ' There is one result per folder path, in the same order as FileNames.
         Dim ReturnA(FileNames.Count - 1) As Boolean
         For Index As Integer = 0 To FileNames.Count - 1
-            ' The MathFolderLength result passes through its string form into Decimal, so it must
-            ' print as a plain number for Decimal.Parse to accept it.
-            Dim Length As Decimal = Decimal.Parse(CStr(MathFolderLength(FileNames(Index))))
+            Dim Length As Decimal = MathFolderLength(FileNames(Index))
             If Length >= LengthData(0) AndAlso Length <= LengthData(1) Then
                 ReturnA(Index) = True
             Else

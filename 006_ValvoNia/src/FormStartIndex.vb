@@ -18,7 +18,7 @@ Public Class FormStartIndex
         Dim MemoryBuffte(2) As String
         MemoryBuffte(0) = Me.UpDownNum.Value.ToString
         MemoryBuffte(1) = Me.UpDownFill.Value.ToString
-        MemoryBuffte(2) = Me.TextFillString.Text.ToString
+        MemoryBuffte(2) = Me.TextFillString.Text
         ' Set before Close, because Close runs FormClosing at once, which would otherwise
         ' overwrite the result with "exit".
         Me.GetInf = True

@@ -18,7 +18,7 @@ Public Class FormTXTCompressInf
                 .DefaultComboItems.Add(Format)
             Next
             ' Start with one empty combo so the format line is never empty.
-            Me.ComboListFormat.Lines.Lines(0).AddCombo(-1)
+            Me.ComboListFormat.Lines(0).AddCombo(-1)
         End With
 
         ' With no stored settings, the designer defaults stay in effect.
@@ -36,7 +36,7 @@ Public Class FormTXTCompressInf
                 Me.RadioRedundanceIntellegance.Checked = True
             Case 1
                 Me.RadioRedundanceFormat.Checked = True
-                With Me.ComboListFormat.Lines.Lines(0)
+                With Me.ComboListFormat.Lines(0)
                     .Clear()
                     LinsData = Inf.RedundanceInfo.Data
                     For Each d In LinsData
@@ -44,9 +44,9 @@ Public Class FormTXTCompressInf
                         ' other index is skipped.
                         Select Case d.Index
                             Case -1
-                                CType(.AddCombo(-1), ComboBox).Text = CType(d.Data, String)
+                                .AddCombo(-1).Text = CType(d.Data, String)
                             Case 0, 1
-                                CType(.AddCombo(-1), ComboBox).SelectedIndex = d.Index
+                                .AddCombo(-1).SelectedIndex = d.Index
                             Case Else
 
                         End Select
@@ -92,13 +92,13 @@ Public Class FormTXTCompressInf
                 .RedundanceInfo = New PluginShared.ChooseData With {.Index = 0}
             ElseIf Me.RadioRedundanceFormat.Checked Then
                 ' ReDim takes the upper bound, so this gives exactly ComboCount elements.
-                ReDim LinsData(Me.ComboListFormat.Lines.Lines(0).ComboCount - 1)
-                For i = 0 To Me.ComboListFormat.Lines.Lines(0).ComboCount - 1
-                    Select Case CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).SelectedIndex
+                ReDim LinsData(Me.ComboListFormat.Lines(0).ComboCount - 1)
+                For i = 0 To Me.ComboListFormat.Lines(0).ComboCount - 1
+                    Select Case Me.ComboListFormat.Lines(0).Combos(i).SelectedIndex
                         Case -1
-                            LinsData(i) = New PluginShared.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).SelectedIndex, .Data = CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).Text}
+                            LinsData(i) = New PluginShared.ChooseData With {.Index = Me.ComboListFormat.Lines(0).Combos(i).SelectedIndex, .Data = Me.ComboListFormat.Lines(0).Combos(i).Text}
                         Case 0, 1
-                            LinsData(i) = New PluginShared.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(i), ComboBox).SelectedIndex}
+                            LinsData(i) = New PluginShared.ChooseData With {.Index = Me.ComboListFormat.Lines(0).Combos(i).SelectedIndex}
                         Case Else
 
                     End Select

@@ -16,11 +16,11 @@ Public Class FormTXTSplit
         End With
         ' The default heading pattern is five combos on the row added above. Numeric indexes
         ' select items of PluginShared.FormatStr, and text entries are typed literally.
-        CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 0
-        CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 1
-        CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).Text = "第"
-        CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = 1
-        CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).Text = "章"
+        Me.ComboListFormat.Lines(0).AddCombo(-1).SelectedIndex = 0
+        Me.ComboListFormat.Lines(0).AddCombo(-1).SelectedIndex = 1
+        Me.ComboListFormat.Lines(0).AddCombo(-1).Text = "第"
+        Me.ComboListFormat.Lines(0).AddCombo(-1).SelectedIndex = 1
+        Me.ComboListFormat.Lines(0).AddCombo(-1).Text = "章"
         ' With no earlier settings, the defaults above stay.
         If PluginShared.MemoryObj Is Nothing Then
             Exit Sub
@@ -36,11 +36,11 @@ Public Class FormTXTSplit
                 ' 1500 Kb.
                 Do While fSize >= 1024 AndAlso fSize Mod 1024 = 0 AndAlso tmpI < Me.ComboLength.Items.Count - 1
                     fSize \= 1024
-                    tmpI += CByte(1)
+                    tmpI += 1
                 Loop
                 ' The unit is set before the value so that ComboLength_SelectedIndexChanged raises
                 ' UpDownLength.Maximum first. A value above the old Maximum cannot be assigned.
-                Me.ComboLength.SelectedIndex = CInt(tmpI)
+                Me.ComboLength.SelectedIndex = tmpI
                 Me.UpDownLength.Value = fSize
             Case 1
                 Me.RadioString.Checked = True
@@ -50,15 +50,15 @@ Public Class FormTXTSplit
                 Select Case inf.FormatType
                     Case 0
                         Me.RadioRedundanceFormat.Checked = True
-                        Me.ComboListFormat.Lines.Lines(0).Clear()
+                        Me.ComboListFormat.Lines(0).Clear()
                         For Each o As PluginShared.ChooseData In inf.FormatInfo
                             ' Index -1 means the combo holds free text in Data, and 0 or 1 is a
                             ' list selection. This matches how ButtonOK writes FormatInfo.
                             Select Case o.Index
                                 Case -1
-                                    CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).Text = DirectCast(o.Data, String)
+                                    Me.ComboListFormat.Lines(0).AddCombo(-1).Text = DirectCast(o.Data, String)
                                 Case 0, 1
-                                    CType(Me.ComboListFormat.Lines.Lines(0).AddCombo(-1), ComboBox).SelectedIndex = o.Index
+                                    Me.ComboListFormat.Lines(0).AddCombo(-1).SelectedIndex = o.Index
                             End Select
                         Next
                         ' A SearchLimit of -1 means the search is unlimited. ButtonOK writes -1
@@ -101,13 +101,13 @@ Public Class FormTXTSplit
             retinf.HandleType = 2
             If Me.RadioRedundanceFormat.Checked Then
                 retinf.FormatType = 0
-                ReDim retinf.FormatInfo(Me.ComboListFormat.Lines.Lines(0).ComboCount - 1)
-                For I As Integer = 0 To Me.ComboListFormat.Lines.Lines(0).ComboCount - 1
-                    Select Case CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).SelectedIndex
+                ReDim retinf.FormatInfo(Me.ComboListFormat.Lines(0).ComboCount - 1)
+                For I As Integer = 0 To Me.ComboListFormat.Lines(0).ComboCount - 1
+                    Select Case Me.ComboListFormat.Lines(0).Combos(I).SelectedIndex
                         Case -1
-                            retinf.FormatInfo(I) = New PluginShared.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).SelectedIndex, .Data = CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).Text}
+                            retinf.FormatInfo(I) = New PluginShared.ChooseData With {.Index = Me.ComboListFormat.Lines(0).Combos(I).SelectedIndex, .Data = Me.ComboListFormat.Lines(0).Combos(I).Text}
                         Case 0, 1
-                            retinf.FormatInfo(I) = New PluginShared.ChooseData With {.Index = CType(Me.ComboListFormat.Lines.Lines(0).Combos(I), ComboBox).SelectedIndex}
+                            retinf.FormatInfo(I) = New PluginShared.ChooseData With {.Index = Me.ComboListFormat.Lines(0).Combos(I).SelectedIndex}
                     End Select
                 Next
                 If Me.CheckFormatLimit.Checked Then

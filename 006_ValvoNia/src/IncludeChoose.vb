@@ -89,7 +89,7 @@ Public Class IncludeChoose
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
         Dim ReturnData As New List(Of PluginShared.ChooseData())
         For L As Integer = 0 To Me.ComboListChoose.Lines.Count - 1
-            Dim Line As ControlLibrary.ComboLine = Me.ComboListChoose.Lines.Lines(L)
+            Dim Line As ControlLibrary.ComboLine = Me.ComboListChoose.Lines(L)
             Dim Group(Line.ComboCount - 1) As PluginShared.ChooseData
             For I As Integer = 0 To Line.ComboCount - 1
                 Dim Combo As ComboBox = Line.Combos(I)

@@ -29,7 +29,6 @@ Public Class PicWaterMarkSLFunction
 
     Public Sub HandlingFunction_Content(ByVal FileNames() As String)
 
-        Dim flag As Boolean = True
         ' An empty FileNames leaves every loop below empty, so no file is written and no progress
         ' is raised.
         Dim FileCount As Integer = FileNames.Count
@@ -38,8 +37,7 @@ Public Class PicWaterMarkSLFunction
         ' below throw for any other type.
         If Me.DInf.IsPicMark = False Then
             Dim DInfStr As FormPicWaterMark.StrInf = CType(Me.DInf.Data, FormPicWaterMark.StrInf)
-            ' flag is always True, so Case flag is the True arm. IsCommonPos False means one mark
-            ' at an exact offset; True means the five fixed slots.
+            ' IsCommonPos False means one mark at an exact offset; True means the five fixed slots.
             Select Case DInfStr.IsCommonPos
                 Case False
                     Dim DPosInfStrCertainPos As FormPicWaterMark.StrCertainPos = CType(DInfStr.PosInf, FormPicWaterMark.StrCertainPos)
@@ -74,7 +72,7 @@ Public Class PicWaterMarkSLFunction
                             System.IO.File.Move(NewName, FileNames(i))
                         End If
                     Next
-                Case flag
+                Case True
                     Dim DPosInfStrCommon As FormPicWaterMark.StrCommon = CType(DInfStr.PosInf, FormPicWaterMark.StrCommon)
                     ' Array order fixes the slot: index 0 is top-left, 1 top-right, 2 bottom-left,
                     ' 3 bottom-right and 4 centred. A slot left as Nothing is skipped.
@@ -102,7 +100,7 @@ Public Class PicWaterMarkSLFunction
                     Next
             End Select
 
-        ElseIf Me.DInf.IsPicMark = flag Then
+        ElseIf Me.DInf.IsPicMark = True Then
             Dim DInfPic As FormPicWaterMark.PicInf = CType(Me.DInf.Data, FormPicWaterMark.PicInf)
 
             ' The alpha row scales every pixel's alpha in the mark by Transparency / 100. The "/"
@@ -159,7 +157,7 @@ Public Class PicWaterMarkSLFunction
                             System.IO.File.Move(NewName, FileNames(i))
                         End If
                     Next
-                Case flag
+                Case True
                     Dim DPosInfPicCommon As FormPicWaterMark.PicCommon = CType(DInfPic.PosInf, FormPicWaterMark.PicCommon)
                     ' Same five-slot order as the text marks: top-left, top-right, bottom-left,
                     ' bottom-right, centre.
@@ -322,7 +320,6 @@ Public Class PicWaterMarkSLFunction
     End Sub
 
     Private Sub DoWaterPicCertain(ByRef OldImage As System.Drawing.Image, ByRef NewImage As FormPicWaterMark.PicCertainPos, ByRef attr As Imaging.ImageAttributes)
-        Dim flag As Boolean = True
         Using DG As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(OldImage)
 
             ' Left True measures X from the left edge. Left False measures it from the right, so
@@ -340,14 +337,14 @@ Public Class PicWaterMarkSLFunction
                             Else
                                 DG.DrawImage(NewImage.Pic, New Rectangle(OldImage.Width - NewImage.X - NewImage.Pic.Width, OldImage.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             End If
-                        Case Is = flag
+                        Case True
                             If NewImage.EnableStretch = True Then
                                 DG.DrawImage(NewImage.Pic, New Rectangle(OldImage.Width - NewImage.X - NewImage.Width, NewImage.Y, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             Else
                                 DG.DrawImage(NewImage.Pic, New Rectangle(OldImage.Width - NewImage.X - NewImage.Pic.Width, NewImage.Y, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             End If
                     End Select
-                Case Is = flag
+                Case True
                     Select Case NewImage.Top
                         Case Is = False
                             If NewImage.EnableStretch = True Then
@@ -355,7 +352,7 @@ Public Class PicWaterMarkSLFunction
                             Else
                                 DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, OldImage.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             End If
-                        Case Is = flag
+                        Case True
                             If NewImage.EnableStretch = True Then
                                 DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, NewImage.Y, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                             Else
@@ -369,7 +366,6 @@ Public Class PicWaterMarkSLFunction
     End Sub
 
     Private Sub DoWaterPicCertainGif(ByRef OldImagePath As String, ByRef NewPath As String, ByRef NewImage As FormPicWaterMark.PicCertainPos, ByRef attr As Imaging.ImageAttributes)
-        Dim flag As Boolean = True
         Dim e As New Gif.Components.AnimatedGifEncoder
         e.Start(NewPath)
 
@@ -397,14 +393,14 @@ Public Class PicWaterMarkSLFunction
                                     Else
                                         DG.DrawImage(NewImage.Pic, New Rectangle(bmp.Width - NewImage.X - NewImage.Pic.Width, bmp.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     End If
-                                Case Is = flag
+                                Case True
                                     If NewImage.EnableStretch = True Then
                                         DG.DrawImage(NewImage.Pic, New Rectangle(bmp.Width - NewImage.X - NewImage.Width, NewImage.Y, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     Else
                                         DG.DrawImage(NewImage.Pic, New Rectangle(bmp.Width - NewImage.X - NewImage.Pic.Width, NewImage.Y, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     End If
                             End Select
-                        Case Is = flag
+                        Case True
                             Select Case NewImage.Top
                                 Case Is = False
                                     If NewImage.EnableStretch = True Then
@@ -412,7 +408,7 @@ Public Class PicWaterMarkSLFunction
                                     Else
                                         DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, bmp.Height - NewImage.Y - NewImage.Pic.Height, NewImage.Pic.Width, NewImage.Pic.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     End If
-                                Case Is = flag
+                                Case True
                                     If NewImage.EnableStretch = True Then
                                         DG.DrawImage(NewImage.Pic, New Rectangle(NewImage.X, NewImage.Y, NewImage.Width, NewImage.Height), 0, 0, NewImage.Pic.Width, NewImage.Pic.Height, System.Drawing.GraphicsUnit.Pixel, attr)
                                     Else
@@ -515,7 +511,6 @@ Public Class PicWaterMarkSLFunction
     End Sub
 
     Private Sub DoWaterStrCertain(ByRef OldImage As System.Drawing.Image, ByRef NewStr As FormPicWaterMark.StrCertainPos)
-        Dim flag As Boolean = True
         Using DG As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(OldImage), Brush As New SolidBrush(NewStr.StrColor)
             ' The Left/Top rule is the same as in DoWaterPicCertain, with the measured text size
             ' in place of the picture size.
@@ -524,14 +519,14 @@ Public Class PicWaterMarkSLFunction
                     Select Case NewStr.Top
                         Case Is = False
                             DG.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(OldImage.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, OldImage.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
-                        Case Is = flag
+                        Case True
                             DG.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(OldImage.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, NewStr.Y))
                     End Select
-                Case Is = flag
+                Case True
                     Select Case NewStr.Top
                         Case Is = False
                             DG.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(NewStr.X, OldImage.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
-                        Case Is = flag
+                        Case True
                             DG.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(NewStr.X, NewStr.Y))
                     End Select
             End Select
@@ -540,7 +535,6 @@ Public Class PicWaterMarkSLFunction
     End Sub
 
     Private Sub DoWaterStrCertainGif(ByRef OldImagePath As String, ByRef NewPath As String, ByRef NewStr As FormPicWaterMark.StrCertainPos)
-        Dim flag As Boolean = True
         Dim e As New Gif.Components.AnimatedGifEncoder
         e.Start(NewPath)
 
@@ -564,14 +558,14 @@ Public Class PicWaterMarkSLFunction
                             Select Case NewStr.Top
                                 Case Is = False
                                     g.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(bmp.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, bmp.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
-                                Case Is = flag
+                                Case True
                                     g.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(bmp.Width - NewStr.X - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Width, NewStr.Y))
                             End Select
-                        Case Is = flag
+                        Case True
                             Select Case NewStr.Top
                                 Case Is = False
                                     g.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(NewStr.X, bmp.Height - NewStr.Y - TextRenderer.MeasureText(NewStr.Text, NewStr.StrFont).Height))
-                                Case Is = flag
+                                Case True
                                     g.DrawString(NewStr.Text, NewStr.StrFont, Brush, New Point(NewStr.X, NewStr.Y))
                             End Select
                     End Select

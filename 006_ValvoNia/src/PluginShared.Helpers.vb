@@ -245,10 +245,8 @@ Partial Module PluginShared
 		' Read from beside the executable; a missing file throws. Every character becomes an
 		' entry, line breaks included.
 		Dim TempStr As String = IO.File.ReadAllText(Application.StartupPath & "\ForbiddenString.txt")
-		Dim StrStr As String
 		For F As Integer = 0 To TempStr.Length - 1
-			StrStr = CStr(TempStr.Chars(F))
-			TempList.Add(CChar(StrStr))
+			TempList.Add(TempStr.Chars(F))
 		Next
 		Return TempList
 	End Function
