@@ -37,14 +37,14 @@ Public Class DateFoldSLFunction
     ''' Its ChangeType field picks the folder time stamp: 0 for creation, 1 for last write, 2 for
     ''' last access.
     ''' </summary>
-    Private ChangeType As PluginShared.DateType
+    Private DateInf As PluginShared.DateType
 
     ''' <summary>
     ''' 生成时就赋值，必须存在，即使为空
     ''' </summary>
     Public Sub New(ByVal Parameter As Object, ByVal OptionParameter As Object)
         ' Parameter must convert to PluginShared.DateType.
-        ChangeType = Parameter '初始化参数。必要，无法则为空
+        DateInf = Parameter '初始化参数。必要，无法则为空
 
 
     End Sub
@@ -58,18 +58,18 @@ Public Class DateFoldSLFunction
     ''' <remarks></remarks>
     Public Function HandlingFunction_Common(ByVal FileName As String) As String '对文件所作的处理
         '返回文件改为的名称
-        Select Case ChangeType.ChangeType
+        Select Case DateInf.ChangeType
             ' Any value other than 0, 1 or 2 falls past End Select, and the function returns
             ' Nothing.
             Case 0
                 Dim FI As New DirectoryInfo(FileName)
-                Return FI.CreationTime.ToString(ChangeType.DateFormat)
+                Return FI.CreationTime.ToString(DateInf.DateFormat)
             Case 1
                 Dim FI As New DirectoryInfo(FileName)
-                Return FI.LastWriteTime.ToString(ChangeType.DateFormat)
+                Return FI.LastWriteTime.ToString(DateInf.DateFormat)
             Case 2
                 Dim FI As New DirectoryInfo(FileName)
-                Return FI.LastAccessTime.ToString(ChangeType.DateFormat)
+                Return FI.LastAccessTime.ToString(DateInf.DateFormat)
         End Select
     End Function
 

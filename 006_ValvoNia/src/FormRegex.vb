@@ -42,7 +42,7 @@ Public Class FormRegex
             ' stays open unless the user answers Yes, which closes it as a cancel.
             Dim RE As New Regex(TextRegex.Text)
         Catch ex As Exception
-            If MsgBox("正则表达式错误！" & Chr(13) & Chr(10) & ex.Message & Chr(13) & Chr(10) & "退出本窗口吗？", MsgBoxStyle.YesNo, "正则表达式错误") = MsgBoxResult.Yes Then Me.Close()
+            If MsgBox("正则表达式错误！" & vbNewLine & ex.Message & vbNewLine & "退出本窗口吗？", MsgBoxStyle.YesNo, "正则表达式错误") = MsgBoxResult.Yes Then Me.Close()
             Exit Sub
         End Try
         PluginShared.MemoryObj = TextRegex.Text

@@ -17,12 +17,12 @@ Partial Public Class FormScopeDate
         DateFrom.Value = Now.Date.AddDays(-1)
         DateTo.Value = Now
         If PluginShared.MemoryObj Is Nothing Then Exit Sub
-        Dim Get_ As DateTime() = CType(PluginShared.MemoryObj, Global.System.DateTime())
+        Dim Old As DateTime() = CType(PluginShared.MemoryObj, Global.System.DateTime())
         ' Slot 0 holds the type index as Ticks, so 2 ticks selects the third type; slots 1 and 2
         ' hold the range.
-        ComboType.SelectedIndex = CInt(Get_(0).Ticks)
-        DateFrom.Value = Get_(1)
-        DateTo.Value = Get_(2)
+        ComboType.SelectedIndex = CInt(Old(0).Ticks)
+        DateFrom.Value = Old(1)
+        DateTo.Value = Old(2)
     End Sub
 
     Private Sub FormScopeDate_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)

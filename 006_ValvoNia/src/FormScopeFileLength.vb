@@ -1,10 +1,10 @@
 Public Class FormScopeFileLength
-    Private Sub FormScopeLength_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormScopeFileLength_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Both bounds return in bytes, with the unit index as the power of 1024: 5 Mb gives 5 *
         ' 1024^2 = 5242880.
         PluginShared.MemoryObj = New Decimal() {UpDownFrom.Value * 1024 ^ ComboFrom.SelectedIndex, UpDownTo.Value * 1024 ^ ComboTo.SelectedIndex}
     End Sub
-    Private Sub FormScopeLength_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FormScopeFileLength_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ComboFrom.SelectedIndex = 1 : ComboTo.SelectedIndex = 1
         If PluginShared.MemoryObj Is Nothing Then Exit Sub
         Dim TmpObj() = CType(PluginShared.MemoryObj, Decimal())

@@ -7,7 +7,7 @@ Public Class FormScopeStrLength
         Me.UpDownTo.Value = Decimal.Parse(MemoryBuffte(1))
     End Sub
 
-    Private Sub FormScopeLength_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FormScopeStrLength_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Saved on every close as {from, to}, the same order Load reads back.
         Dim MemoryBuffte(1) As Integer
         MemoryBuffte(0) = Integer.Parse(Me.UpDownFrom.Value)

@@ -1,7 +1,7 @@
 Public Class FormStartIndex
     Dim GetInf As Boolean = False
 
-    Private Sub FormStartNum_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormStartIndex_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If PluginShared.MemoryObj Is Nothing Then Exit Sub
         Dim MemoryBuffte() As String = PluginShared.MemoryObj
         Me.UpDownNum.Value = Decimal.Parse(MemoryBuffte(0))

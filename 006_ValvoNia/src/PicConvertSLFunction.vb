@@ -62,8 +62,8 @@ Public Class PicConvertSLFunction
 
             ' Image.FromFile holds the source file open until disposal, so the Using block must
             ' end before File.Delete.
-            Using I2 As Image = Image.FromFile(SourceName)
-                SaveImage(I2, NewFileName, GetFormat(ConvertTo))
+            Using SourceImage As Image = Image.FromFile(SourceName)
+                SaveImage(SourceImage, NewFileName, GetFormat(ConvertTo))
             End Using
 
             ' Reached only after Save succeeded; an exception from Save stops the batch with this

@@ -48,7 +48,7 @@ Partial Module PluginShared
 							If WorkingPos < (StrCount - 1) Then
 								' A line break is only the CR LF pair; a lone CR or LF does not
 								' count.
-								If Str.Chars(WorkingPos) = Chr(13) AndAlso Str.Chars(WorkingPos + 1) = Chr(10) Then
+								If Str.Chars(WorkingPos) = ControlChars.Cr AndAlso Str.Chars(WorkingPos + 1) = ControlChars.Lf Then
 									WorkingPos += 2
 									CanStar = False
 									Exit Do
@@ -62,7 +62,7 @@ Partial Module PluginShared
 						Case 0
 							'换行符
 							If WorkingPos < (StrCount - 1) Then
-								If Str.Chars(WorkingPos) = Chr(13) AndAlso Str.Chars(WorkingPos + 1) = Chr(10) Then
+								If Str.Chars(WorkingPos) = ControlChars.Cr AndAlso Str.Chars(WorkingPos + 1) = ControlChars.Lf Then
 									WorkingPos += 2
 									Exit Do
 								End If
@@ -129,7 +129,7 @@ Partial Module PluginShared
 						Case 0
 							'换行符
 							If WorkingPos < (StrCount - 1) Then
-								If Str.Chars(WorkingPos) = Chr(13) AndAlso Str.Chars(WorkingPos + 1) = Chr(10) Then
+								If Str.Chars(WorkingPos) = ControlChars.Cr AndAlso Str.Chars(WorkingPos + 1) = ControlChars.Lf Then
 									WorkingPos += 2
 									SearchLimitCount = 0
 									CanStar = False
@@ -145,7 +145,7 @@ Partial Module PluginShared
 						Case 0
 							'换行符
 							If WorkingPos < (StrCount - 1) Then
-								If Str.Chars(WorkingPos) = Chr(13) AndAlso Str.Chars(WorkingPos + 1) = Chr(10) Then
+								If Str.Chars(WorkingPos) = ControlChars.Cr AndAlso Str.Chars(WorkingPos + 1) = ControlChars.Lf Then
 									WorkingPos += 2
 									Exit Do
 								End If

@@ -36,9 +36,9 @@ Partial Module PluginShared
 	''' <summary>
 	''' HandleOption of a replace function, the kind it replaces: 5 数, 6 单词.
 	''' </summary>
-	Friend Enum FileTargetFunction
+	Friend Enum ReplaceFunctionHandleOption
 		whole_handle = 5
-		number_handle = 6
+		word_handle = 6
 	End Enum
 #End Region
 

@@ -55,7 +55,7 @@ Public Class ConvertTraditionalNumberReplaceSLFunction
     '繁体中文数字转换 
     Public Const HandleType As Integer = HandleFunctionType.Replace_Handle
     Public Const HandleTarget As Integer = ReplaceFunctionHandleTarget.File_Handle
-    Public Const HandleOption As Integer = FileTargetFunction.whole_handle
+    Public Const HandleOption As Integer = ReplaceFunctionHandleOption.whole_handle
     Public Const PriorityLevel As Integer = 160
 
     ''' <summary>
@@ -83,7 +83,7 @@ Public Class MathNumberReplaceSLFunction
 
     Public Const HandleType As Integer = HandleFunctionType.Replace_Handle
     Public Const HandleTarget As Integer = ReplaceFunctionHandleTarget.File_Handle
-    Public Const HandleOption As Integer = FileTargetFunction.whole_handle
+    Public Const HandleOption As Integer = ReplaceFunctionHandleOption.whole_handle
     Public Const PriorityLevel As Integer = 200
 
 
@@ -116,7 +116,7 @@ Public Class ExchangeLettersReplaceSLFunction
     Public Const FunctionName As String = "大小写转换"
     Public Const HandleType As Integer = HandleFunctionType.Replace_Handle
     Public Const HandleTarget As Integer = ReplaceFunctionHandleTarget.File_Handle
-    Public Const HandleOption As Integer = FileTargetFunction.number_handle
+    Public Const HandleOption As Integer = ReplaceFunctionHandleOption.word_handle
     Public Const PriorityLevel As Integer = 180
 
     Public Sub New(ByVal Parameter, ByVal OptionParameter)
@@ -144,7 +144,7 @@ Public Class SimplifyLettersReplaceSLFunction
     Public Const FunctionName As String = "转小写"
     Public Const HandleType As Integer = HandleFunctionType.Replace_Handle
     Public Const HandleTarget As Integer = ReplaceFunctionHandleTarget.File_Handle
-    Public Const HandleOption As Integer = FileTargetFunction.number_handle
+    Public Const HandleOption As Integer = ReplaceFunctionHandleOption.word_handle
     Public Const PriorityLevel As Integer = 200
 
     Public Sub New(ByVal Parameter, ByVal OptionParameter)
@@ -170,7 +170,7 @@ Public Class TraditinalLettersReplaceSLFunction
     Public Const FunctionName As String = "转大写"
     Public Const HandleType As Integer = HandleFunctionType.Replace_Handle
     Public Const HandleTarget As Integer = ReplaceFunctionHandleTarget.File_Handle
-    Public Const HandleOption As Integer = FileTargetFunction.number_handle
+    Public Const HandleOption As Integer = ReplaceFunctionHandleOption.word_handle
     Public Const PriorityLevel As Integer = 190
 
     Public Sub New(ByVal Parameter, ByVal OptionParameter)
